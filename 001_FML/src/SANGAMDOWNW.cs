@@ -1,0 +1,60 @@
+using System.Windows.Forms;
+using Easychart.Finance;
+using Easychart.Finance.DataProvider;
+
+
+namespace FML
+{
+    /// <summary>
+    /// Same logic as SANGAMDOWN; the minus-band conditions exist only in the Description text.
+    /// </summary>
+    public class SANGAMDOWNW : FormulaBase
+    {
+      public SANGAMDOWNW()
+        {
+        }
+
+        public override FormulaPackage Run(IDataProvider DP)
+        {
+            DataProvider = DP;
+FormulaData EMA5=EMA(CLOSE,5);
+EMA5.Name="EMA5";				
+FormulaData EMA13=EMA(CLOSE,13);
+EMA13.Name="EMA13";				
+FormulaData EMA26=EMA(CLOSE,26);
+EMA26.Name="EMA26";				
+// 0.1% bands, e.g. 50 becomes 49.95; not used in the score.
+FormulaData EMA13Minus1=EMA13-(EMA13*0.001);
+EMA13Minus1.Name="EMA13Minus1";				
+FormulaData EMA26Minus1=EMA26-(EMA26*0.001);
+EMA26Minus1.Name="EMA26Minus1";				
+FormulaData CNT=0;
+CNT.Name="CNT";				
+CNT=CNT+IF(LONGCROSS(FML(DP,"EMA(13)"),FML(DP,"EMA(5)"),1),1,0 );
+CNT.Name="CNT";				
+CNT=CNT+IF(LONGCROSS(FML(DP,"EMA(26)"),FML(DP,"EMA(13)"),1),1,0 );
+CNT.Name="CNT";				
+CNT=CNT+IF(VOL>=100000,1,0 );
+CNT.Name="CNT";				
+// Needs both downward crosses and the volume floor on one bar.
+FormulaData Sangm1=CNT==3;
+return new FormulaPackage(new FormulaData[]{Sangm1},"");
+}
+    
+        public override string LongName
+        {
+            get
+            {
+                return "";
+            }
+        }
+
+        public override string Description
+        {
+            get
+            {return "CNT :=  CNT + IF(EMA5>=EMA13Minus1,1,0);\nCNT :=  CNT + IF(EMA13>=EMA26Minus1,1,0);\n";
+               
+				}
+			}
+    }
+}

@@ -1,0 +1,52 @@
+Partial Class frmPortfolioMaster
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lvPM As System.Windows.Forms.ListView
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cboPortfolio As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdModify As System.Windows.Forms.Button
+    Friend WithEvents cmdDelete As System.Windows.Forms.Button
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colQty As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colAvgPrice As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPrevClose As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPChange As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colRealisedPL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colUnrealisedPL As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cmdDeletePortfolioDetail As System.Windows.Forms.Button
+    Friend WithEvents cmdAddPortfolioDetail As System.Windows.Forms.Button
+    Friend WithEvents cmdViewPortfolioDetail As System.Windows.Forms.Button
+    Friend WithEvents cmdReport As System.Windows.Forms.Button
+    Friend WithEvents lblUnrealisedPLTotal As System.Windows.Forms.Label
+    Friend WithEvents lblRealisedPLTotal As System.Windows.Forms.Label
+    Friend WithEvents lblValueCostTotal As System.Windows.Forms.Label
+    Friend WithEvents lblValueMarketTotal As System.Windows.Forms.Label
+    Friend WithEvents lblValueCostTotalLbl As System.Windows.Forms.Label
+    Friend WithEvents colSym As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblValueMarketTotalLbl As System.Windows.Forms.Label
+    Friend WithEvents lblRealisedPLTotalLbl As System.Windows.Forms.Label
+    Friend WithEvents lblUnrealisedPLTotalLbl As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents chkHideClosedPositions As System.Windows.Forms.CheckBox
+    Friend WithEvents lblUnrealisedPLPercent As System.Windows.Forms.Label
+    Friend WithEvents cmdPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdOpen As System.Windows.Forms.Button
+    Friend WithEvents cmdLoad As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cmdOpenAll As System.Windows.Forms.Button
+    Friend WithEvents cmdCopy2Clip As System.Windows.Forms.Button
+    Friend WithEvents lblTotalStocks As Label
+End Class
