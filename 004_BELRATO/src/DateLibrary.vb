@@ -4,7 +4,7 @@ Public Class DateLibrary
     ''' Reads dd.MM.yyyy by character position and returns a space-prefixed quoted literal in
     ''' yyyy-MM-dd order.
     ''' </summary>
-    Public Shared Function ConvertDateInternalToSQL(ByVal InternalDate As String, ByVal sTime As String) As String
+    Public Shared Function ConvertDateInternalToSQL(ByVal InternalDate As String, Optional ByVal sTime As String = "") As String
         If Trim(InternalDate) <> "" Then
 
             Dim sYr As String = Mid(InternalDate, 7, 4)
@@ -32,7 +32,7 @@ Public Class DateLibrary
         Return sDate
 
     End Function
-    Public Shared Function ConvertDateInternalToVB(ByVal InternalDate As String, sTime As String) As DateTime
+    Public Shared Function ConvertDateInternalToVB(ByVal InternalDate As String, Optional sTime As String = "") As DateTime
         Dim dtDate As New DateTime
 
         If Trim(InternalDate) <> "" Then

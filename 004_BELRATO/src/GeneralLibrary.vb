@@ -294,7 +294,7 @@ Public Class GeneralLibrary
 
         pNumEntry = "0123456789ABZGE" & sDec    '# Accepts (+)Los nummers:A=01,B=03005,Z,G&E
         pDateEntry = "0123456789AER:"               '# Accepts Date entries (see nummers)
-        sEnter = UCase$(Chr$(nKey))
+        sEnter = UCase(Chr(nKey))
         bOneChar = True
         'Check to see if this is a deletion or non-alphabetical key (without A,B,Z,G)
         If EntryType = enmEntryType.ENTRY_ALPHABETS Then
@@ -404,10 +404,10 @@ Public Class GeneralLibrary
                         ValidateCharEntry = True
                     End If
                 ElseIf nKey >= Asc("0") And nKey <= Asc("9") Or _
-                       Chr$(nKey) = sDec Or _
-                       Chr$(nKey) = "-" Or _
-                       Chr$(nKey) = "+" Or _
-                       Chr$(nKey) = sDec Then
+                       Chr(nKey) = sDec Or _
+                       Chr(nKey) = "-" Or _
+                       Chr(nKey) = "+" Or _
+                       Chr(nKey) = sDec Then
                     'Bedragen zijn niet op max. MaxLength en int. verbatose positie te checken
                     If bAllowSign Then    'Only allow Negatieve Numbers
                         If Chr(nKey) = "-" Or Chr(nKey) = "+" Then
@@ -420,7 +420,7 @@ Public Class GeneralLibrary
                                 If sEnter = sDec Or _
                                    sEnter = "+" Or _
                                    sEnter = "-" Or _
-                                   Chr$(nKey) = sDec Then
+                                   Chr(nKey) = sDec Then
                                     If txt.SelectionLength <> Len(txt.Text) Then
                                         If InStr(1, UCase$(txt.Text), sEnter, vbBinaryCompare) Then
                                             ValidateCharEntry = False
@@ -432,7 +432,7 @@ Public Class GeneralLibrary
                             End If
                             GoTo ExitFunction
                         End If
-                    ElseIf (Chr$(nKey) = "-" Or Chr(nKey) = "+") Then       'No Signs Allowed
+                    ElseIf (Chr(nKey) = "-" Or Chr(nKey) = "+") Then       'No Signs Allowed
                         ValidateCharEntry = False
                         GoTo ExitFunction
                     End If
@@ -440,7 +440,7 @@ Public Class GeneralLibrary
                     'Do rest-check for only one numeric or one dec char
                     lDelta = txt.textlength
                     'This is WEF numeric text validation
-                    If Chr$(nKey) = sDec Then
+                    If Chr(nKey) = sDec Then
                         lPos = InStr(txt.Text, sDec, vbBinaryCompare)
                         If lPos > 0 Then
                             ' A second point is refused unless all the text is selected and will

@@ -1,4 +1,4 @@
-Imports PrintPreviewNET
+Imports BELRATO.PrintPreviewNET
 
 
 ''' <summary>
