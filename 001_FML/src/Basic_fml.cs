@@ -449,8 +449,8 @@ namespace FML
             this.DataProvider = DP;
 
             // This signals on bars where close crosses the upper Bollinger band from the BB(20,2)
-            // formula and ISUP also holds.
-            Easychart.Finance.FormulaData ret = CROSS(C, FML(DP, "BB(20,2)[UPPER]")) & ISUP;
+            // formula (AreaBB) and ISUP also holds.
+            Easychart.Finance.FormulaData ret = CROSS(C, FML(DP, "AreaBB(20,2)[UPPER]")) & ISUP;
             return new Easychart.Finance.FormulaPackage(new Easychart.Finance.FormulaData[] {ret}, "");
         }
         public override string LongName { get { return "Consolidation Breakout"; } }

@@ -1,8 +1,8 @@
 namespace FML{
 using Easychart.Finance;
 //Support & Resistance
-public class SR2 : FormulaBase{
-    public SR2() {
+public class SR : FormulaBase{
+    public SR() {
     }
 
     public override FormulaPackage Run(Easychart.Finance.DataProvider.IDataProvider DP){

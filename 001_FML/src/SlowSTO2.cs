@@ -2,12 +2,12 @@ namespace FML{
 using Easychart.Finance;
 using System;
 //Slow Stochastic
-public class SlowSTO2 : FormulaBase{
+public class SlowSTO : FormulaBase{
     public double N;
     public double M1;
     public double M2;
 
-    public SlowSTO2() {
+    public SlowSTO() {
         // Defaults are 14, 3 and 9 bars.
         AddParam("N","14","1","100","",FormulaParamType.Double);
         AddParam("M1","3","1","50","",FormulaParamType.Double);

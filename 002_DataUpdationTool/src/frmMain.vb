@@ -517,7 +517,7 @@ Failed:
             mcolTickers.Clear()
             Dim dtP As Date = dt
             dtP = dt.AddDays(-1)
-            Dim sFN As String = "DataUpdateTemp\nsecf" & Format(dtP, "yyyyMMdd") & ".txt"
+            Dim sFN As String = gsAppPath & "DataUpdateTemp\nsecf" & Format(dtP, "yyyyMMdd") & ".txt"
             Application.DoEvents()
             Application.DoEvents()
             If mbStop Then Exit Sub
@@ -543,9 +543,9 @@ Failed:
         While dt <= mdtToDate
             Dim sFN As String
             If bPre Then
-                sFN = "DataUpdateTemp\PCOR" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\PCOR" & Format(dt, "yyyyMMdd") & ".txt"
             Else
-                sFN = "DataUpdateTemp\COR" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\COR" & Format(dt, "yyyyMMdd") & ".txt"
             End If
             Dim sHead As String = "Performing Corrections for: " & Format(dt, "dd.MM.yyyy")
             If My.Computer.FileSystem.FileExists(sFN) Then
@@ -572,7 +572,7 @@ Failed:
                 lblStatus.Text = "Processing file: group" & nIdx.ToString().Trim() & ".txt"
                 lblStatus.Refresh()
                 Application.DoEvents()
-                Dim sFN As String = "DataUpdateTemp\group" & nIdx.ToString().Trim() & ".txt"
+                Dim sFN As String = gsAppPath & "DataUpdateTemp\group" & nIdx.ToString().Trim() & ".txt"
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     WriteToReport("Processing: " & sFN)
                     Dim sy As StreamReader
@@ -600,7 +600,7 @@ Failed:
             ByVal sComment As String, _
             ByVal bAppend As Boolean)
         Try
-            Dim dr As OleDb.OleDbDataReader
+            Dim dr As OleDbDataReader
             Dim sSQL As String = ""
             Dim sVals As String = ""
             Dim sCols As String
@@ -918,7 +918,7 @@ NoCopy:
                             ByVal Exch As enmActExchange)
         Dim sTargetDir As String
         Dim sMsg As String = "Archive extract: "
-        Dim zip As Ionic.Utils.Zip.ZipFile
+        Dim zip As Ionic.Zip.ZipFile
 
         If Exch = enmActExchange.eaeMCX Then
             sTargetDir = gsFendadexDataPath & "MCX\"
@@ -946,11 +946,11 @@ NoCopy:
             sTargetDir &= sSubDir & "\"
         End If
 
-        sZipFile = "DataUpdateTemp\" & sZipFile & ".tip"
+        sZipFile = gsAppPath & "DataUpdateTemp\" & sZipFile & ".tip"
 
         If My.Computer.FileSystem.FileExists(sZipFile) Then
             Try
-                zip = Ionic.Utils.Zip.ZipFile.Read(sZipFile)
+                zip = Ionic.Zip.ZipFile.Read(sZipFile)
                 zip.ExtractAll(sTargetDir, False)
                 zip.Dispose()
                 zip = Nothing
@@ -1013,15 +1013,15 @@ NoCopy:
     Private Sub UnzipUPDFile()
         Dim dt As Date = mdtFromDate
         While dt <= mdtToDate
-            Dim sFNZip As String = "DataUpdateFiles\UPD" & Format(dt, "yyyyMMdd") & ".zip"
+            Dim sFNZip As String = gsAppPath & "DataUpdateFiles\UPD" & Format(dt, "yyyyMMdd") & ".zip"
             If My.Computer.FileSystem.FileExists(sFNZip) Then
-                Dim z As Ionic.Utils.Zip.ZipFile
-                Dim en As Ionic.Utils.Zip.ZipEntry
+                Dim z As Ionic.Zip.ZipFile
+                Dim en As Ionic.Zip.ZipEntry
                 Try
-                    z = Ionic.Utils.Zip.ZipFile.Read(sFNZip)
+                    z = Ionic.Zip.ZipFile.Read(sFNZip)
                     For Each en In z
                         WriteToReport("Extracting: " & en.FileName)
-                        If File.Exists("DataUpdateTemp\" & en.FileName) Then
+                        If File.Exists(gsAppPath & "DataUpdateTemp\" & en.FileName) Then
                             File.Delete("DataUpdateTemp\" & en.FileName)
                         End If
                         en.Extract("DataUpdateTemp")
@@ -1059,7 +1059,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                Dim sFN As String = "DataUpdateTemp\BSE" & Format(dt, "yyyyMMdd") & ".txt"
+                Dim sFN As String = gsAppPath & "DataUpdateTemp\BSE" & Format(dt, "yyyyMMdd") & ".txt"
                 Dim sHead As String = "Updating BSE for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1071,7 +1071,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                sFN = "DataUpdateTemp\NSE" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\NSE" & Format(dt, "yyyyMMdd") & ".txt"
                 sHead = "Updating NSE for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1081,13 +1081,13 @@ NoCopy:
                     WriteToReport(sHead & " - No File")
                 End If
                 If System.IO.File.Exists( _
-                        "DataUpdateTemp\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
+                        gsAppPath & "DataUpdateTemp\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
                     Try
                         If My.Computer.FileSystem.DirectoryExists("MarketActivity") = False Then
                             My.Computer.FileSystem.CreateDirectory("MarketActivity")
                         End If
                         If System.IO.File.Exists( _
-                                    "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
+                                    gsAppPath & "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
                             My.Computer.FileSystem.DeleteFile("MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf")
                         End If
                         My.Computer.FileSystem.MoveFile( _
@@ -1099,7 +1099,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                sFN = "DataUpdateTemp\Index" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\Index" & Format(dt, "yyyyMMdd") & ".txt"
                 sHead = "Updating Index for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1111,7 +1111,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                sFN = "DataUpdateTemp\NSEF" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\NSEF" & Format(dt, "yyyyMMdd") & ".txt"
                 sHead = "Updating NSE Futures for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1123,7 +1123,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                sFN = "DataUpdateTemp\NSEO" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\NSEO" & Format(dt, "yyyyMMdd") & ".txt"
                 sHead = "Updating NSE Options for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1135,7 +1135,7 @@ NoCopy:
                 Application.DoEvents()
                 Application.DoEvents()
                 If mbStop Then Exit Sub
-                sFN = "DataUpdateTemp\DFM" & Format(dt, "yyyyMMdd") & ".txt"
+                sFN = gsAppPath & "DataUpdateTemp\DFM" & Format(dt, "yyyyMMdd") & ".txt"
                 sHead = "Updating DFM for: " & Format(dt, "dd.MM.yyyy")
                 If My.Computer.FileSystem.FileExists(sFN) Then
                     lstErrors.Items.Insert(0, sHead)
@@ -1153,14 +1153,14 @@ NoCopy:
     End Sub
 
     Private Sub UnipStockGroupFiles()
-        Dim sFNZip As String = "DataUpdateFiles\SG.zip"
+        Dim sFNZip As String = gsAppPath & "DataUpdateFiles\SG.zip"
         If My.Computer.FileSystem.FileExists(sFNZip) Then
-            Dim z As Ionic.Utils.Zip.ZipFile
-            Dim en As Ionic.Utils.Zip.ZipEntry
+            Dim z As Ionic.Zip.ZipFile
+            Dim en As Ionic.Zip.ZipEntry
             Try
-                z = Ionic.Utils.Zip.ZipFile.Read(sFNZip)
+                z = Ionic.Zip.ZipFile.Read(sFNZip)
                 For Each en In z
-                    If File.Exists("DataUpdateTemp\" & en.FileName) Then
+                    If File.Exists(gsAppPath & "DataUpdateTemp\" & en.FileName) Then
                         File.Delete("DataUpdateTemp\" & en.FileName)
                     End If
                     en.Extract("DataUpdateTemp")
@@ -1183,7 +1183,7 @@ NoCopy:
             mcolTickers.Clear()
             Dim dtP As Date = dt
             dtP = dt.AddDays(-1)
-            Dim sFN As String = "DataUpdateTemp\mcx" & Format(dtP, "yyyyMMdd") & ".txt"
+            Dim sFN As String = gsAppPath & "DataUpdateTemp\mcx" & Format(dtP, "yyyyMMdd") & ".txt"
             Application.DoEvents()
             Application.DoEvents()
             If mbStop Then Exit Sub
@@ -1199,13 +1199,13 @@ NoCopy:
             Application.DoEvents()
             If mbStop Then Exit Sub
             If System.IO.File.Exists( _
-                    "DataUpdateTemp\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
+                    gsAppPath & "DataUpdateTemp\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
                 Try
                     If My.Computer.FileSystem.DirectoryExists("CommodityAssist") = False Then
                         My.Computer.FileSystem.CreateDirectory("CommodityAssist")
                     End If
                     If System.IO.File.Exists( _
-                                "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
+                                gsAppPath & "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
                         My.Computer.FileSystem.DeleteFile("CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf")
                     End If
                     My.Computer.FileSystem.MoveFile( _
@@ -1223,7 +1223,7 @@ NoCopy:
             mcolTickers.Clear()
             Dim dtP As Date = dt
             dtP = dt.AddDays(-1)
-            Dim sFN As String = "DataUpdateTemp\ncdex" & Format(dtP, "yyyyMMdd") & ".txt"
+            Dim sFN As String = gsAppPath & "DataUpdateTemp\ncdex" & Format(dtP, "yyyyMMdd") & ".txt"
             Application.DoEvents()
             Application.DoEvents()
             If mbStop Then Exit Sub

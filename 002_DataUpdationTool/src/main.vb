@@ -211,7 +211,7 @@ Module Main
             strURL = sUrl & sFilename & "?t=" & Now.Ticks.ToString
 
             x.DownloadFile(strURL, "DataUpdateFiles\" & sFilename)
-            If Not System.IO.File.Exists("DataUpdateFiles\" & sFilename) Then DownloadFile = 1
+            If Not System.IO.File.Exists(gsAppPath & "DataUpdateFiles\" & sFilename) Then DownloadFile = 1
 
         Catch ex As Exception
             WriteToReport("******* Error while downloading file - Start *******")

@@ -59,7 +59,7 @@ Public Class DateLibrary
         Return dtDate
     End Function
 
-    Public Shared Function ConvDateTimeSQLToInternal(ByVal sSQLDate As String, ByRef sDate As String, ByRef sTime As String) As Boolean
+    Public Shared Function ConvDateTimeSQLToInternal(ByVal sSQLDate As String, ByRef sDate As String, Optional ByRef sTime As String = "") As Boolean
 
         If sSQLDate <> "" Then
             Try

@@ -17,6 +17,17 @@ Public Class GeneralLibrary
         ENTRY_NUMERIC_EXT
         ENTRY_TIME
         ENTRY_CURRENCY
+        ' The names IxneRen uses for the same entry types.
+        NumericOnly = ENTRY_NUMERIC
+        Numeric = ENTRY_NUMERIC
+        Numerals_Only = ENTRY_NUMERIC
+        IntegerOnly = ENTRY_NUMERIC
+        etkenInteger = ENTRY_NUMERIC
+        NumericReal = ENTRY_NUMERIC_EXT
+        enmEntryFloatNumeric = ENTRY_NUMERIC_EXT
+        Percentage = ENTRY_NUMERIC_EXT
+        etkenPercentage = ENTRY_NUMERIC_EXT
+        Alphanumeric = ENTRY_ALPHABETS
     End Enum
 
 #End Region

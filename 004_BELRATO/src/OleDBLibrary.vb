@@ -34,7 +34,7 @@ Public Class OleDBLibrary
         End If
     End Sub
 
-    Public Shared Function FireSQL(ByVal sSQL As String, ByRef tr As OleDbTransaction, ByVal sConStr As String, Optional ByRef nRowsAffected As Integer = -1, Optional ByRef lAutoNumber As Long = -1) As Integer
+    Public Shared Function FireSQL(ByVal sSQL As String, Optional ByRef tr As OleDbTransaction = Nothing, Optional ByVal sConStr As String = "", Optional ByRef nRowsAffected As Integer = -1, Optional ByRef lAutoNumber As Long = -1) As Integer
         Dim cmd As OleDbCommand
         Dim con As OleDbConnection
         Dim nErr As Integer = 0

@@ -131,6 +131,14 @@ Public Class PageItem
         LeftAlign = 1
         CenterAlign = 2
         RightAlign = 3
+        ' The names IxneRen uses for the same alignments.
+        LeftPos = LeftAlign
+        LeftText = LeftAlign
+        enmLeft = LeftAlign
+        Top = LeftAlign
+        RightPos = RightAlign
+        RightText = RightAlign
+        enmRight = RightAlign
     End Enum
     Public ItemType As enmItemType
     Public TextAlignment As enmTextAlignment

@@ -100,9 +100,13 @@ Public Class PrintPreviewNET
     Enum enmPageOrientation
         PagePortrait = 1
         PageLandscape = 2
+        enmPortrait = PagePortrait
+        Landscape = PageLandscape
     End Enum
     Enum enmPaperSize
         psA4 = 9
+        enmA4 = psA4
+        A2 = 66
     End Enum
 
     Dim PageOrientation As enmPageOrientation = enmPageOrientation.PagePortrait

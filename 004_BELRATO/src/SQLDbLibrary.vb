@@ -68,8 +68,8 @@ Public Class SQLDbLibrary
     ' Description - Execute an action SQL command.
     '****************************************************************************************
     Public Overloads Shared Function FireSQL(ByVal sSQL As String, _
-                                  ByRef tr As SqlTransaction, _
-                                  ByVal sConStr As String, _
+                                  Optional ByRef tr As SqlTransaction = Nothing, _
+                                  Optional ByVal sConStr As String = "", _
                                   Optional ByRef nRowsAffected As Integer = -1, _
                                   Optional ByRef lAutoNumber As Long = -1) As Integer
 

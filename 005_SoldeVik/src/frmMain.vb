@@ -320,8 +320,8 @@ NextLine:
             wc = New WebClient
 
             sURL = sFromIP & sFilename & "?t=" & DateTime.Now.Ticks.ToString
-            wc.DownloadFile(sURL, "PAUpdate\" & sFilename)
-            If File.Exists("PAUpdate\" & sFilename) = False Then
+            wc.DownloadFile(sURL, Application.StartupPath & "\PAUpdate\" & sFilename)
+            If File.Exists(Application.StartupPath & "\PAUpdate\" & sFilename) = False Then
                 nRet = 1
             End If
         Catch ex As Exception
@@ -383,13 +383,13 @@ NextLine:
             nRet = DownloadFile("plugins.zip", "Plugins...")
 
             If nRet = 0 Then
-                Dim sFn As ZipFile = ZipFile.Read(CType("PAUpdate\plugins.zip", String))
+                Dim sFn As ZipFile = ZipFile.Read(CType(sAppPath & "PAUpdate\plugins.zip", String))
                 Dim e1 As ZipEntry
                 For Each e1 In sFn
-                    If File.Exists("plugins\" & e1.FileName) = True Then
-                        File.Delete("plugins\" & e1.FileName)
+                    If File.Exists(sAppPath & "Plugins\" & e1.FileName) = True Then
+                        File.Delete(sAppPath & "Plugins\" & e1.FileName)
                     End If
-                    e1.Extract("plugins")
+                    e1.Extract(sAppPath & "Plugins")
                 Next
 
                 e1 = Nothing
@@ -405,7 +405,7 @@ NextLine:
             nRet = DownloadFile("pa.zip", "Application Components...")
 
             If nRet = 0 Then
-                Dim sFn As ZipFile = ZipFile.Read(CType("PAUpdate\pa.zip", String))
+                Dim sFn As ZipFile = ZipFile.Read(CType(sAppPath & "PAUpdate\pa.zip", String))
                 Dim e1 As ZipEntry
                 For Each e1 In sFn
                     If File.Exists(sAppPath & e1.FileName) = True Then

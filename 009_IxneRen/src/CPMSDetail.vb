@@ -107,10 +107,10 @@ Public Class CPMSDetail
     ''' symbol, file and portfolio. Every transaction of the same stock in a portfolio therefore
     ''' gets the same values.
     ''' </summary>
-    Public Sub PopulateFromDataReader(ByVal dr As OleDb.OleDbDataReader)
+    Public Sub PopulateFromDataReader(ByVal dr As OleDbDataReader)
         Dim sDateTime As String
         Dim sSQL As String
-        Dim dr1 As OleDb.OleDbDataReader
+        Dim dr1 As OleDbDataReader
         sDateTime = BELRATO.DataLibrary.GetColumnValue(dr, "ActionDate")
         BELRATO.DateLibrary.ConvDateTimeSQLToInternal(sDateTime, sActionDate, "")
         sPortfolioID = BELRATO.DataLibrary.GetColumnValue(dr, "PortfolioID")

@@ -39,7 +39,7 @@ Public Class CPMSMaster
     End Sub
     Public Sub PopulateFromName(sName As String, bIntraday As Boolean)
         Try
-            Dim dr As OleDb.OleDbDataReader
+            Dim dr As OleDbDataReader
             Dim sSQL As String
             If bIntraday = True Then
                 sSQL = "SELECT * FROM TPMSMaster WHERE PortfolioName = " & EncloseStrInQuotes(sName) & " AND Intraday = 1"
@@ -58,7 +58,7 @@ Public Class CPMSMaster
     End Sub
     Public Sub PopulateFromID()
         Try
-            Dim dr As OleDb.OleDbDataReader
+            Dim dr As OleDbDataReader
             Dim sSQL As String
             sSQL = "SELECT * FROM TPMSMaster WHERE PortfolioID = " & sPortfolioID
             dr = GetDataReader(sSQL, Main.gsConStr, Nothing, 0)
@@ -70,7 +70,7 @@ Public Class CPMSMaster
 
         End Try
     End Sub
-    Public Sub PopulateFromDataReader(dr As OleDb.OleDbDataReader)
+    Public Sub PopulateFromDataReader(dr As OleDbDataReader)
         sPortfolioID = GetColumnValue(dr, "PortfolioID")
         sPortfolioName = GetColumnValue(dr, "PortfolioName")
         sBrokeragePercent = GetColumnValue(dr, "BrokeragePercent")

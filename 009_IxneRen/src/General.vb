@@ -640,7 +640,7 @@ Module General
     Public Sub SetKeyValue(ByVal sKey As String, ByVal sValue As String)
         Try
 
-            Dim dr As OleDb.OleDbDataReader
+            Dim dr As OleDbDataReader
             Dim sSQL As String
             sSQL = "SELECT * FROM [KeyValue] WHERE [Key] = " + DataLibrary.EncloseStrInQuotes(sKey)
 
@@ -662,8 +662,8 @@ Module General
 
     End Sub
 
-    Public Sub OpenChart(ByVal sStockFilename As String, ByVal sSecSymbol As String, ByVal bShowStat As Boolean, _
-    ByVal bAskForDate As Boolean, ByVal sStockGroup As String, ByVal bGroupIsFav As Boolean, _
+    Public Sub OpenChart(ByVal sStockFilename As String, ByVal sSecSymbol As String, Optional ByVal bShowStat As Boolean = True, _
+    Optional ByVal bAskForDate As Boolean = True, Optional ByVal sStockGroup As String = "", Optional ByVal bGroupIsFav As Boolean = False, _
     Optional ByVal PeriodicityOverride As Easychart.Finance.DataProvider.MetaStockTimeFrame = Easychart.Finance.DataProvider.MetaStockTimeFrame.UnKnown, _
     Optional ByVal bInternalData As Boolean = False)
 
@@ -863,7 +863,7 @@ Module General
     End Sub
 
     Public Function CheckIfAlertsRaised() As Boolean
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim sSQL As String
 
         Dim sCondition As String
@@ -991,7 +991,7 @@ Module General
     End Function
 
     Public Sub FillStockGroups(ByRef arr As Object)
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim nCount As Integer = 0
         Dim sSQL As String
 
@@ -1005,7 +1005,7 @@ Module General
     End Sub
 
     Public Sub FillPPStockGroups(ByRef arr As Object)
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim nCount As Integer = 0
         Dim sSQL As String
 
@@ -1062,7 +1062,7 @@ Module General
         If Not SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then Exit Sub
 
         Dim fWrite As System.IO.StreamWriter = New System.IO.StreamWriter(SaveFileDialog1.FileName)
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim sSQL As String
         Dim sLine As String
 
@@ -1084,7 +1084,7 @@ Module General
         If Not SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then Exit Sub
 
         Dim fWrite As System.IO.StreamWriter = New System.IO.StreamWriter(SaveFileDialog1.FileName)
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim sSQL As String
         Dim sLine As String
 
@@ -1169,7 +1169,7 @@ Module General
 
     End Sub
 
-    Public Sub ShowContextHelp(ByVal sHelp As String, ByVal sTitle As String, Optional ByVal sTitleBar As String = "")
+    Public Sub ShowContextHelp(ByVal sHelp As String, Optional ByVal sTitle As String = "", Optional ByVal sTitleBar As String = "")
         Select Case sHelp
             Case "fileopenbrowse"
                 sHelp = "Allows you to select a stock file by browsing your local drive."
@@ -1541,7 +1541,7 @@ Module General
     End Sub
 
     Public Sub GetFromSLTable(ByVal sPortfolioId As String, ByVal sStockCode As String, ByVal sFilePath As String, ByRef dSL As Double, ByRef dTarget As Double, ByRef sRemarks As String, ByRef sPeriodicity As String, ByRef TimeTargetDays As String)
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim sSQL As String
 
         sPeriodicity = ""
@@ -1575,7 +1575,7 @@ Module General
         Dim sFields As String = ""
         Dim sValues As String = ""
 
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim bA As Boolean = False
 
         sSQL = "SELECT * FROM StopLossTarget WHERE StockCode = " + EncloseStrInQuotes(sStockCode)

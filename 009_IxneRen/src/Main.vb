@@ -854,7 +854,7 @@ L0:
     End Function
 
     Public Sub Compact(ByVal sDB As String)
-        Dim conDB As New OleDb.OleDbConnection
+        Dim conDB As New OleDbConnection
         conDB.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""" & _
           """;User ID=Admin;Data Source=" & sDB & _
           ";Mode=Share Deny None;Extended Properties=""""" & _

@@ -204,9 +204,9 @@ Module Metastock
     End Function
 
     Public Function GetSecurityInformation(ByRef ms As MSDataManager, ByVal sPath As String, ByVal sSecSymbol As String, _
-                            ByRef sSecName As String, ByRef sFirstDate As String, _
-                            ByRef sLastDate As String, ByRef Periodicity As Easychart.Finance.DataProvider.MetaStockTimeFrame, _
-                            ByRef Interval As Short) As Integer
+                            Optional ByRef sSecName As String = "", Optional ByRef sFirstDate As String = "", _
+                            Optional ByRef sLastDate As String = "", Optional ByRef Periodicity As Easychart.Finance.DataProvider.MetaStockTimeFrame = Easychart.Finance.DataProvider.MetaStockTimeFrame.UnKnown, _
+                            Optional ByRef Interval As Short = 0) As Integer
         Dim nRetVal As Integer = 1
 
 
@@ -370,7 +370,7 @@ Module Metastock
         End If
     End Function
 
-    Public Function GetLastTickInformation(ByVal sPath As String, ByVal sSecSymbol As String, ByRef sDate As String, ByRef sTime As String, ByRef dClose As Double, ByRef dVolume As Double, ByVal bAlsoSecondLast As Boolean, ByRef dPrevClose As Double, ByRef dPrevVolume As Double, ByVal bGetPrevDayCloseAsWell As Boolean, ByRef dPrevDayClose As Double, ByRef sSecName As String, ByRef dOpen As Double) As Integer
+    Public Function GetLastTickInformation(ByVal sPath As String, ByVal sSecSymbol As String, ByRef sDate As String, ByRef sTime As String, ByRef dClose As Double, ByRef dVolume As Double, ByVal bAlsoSecondLast As Boolean, ByRef dPrevClose As Double, ByRef dPrevVolume As Double, ByVal bGetPrevDayCloseAsWell As Boolean, ByRef dPrevDayClose As Double, ByRef sSecName As String, Optional ByRef dOpen As Double = 0) As Integer
         Dim nRetVal As Integer = 1
 
         If sSecSymbol = "" Then Return nRetVal

@@ -4,9 +4,9 @@ Public Class PivotPointPerformance
     Public Registration As METALIBLib.MLRegistration
     Private Sub cmdLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoad.Click
         Dim li As ListViewItem
-        Dim rsTbl As OleDb.OleDbDataReader
+        Dim rsTbl As OleDbDataReader
         Dim sSQL As String
-        Dim cnData As OleDb.OleDbConnection = Nothing
+        Dim cnData As OleDbConnection = Nothing
         Dim iRecCount As Integer = 0
 
         lvGroupItems.Items.Clear()

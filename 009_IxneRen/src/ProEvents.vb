@@ -1,6 +1,7 @@
 Imports BELRATO
 Imports System.Drawing
 Imports System.Data.SqlClient
+Imports BELRATO.SQLDbLibrary
 Public Class ProEvents
 
     Private Sub cmdSelectFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectFile.Click

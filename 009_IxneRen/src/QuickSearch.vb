@@ -8,7 +8,7 @@ Module QuickSearch
 
     Public Sub DumpSecurities(sPath As String)
         ' Enumerate symbols in Metastock format and save to database
-        Dim con As System.Data.OleDb.OleDbConnection = Nothing
+        Dim con As OleDbConnection = Nothing
         Dim nRet As Integer, sSQL As String
         Dim sExchange As String
 

@@ -10,7 +10,7 @@ Public Class SelectTS
     
 	Private Sub SelectTS_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Dim lsSQL As String
-		Dim loDR As OleDb.OleDbDataReader
+		Dim loDR As OleDbDataReader
 		Dim lsScannerName As String, lsScannerFormulaName As String, lsLongShort As String
 		lsSQL = "SELECT * FROM Scanner WHERE UserDefined = 1 ORDER BY ScannerName, LongShort DESC"
 

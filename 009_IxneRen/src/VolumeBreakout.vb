@@ -48,7 +48,7 @@ Public Class VolumeBreakout
         ' the latest session before today. If there is none, the list stays empty.
         Dim strDailySql As String = "SELECT TOP 1 TickDate FROM RTDATA WHERE tickdate < " & EncloseStrInQuotes(Format(Now, "yyyyMMdd"))
         strDailySql = strDailySql & " ORDER BY TickDate DESC"
-        Dim drDaily As OleDb.OleDbDataReader
+        Dim drDaily As OleDbDataReader
         drDaily = GetDataReader(strDailySql, gsIDConStr)
         Dim strYesterDate As String
         If drDaily.Read Then

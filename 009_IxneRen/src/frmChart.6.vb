@@ -166,12 +166,12 @@ Partial Public Class frmChart
             ' as it was.
             If msStockGroup.StartsWith("*") Then
                 Dim sSql As String = "SELECT * FROM Scanner WHERE ScannerFormulaName = ?"
-                Dim oCon As New System.Data.OleDb.OleDbConnection(Main.gsConStr)
+                Dim oCon As New OleDbConnection(Main.gsConStr)
                 oCon.Open()
-                Dim oCmd As New System.Data.OleDb.OleDbCommand(sSql, oCon)
+                Dim oCmd As New OleDbCommand(sSql, oCon)
                 oCmd.Parameters.AddWithValue("ScannerFormulaName", msStockGroup.Substring(1))
                 ' CloseConnection makes oDR.Close also close oCon.
-                Dim oDR As System.Data.OleDb.OleDbDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
+                Dim oDR As OleDbDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
                 If oDR.Read Then
                     lblGrp.Text = DataLibrary.GetColumnValue(oDR, "ScannerName")
                 End If

@@ -232,7 +232,7 @@ Partial Class frmChart
         Me.chart.Designing = False
         Me.chart.Dock = System.Windows.Forms.DockStyle.Fill
         Me.chart.EndTime = New Date(CType(0, Long))
-        Me.chart.FavoriteFormulas = "VOLMA;AreaRSI;CCI;OBV;ATR;FastSTO;SlowSTO;ROC;TRIX;WR;AD;CMF;PPO;StochRSI;ULT;B" &
+        Me.chart.FavoriteFormulas = "MAVol;AreaRSI;CCI;OBV;ATR;FastSTO;SlowSTO;ROC;TRIX;WR;AD;CMF;PPO;StochRSI;ULT;B" &
     "BWidth;PVO"
         Me.chart.IntradayChart = False
         ExchangeIntraday1.TimePeriods = New Easychart.Finance.TimePeriod(-1) {}

@@ -5,7 +5,7 @@ Public Class frmDefineTS
     Dim mbModeSelect As Boolean = False
 
     Public Sub Initialise()
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim loItem As ListViewItem
 
         lvTS.Items.Clear()

@@ -727,7 +727,7 @@ Public Class frmDownloadIntraDB
 
                 For Each dtb As DataTable In ds.Tables
                     '----------
-                    Dim sTempSQL As String, myadapter As New OleDb.OleDbDataAdapter
+                    Dim sTempSQL As String, myadapter As New OleDbDataAdapter
 
                     ' The day's non-commodity rows are deleted before the bulk insert, so
                     ' downloading a day again replaces it. This delete runs for every table in the
@@ -735,24 +735,24 @@ Public Class frmDownloadIntraDB
                     sTempSQL = "DELETE FROM RTDATA WHERE TickDate = " + BELRATO.DataLibrary.EncloseStrInQuotes(Format(dt, "yyyyMMdd")) + " AND (CommodityYN = 0 OR CommodityYN IS NULL)"
                     BELRATO.OleDBLibrary.FireSQL(sTempSQL, Nothing, gsIDConStr, -1, -1)
 
-                    Dim cn As New OleDb.OleDbConnection(gsIDConStr)
+                    Dim cn As New OleDbConnection(gsIDConStr)
 
                     cn.Open()
                     ' OleDb parameters are positional, so the Add order must match the column list
                     ' and the "?" order.
-                    Dim cmd As New OleDb.OleDbCommand("insert into RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN, OptionYN) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", cn)
+                    Dim cmd As New OleDbCommand("insert into RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN, OptionYN) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", cn)
 
-                    cmd.Parameters.Add("TickDate", OleDb.OleDbType.Char, 8, "TickDate")
-                    cmd.Parameters.Add("TickTime", OleDb.OleDbType.Char, 5, "TickTime")
-                    cmd.Parameters.Add("Stock", OleDb.OleDbType.Char, 50, "Stock")
-                    cmd.Parameters.Add("OPENRATE", OleDb.OleDbType.Double, 8, "OPENRATE")
-                    cmd.Parameters.Add("HIGHRATE", OleDb.OleDbType.Double, 8, "HIGHRATE")
-                    cmd.Parameters.Add("LOWRATE", OleDb.OleDbType.Double, 8, "LOWRATE")
-                    cmd.Parameters.Add("CLOSERATE", OleDb.OleDbType.Double, 8, "CLOSERATE")
-                    cmd.Parameters.Add("StockVolume", OleDb.OleDbType.Double, 8, "StockVolume")
-                    cmd.Parameters.Add("CommodityYN", OleDb.OleDbType.SmallInt, 2, "CommodityYN")
+                    cmd.Parameters.Add("TickDate", OleDbType.Char, 8, "TickDate")
+                    cmd.Parameters.Add("TickTime", OleDbType.Char, 5, "TickTime")
+                    cmd.Parameters.Add("Stock", OleDbType.Char, 50, "Stock")
+                    cmd.Parameters.Add("OPENRATE", OleDbType.Double, 8, "OPENRATE")
+                    cmd.Parameters.Add("HIGHRATE", OleDbType.Double, 8, "HIGHRATE")
+                    cmd.Parameters.Add("LOWRATE", OleDbType.Double, 8, "LOWRATE")
+                    cmd.Parameters.Add("CLOSERATE", OleDbType.Double, 8, "CLOSERATE")
+                    cmd.Parameters.Add("StockVolume", OleDbType.Double, 8, "StockVolume")
+                    cmd.Parameters.Add("CommodityYN", OleDbType.SmallInt, 2, "CommodityYN")
                     ' The OptionYN column is filled from the source column OptionDataYN.
-                    cmd.Parameters.Add("OptionYN", OleDb.OleDbType.SmallInt, 2, "OptionDataYN")
+                    cmd.Parameters.Add("OptionYN", OleDbType.SmallInt, 2, "OptionDataYN")
                     myadapter.InsertCommand = cmd
                     ' Only the table named RTDATA is written, whichever table the loop is on.
                     myadapter.Update(ds, "RTDATA")

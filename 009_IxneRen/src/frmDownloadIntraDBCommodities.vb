@@ -495,12 +495,12 @@ Public Class frmDownloadIntraDBCommodities
         ' CommodityYN is always written as 1 here.
         sSQL = "INSERT INTO RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN) VALUES (?, ?, ?, ?, ?, ?, ?, ?, 1)"
         Try
-            Using connection As New OleDb.OleDbConnection(gsIDConStr)
+            Using connection As New OleDbConnection(gsIDConStr)
                 connection.Open()
                 ' OLE DB binds ? placeholders by position, so the AddWithValue order must match
                 ' the column list; the names are ignored. Single parameters keep about 7
                 ' significant digits.
-                Using command As New OleDb.OleDbCommand(sSQL, connection)
+                Using command As New OleDbCommand(sSQL, connection)
                     command.Parameters.AddWithValue("TickDate", lDate.ToString)
                     command.Parameters.AddWithValue("TickTime", sTime)
                     command.Parameters.AddWithValue("Stock", sStockCode)
@@ -663,21 +663,21 @@ Public Class frmDownloadIntraDBCommodities
                     ' with no commodity rows.
                     FireSQL("DELETE FROM RTDATA WHERE TickDate = " & EncloseStrInQuotes(Format(dtStart, "yyyyMMdd")) & " AND CommodityYN = 1", , gsIDConStr)
 
-                    Dim adapter As New OleDb.OleDbDataAdapter()
-                    Dim connection As New OleDb.OleDbConnection(gsIDConStr)
+                    Dim adapter As New OleDbDataAdapter()
+                    Dim connection As New OleDbConnection(gsIDConStr)
                     connection.Open()
-                    Dim command As New OleDb.OleDbCommand("insert into RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", connection)
+                    Dim command As New OleDbCommand("insert into RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", connection)
                     ' Source column names bind each parameter to the DataSet column of the same
                     ' name, so the returned XML must carry these columns, CommodityYN included.
-                    command.Parameters.Add("TickDate", OleDb.OleDbType.Char, 8, "TickDate")
-                    command.Parameters.Add("TickTime", OleDb.OleDbType.Char, 5, "TickTime")
-                    command.Parameters.Add("Stock", OleDb.OleDbType.Char, 20, "Stock")
-                    command.Parameters.Add("OPENRATE", OleDb.OleDbType.Double, 8, "OPENRATE")
-                    command.Parameters.Add("HIGHRATE", OleDb.OleDbType.Double, 8, "HIGHRATE")
-                    command.Parameters.Add("LOWRATE", OleDb.OleDbType.Double, 8, "LOWRATE")
-                    command.Parameters.Add("CLOSERATE", OleDb.OleDbType.Double, 8, "CLOSERATE")
-                    command.Parameters.Add("StockVolume", OleDb.OleDbType.Double, 8, "StockVolume")
-                    command.Parameters.Add("CommodityYN", OleDb.OleDbType.Integer, 8, "CommodityYN")
+                    command.Parameters.Add("TickDate", OleDbType.Char, 8, "TickDate")
+                    command.Parameters.Add("TickTime", OleDbType.Char, 5, "TickTime")
+                    command.Parameters.Add("Stock", OleDbType.Char, 20, "Stock")
+                    command.Parameters.Add("OPENRATE", OleDbType.Double, 8, "OPENRATE")
+                    command.Parameters.Add("HIGHRATE", OleDbType.Double, 8, "HIGHRATE")
+                    command.Parameters.Add("LOWRATE", OleDbType.Double, 8, "LOWRATE")
+                    command.Parameters.Add("CLOSERATE", OleDbType.Double, 8, "CLOSERATE")
+                    command.Parameters.Add("StockVolume", OleDbType.Double, 8, "StockVolume")
+                    command.Parameters.Add("CommodityYN", OleDbType.Integer, 8, "CommodityYN")
                     adapter.InsertCommand = command
                     ' Writes only the DataSet table named "RTDATA". If that table is missing,
                     ' Update throws, and the catch below reports it.

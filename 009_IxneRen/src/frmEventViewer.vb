@@ -28,7 +28,7 @@ Public Class frmEventViewer
         Dim ds As DataSet
         Dim dt As DataTable
         Dim dr As DataRow
-        Dim lvItem, lvSubItem As ListViewItem
+        Dim lvItem As ListViewItem, lvSubItem As ListViewItem.ListViewSubItem
 
         Dim dToYest As Double
 

@@ -25,7 +25,7 @@ Public Class frmExplorerOutput
     Public Sub Initialise(ByVal sFormulaName As String)
         Dim sScannedDate, sScannedTime, strSelect, strDesc, strPeriodicity As String
         Dim iItem As ListViewItem
-        Dim reader As OleDb.OleDbDataReader
+        Dim reader As OleDbDataReader
         Dim dblClose, dblVol, dblClosePrev, dblVolPrev As Double
         Dim dblDiff, dblPrevVal As Double
         strPeriodicity = ""
@@ -252,7 +252,7 @@ Public Class frmExplorerOutput
         Dim sbuffer As System.IO.StreamWriter
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             sbuffer = New System.IO.StreamWriter(SaveFileDialog1.FileName)
-            Dim reader As OleDb.OleDbDataReader
+            Dim reader As OleDbDataReader
             Dim iItem As ListViewItem
             Dim sLine As String
 

@@ -8,7 +8,7 @@ Public Class frmFavSubFolders
     Public msSubFolder As String
 
     Private Sub frmFavSubFolders_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim loDataReader As OleDb.OleDbDataReader
+        Dim loDataReader As OleDbDataReader
         Dim lsSQL As String
 
         ' Add root folder

@@ -42,7 +42,7 @@ Public Class frmIDB
     Public Sub FillList()
         Dim lv As ListViewItem
         Dim sSQL As String
-        Dim oRs As OleDb.OleDbDataReader
+        Dim oRs As OleDbDataReader
 
         ListView1.Items.Clear()
         ' Teji '1' rows are gainers and '0' rows (FillList1) are losers; the newest check comes
@@ -69,7 +69,7 @@ Public Class frmIDB
     Public Sub FillList1()
         Dim lv As ListViewItem
         Dim sSQL As String
-        Dim oRs As OleDb.OleDbDataReader
+        Dim oRs As OleDbDataReader
 
         ListView2.Items.Clear()
         sSQL = "SELECT * FROM TejiMandi WHERE Teji = '0' ORDER BY CheckDateTime DESC, SecurityName"
@@ -168,7 +168,7 @@ Public Class frmIDB
         Try
             ' Every row is removed, gainers and losers alike.
             Dim sSQL As String = "Delete from TejiMandi"
-            Dim oTrans As OleDb.OleDbTransaction = Nothing
+            Dim oTrans As OleDbTransaction = Nothing
 
             OleDBLibrary.FireSQL(sSQL, oTrans, gsConStr, -1, -1L)
 

@@ -3,7 +3,6 @@ Imports Easychart.Finance.DataProvider
 Imports BELRATO.DateLibrary
 Imports BELRATO.ListViewLibrary
 Imports BELRATO.DataLibrary
-Imports BELRATO.General
 Imports BELRATO
 
 Imports Newtonsoft.Json.JsonConvert

@@ -36,7 +36,7 @@ Public Class frmOBOS
     Public Sub FillList_Gainers()
         ListView1.Items.Clear()
         Dim l As ListViewItem
-        Dim oConnection As OleDb.OleDbConnection = Nothing
+        Dim oConnection As OleDbConnection = Nothing
         Dim iRecordsAffected As Integer = 0
         ' Gain is compared as text, '1' here and '0' for the oversold list; rows come newest check
         ' first, then by name.
@@ -60,7 +60,7 @@ Public Class frmOBOS
     Public Sub FillList_Loosers()
         ListView2.Items.Clear()
         Dim l As ListViewItem
-        Dim oConnection As OleDb.OleDbConnection = Nothing
+        Dim oConnection As OleDbConnection = Nothing
         Dim iRecordsAffected As Integer = 0
         Dim sSQL As String = "SELECT * FROM OBOS WHERE Gain = '0' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName"
         Dim oResults = OleDBLibrary.GetDataReader(sSQL, gsConStr, oConnection, iRecordsAffected)

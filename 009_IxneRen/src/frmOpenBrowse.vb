@@ -40,7 +40,7 @@ Public Class frmOpenBrowse
 
 
     Public Sub Initialise(ByVal mode As enmOpenType, ByVal list As ArrayList, ByVal sFormulaName As String, ByVal sExplorerName As String)
-        Dim rs As OleDb.OleDbDataReader
+        Dim rs As OleDbDataReader
         Dim SB As String
         Dim i As Integer
         Dim sView As String
@@ -470,7 +470,7 @@ Public Class frmOpenBrowse
         Dim sList() As String
         Dim s As String
         Dim di As System.IO.DirectoryInfo
-        Dim rs As OleDb.OleDbDataReader
+        Dim rs As OleDbDataReader
         Dim SB As String
         Dim objList As Object
         Dim sGrp As String

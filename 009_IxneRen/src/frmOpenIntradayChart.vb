@@ -13,7 +13,7 @@ Public Class frmOpenIntradayChart
         cmdRemove.Enabled = False
 
         Try
-            Dim oReader As OleDb.OleDbDataReader
+            Dim oReader As OleDbDataReader
             Dim sMySQL As String
 
             If mbForex Then
@@ -71,7 +71,7 @@ Public Class frmOpenIntradayChart
         lvFav.Items.Clear()
 
         Try
-            Dim oReader As OleDb.OleDbDataReader
+            Dim oReader As OleDbDataReader
             Dim sMySQL As String
 
             If mbAllIntraday Then

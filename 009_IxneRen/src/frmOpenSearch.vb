@@ -44,7 +44,7 @@ Public Class frmOpenSearch
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Dim objDS As Data.DataTable
-        Dim oOleConn As OleDb.OleDbConnection
+        Dim oOleConn As OleDbConnection
         Dim sDefaultExchange As String
 
         If OpenConnection(oOleConn, gsConStr) = 0 Then
@@ -90,8 +90,8 @@ Public Class frmOpenSearch
 
     Private Sub SearchMatching()
         Dim sSQLStr As String
-        Dim oOleConn As OleDb.OleDbConnection
-        Dim oOleRead As OleDb.OleDbDataReader
+        Dim oOleConn As OleDbConnection
+        Dim oOleRead As OleDbDataReader
         Dim oLVItem As ListViewItem
         Dim oDirInfo As DirectoryInfo
 
@@ -148,7 +148,7 @@ Public Class frmOpenSearch
     Private Sub GetStockFileName()
         Dim oLVItem As ListViewItem
         Dim oDT As Data.DataTable
-        Dim oOLECon As OleDb.OleDbConnection
+        Dim oOLECon As OleDbConnection
         oLVItem = GetListViewSelectedItem(lvResult)
 
         If oLVItem IsNot Nothing Then

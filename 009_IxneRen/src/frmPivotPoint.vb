@@ -25,7 +25,7 @@ Public Class frmPivotPoint
         Call GroupChanged()
     End Sub
     Private Function GetPPRemarks(ByVal sCode As String) As String
-        Dim oReader As OleDb.OleDbDataReader, sSQL As String
+        Dim oReader As OleDbDataReader, sSQL As String
         Dim sRet As String
 
 

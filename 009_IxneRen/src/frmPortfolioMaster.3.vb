@@ -11,7 +11,7 @@ Partial Public Class frmPortfolioMaster
     Private Sub GetData()
         ' This routine gets the data to be printed
         Dim sSQL As String
-        Dim rsData As OleDb.OleDbDataReader
+        Dim rsData As OleDbDataReader
         Dim sFilePath As String = "", sDisplaySymbol As String = ""
         Dim psCurCompany As CPMSDetail, bAddLine As Boolean
         Dim plitem As ListViewItem

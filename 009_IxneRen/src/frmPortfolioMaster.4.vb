@@ -391,12 +391,12 @@ Partial Public Class frmPortfolioMaster
         Dim sSQL1 As String
         Dim sMaster As String
         Dim sDetails As String
-        Dim dr As OleDb.OleDbDataReader
+        Dim dr As OleDbDataReader
         Dim nFileNum As IO.StreamWriter
         Dim lRes As Long
         Dim sActionDate As String
         Dim sActionDateSQL As String
-        Dim drChild As OleDb.OleDbDataReader
+        Dim drChild As OleDbDataReader
 
         If cboPortfolio.SelectedIndex = -1 Then
             MsgBox("Please select a portfolio to save to file", MsgBoxStyle.OkOnly, LicensedTo())

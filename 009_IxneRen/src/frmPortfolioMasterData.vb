@@ -35,7 +35,7 @@ Public Class frmPortfolioMasterData
     Public Sub PopulateForm()
         ' Val turns the ID into a number, so non-numeric text queries PortfolioID 0.
         Dim sSQL As String = "Select * FROM TPMSMaster WHERE PortfolioID = " & Val(msPortfolioID)
-        Dim oRs As OleDb.OleDbDataReader
+        Dim oRs As OleDbDataReader
         oRs = OleDBLibrary.GetDataReader(sSQL, gsConStr)
 
         ' If several rows match, the last one read wins. If none match, the object keeps its
@@ -125,7 +125,7 @@ Public Class frmPortfolioMasterData
             ' When editing, the portfolio's own row is excluded so keeping its current name
             ' passes.
             If mbEdit = True Then sSQL = sSQL & " And PortfolioID <> " & Val(msPortfolioID)
-            Dim oRs As OleDb.OleDbDataReader
+            Dim oRs As OleDbDataReader
             oRs = OleDBLibrary.GetDataReader(sSQL, gsConStr)
             If oRs.HasRows Then
                 MsgBox("Another portfolio with the name - " & txtPortfolioName.Text & ", already exist! Use a different name.")

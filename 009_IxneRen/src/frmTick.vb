@@ -44,7 +44,7 @@ Public Class frmTick
         ListView1.Items.Clear()
 
         Dim loItem As ListViewItem
-        Dim loDR As OleDb.OleDbDataReader
+        Dim loDR As OleDbDataReader
         ' Gain = '1' selects gainers. Rows are sorted with the latest check first, then by name.
         loDR = GetDataReader("SELECT * FROM MarketAction WHERE Gain = '1' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName", gsConStr, Nothing, 0)
 
@@ -69,7 +69,7 @@ Public Class frmTick
         ListView2.Items.Clear()
 
         Dim loItem As ListViewItem
-        Dim loDR As OleDb.OleDbDataReader
+        Dim loDR As OleDbDataReader
         loDR = GetDataReader("SELECT * FROM MarketAction WHERE Gain = '0' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName", gsConStr, Nothing, 0)
 
         While Not loDR.Read = False

@@ -51,7 +51,7 @@ Public Class frmTickCommodity
 
     Public Sub FillList_Gainers()
         Dim oLI As ListViewItem
-        Dim oRs As OleDb.OleDbDataReader
+        Dim oRs As OleDbDataReader
         Dim sSQL As String
 
         ListView1.Items.Clear()
@@ -85,7 +85,7 @@ Public Class frmTickCommodity
 
     Public Sub FillList_Loosers()
         Dim oLI As ListViewItem
-        Dim oRs As OleDb.OleDbDataReader
+        Dim oRs As OleDbDataReader
         Dim sSQL As String
 
         ListView2.Items.Clear()
@@ -185,7 +185,7 @@ Public Class frmTickCommodity
         ' The sender is late-bound, so both lists share this handler. Only the first selected row
         ' is opened.
         If sender.SelectedItems.Count > 0 Then
-            OpenChart("", sender.SelectedItems(0).SubItems(5).Text) 'v1.0.0.4 - added 0
+            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
         End If
     End Sub
 
@@ -277,7 +277,7 @@ Public Class frmTickCommodity
 
         ' This opens one chart for every row on the visible tab.
         For Each oListViewItem In oListView.Items
-            OpenChart("", oListViewItem.SubItems(5).Text) 'v1.0.0.4 - added 0
+            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
         Next
     End Sub
 
@@ -296,7 +296,7 @@ Public Class frmTickCommodity
 
         oListViewItem = BELRATO.ListViewLibrary.GetListViewSelectedItem(oListView)
         If Not oListViewItem Is Nothing Then
-            OpenChart("", oListViewItem.SubItems(5).Text) 'v1.0.0.4 - added 0
+            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
         End If
     End Sub
 

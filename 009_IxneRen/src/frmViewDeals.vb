@@ -10,7 +10,7 @@ Public Class frmViewDeals
         Dim gcsSQL As String
         ' Rows come grouped by BuySell, with the highest price first within each group.
         gcsSQL = "SELECT * FROM DealsData ORDER BY BuySell, Price DESC, SecurityCode, ClientName, BuySell "
-        Dim rsData As OleDb.OleDbDataReader
+        Dim rsData As OleDbDataReader
         ' Clearing first keeps a repeated load from duplicating rows.
         lvDeals.Items.Clear()
         rsData = GetDataReader(gcsSQL, gsConStr, Nothing, 0)

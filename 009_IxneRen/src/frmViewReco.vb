@@ -14,7 +14,7 @@ Public Class frmViewReco
         If txtRecoDate.Text = "" Then
             MsgBox("Enter the recommendation date")
         Else
-            Dim lrsRecos As OleDb.OleDbDataReader
+            Dim lrsRecos As OleDbDataReader
             Dim lsSQL As String
             lsSQL = "SELECT Reco.*, RecoView.Description AS RecoViewDescription, TimeFrame.Description AS TimeFrameDescription FROM Reco, RecoView, TimeFrame WHERE " & _
             " (DeletedYN = 0 OR DeletedYN IS NULL)  "
@@ -109,7 +109,7 @@ Public Class frmViewReco
             Dim lCReco As CReco
             lCReco = lvItem.Tag
             Dim lfrmReco As New frmReco
-            lfrmReco.Initialise(lCReco.StockCode, lCReco.StockName, lCReco.SecurityFilePath, lCReco.RecoClose)
+            lfrmReco.Initialise(lCReco.StockCode, lCReco.StockName, lCReco.SecurityFilePath, lCReco.RecoClose, lCReco.CMPDateDate)
             lfrmReco.PointToSerID(lCReco.SerID)
             lfrmReco.ShowDialog()
             lfrmReco.Dispose()
@@ -158,7 +158,7 @@ Public Class frmViewReco
         ' or missing adds no row.
         For Each lCStock As CSLStocks In col
 
-            Dim lrsRecos As OleDb.OleDbDataReader
+            Dim lrsRecos As OleDbDataReader
             Dim lsSQL As String
             lsSQL = "SELECT Reco.*, RecoView.Description AS RecoViewDescription, TimeFrame.Description AS TimeFrameDescription FROM Reco, RecoView, TimeFrame WHERE " & _
             " (DeletedYN = 0 OR DeletedYN IS NULL)  "

@@ -21,6 +21,12 @@ Public Class SecurityLibraryTests
         ' Small serials are padded to seven digits: 12345 * Sqrt(1) -> "0012345", sum 0+0+3+8+15+24+35 = 85 -> 1
         Assert.Equal("00123451", SecurityLibrary.GenerateKeyCode("000000000000001"))
     End Sub
+
+    <Fact>
+    Public Sub SerialNumberIsFifteenDigitsOfTheVolume()
+        Assert.Matches("^[0-9]{15}$", SecurityLibrary.GenerateSerialNumber())
+        Assert.EndsWith(SecurityLibrary.SerialNumber(), SecurityLibrary.GenerateSerialNumber())
+    End Sub
 End Class
 
 Public Class DataLibraryTests

@@ -1,0 +1,8 @@
+namespace FML.NATIVE
+{
+    public partial class COMPARESTOCK
+    {
+        /// <summary>Parameter: Symbol of the stock compared.</summary>
+        public string STOCKNAME;
+    }
+}

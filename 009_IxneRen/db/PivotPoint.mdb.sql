@@ -1,0 +1,2 @@
+-- PivotPoint.mdb: IxneRen's pivot points by stock group, as SQL for SQLite, the Jet stand-in. CMPDate is dd.MM.yyyy text.
+CREATE TABLE PivotPoints (SerID INTEGER PRIMARY KEY AUTOINCREMENT, GroupName VARCHAR(100) COLLATE NOCASE, StockCode VARCHAR(100) COLLATE NOCASE, StockName VARCHAR(100) COLLATE NOCASE, ClosingPrice DOUBLE, PivotPoint DOUBLE, R1 DOUBLE, R2 DOUBLE, S1 DOUBLE, S2 DOUBLE, Remarks VARCHAR(255) COLLATE NOCASE, CMPDate VARCHAR(10) COLLATE NOCASE);

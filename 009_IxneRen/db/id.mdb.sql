@@ -1,0 +1,2 @@
+-- id.mdb: IxneRen's intraday ticks, as SQL for SQLite, the Jet stand-in. TickDate is yyyyMMdd and TickTime HH:mm text.
+CREATE TABLE RTDATA (TickDate VARCHAR(8) COLLATE NOCASE, TickTime VARCHAR(5) COLLATE NOCASE, Stock VARCHAR(50) COLLATE NOCASE, OPENRATE DOUBLE, HIGHRATE DOUBLE, LOWRATE DOUBLE, CLOSERATE DOUBLE, StockVolume DOUBLE, CommodityYN SMALLINT, OptionYN SMALLINT, FavYN SMALLINT);

@@ -1,0 +1,148 @@
+// Stand-in for the vendor's web site (update and market-data files, licence pages, SMS gateway, mobile registry, usage log):
+// the HTTP proxy that http_proxy=http://127.0.0.1:PORT names, so every call arrives here whatever host its URL names.
+// Usage: VendorServer.exe <port> <folder of served files> <file that keeps what is sent>
+using System;
+using System.IO;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+
+static class VendorServer
+{
+    static string site;
+    static string received;
+    static readonly object receivedLock = new object();
+
+    static void Main(string[] args)
+    {
+        if (args.Length != 3)
+        {
+            Console.Error.WriteLine("usage: VendorServer.exe <port> <folder of served files> <file that keeps what is sent>");
+            Environment.Exit(2);
+        }
+        site = Path.GetFullPath(args[1]);
+        received = Path.GetFullPath(args[2]);
+        Directory.CreateDirectory(site);
+        var listener = new TcpListener(IPAddress.Loopback, int.Parse(args[0]));
+        listener.Start();
+        Console.WriteLine("VendorServer on 127.0.0.1:" + args[0] + " serves " + site + ", keeps what is sent in " + received);
+        while (true)
+        {
+            TcpClient client = listener.AcceptTcpClient();
+            new Thread(() => Serve(client)) { IsBackground = true }.Start();
+        }
+    }
+
+    static void Serve(TcpClient client)
+    {
+        using (client)
+        using (NetworkStream stream = client.GetStream())
+        {
+            try
+            {
+                string[] requestLine = ReadLine(stream).Split(' ');
+                if (requestLine.Length < 3) return;
+                string host = "", expect = "", soapAction = null;
+                int length = 0;
+                for (string line = ReadLine(stream); line != ""; line = ReadLine(stream))
+                {
+                    int colon = line.IndexOf(':');
+                    string name = line.Substring(0, colon).Trim().ToLowerInvariant(), value = line.Substring(colon + 1).Trim();
+                    if (name == "host") host = value;
+                    else if (name == "content-length") length = int.Parse(value);
+                    else if (name == "expect") expect = value;
+                    else if (name == "soapaction") soapAction = value.Trim('"');
+                }
+                if (expect.Equals("100-continue", StringComparison.OrdinalIgnoreCase))
+                    Write(stream, Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue\r\n\r\n"));
+                byte[] body = new byte[length];
+                for (int read = 0; read < length; )
+                {
+                    int n = stream.Read(body, read, length - read);
+                    if (n == 0) break;
+                    read += n;
+                }
+                // A proxy is sent the absolute URL; a plain server only the path (with the host in its header).
+                string target = requestLine[1];
+                Uri url = new Uri(target.StartsWith("/") ? "http://" + host + target : target);
+                Reply(stream, Answer(requestLine[0], url, soapAction, body));
+            }
+            catch (Exception ex)
+            {
+                Console.Error.WriteLine(ex.Message);
+            }
+        }
+    }
+
+    class Response
+    {
+        public int Status = 200;
+        public string ContentType = "text/plain";
+        public byte[] Body;
+    }
+
+    static Response Text(string text, string contentType = "text/plain")
+    {
+        return new Response { ContentType = contentType, Body = Encoding.UTF8.GetBytes(text) };
+    }
+
+    static Response Answer(string method, Uri url, string soapAction, byte[] body)
+    {
+        string page = url.Segments[url.Segments.Length - 1].ToLowerInvariant();
+
+        // Licence and subscription pages always refuse (the callers grant only on the reply "OK").
+        if (page.EndsWith(".asp") && (page.StartsWith("validate") || page.StartsWith("getvalidtilldate") || page.StartsWith("daystoexpire")))
+            return Text("EXPIRED");
+
+        // What is sent to the site is kept: SMS sends, mobile registrations, download logs, the usage log.
+        if (page == "send.aspx" || page == "addmobilenumber.asp" || page.EndsWith("assistdownloaded.asp"))
+        {
+            Keep(method, url, body);
+            return Text("OK");
+        }
+        if (page == "fendadexused" && method == "POST")
+        {
+            Keep(method, url, body);
+            return Text("{\"ErrNumber\":\"0\",\"ErrorText\":\"\"}", "application/json");
+        }
+
+        // The SOAP methods of com.briverel.www.Service (Namespace tempuri.org, the action in soapAction) come here,
+        // answered from data files, with the issue that needs them (intraday data).
+
+        // Everything else is a file of the site, found by the URL's path.
+        string file = Path.Combine(site, Uri.UnescapeDataString(url.AbsolutePath).TrimStart('/'));
+        if (method == "GET" && File.Exists(file))
+            return new Response { ContentType = "application/octet-stream", Body = File.ReadAllBytes(file) };
+        Console.WriteLine("404 " + url);
+        return new Response { Status = 404, Body = Encoding.ASCII.GetBytes("404 Not Found") };
+    }
+
+    static void Keep(string method, Uri url, byte[] body)
+    {
+        lock (receivedLock)
+            File.AppendAllText(received, DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") + "\t" + method + "\t" + url.AbsoluteUri +
+                (body.Length > 0 ? "\t" + Encoding.UTF8.GetString(body) : "") + Environment.NewLine);
+    }
+
+    static void Reply(NetworkStream stream, Response response)
+    {
+        string head = "HTTP/1.1 " + response.Status + (response.Status == 200 ? " OK" : " Not Found") + "\r\n" +
+            "Content-Type: " + response.ContentType + "\r\nContent-Length: " + response.Body.Length + "\r\nConnection: close\r\n\r\n";
+        Write(stream, Encoding.ASCII.GetBytes(head));
+        Write(stream, response.Body);
+    }
+
+    static void Write(NetworkStream stream, byte[] bytes)
+    {
+        stream.Write(bytes, 0, bytes.Length);
+    }
+
+    static string ReadLine(NetworkStream stream)
+    {
+        var line = new StringBuilder();
+        for (int b = stream.ReadByte(); b != -1 && b != '\n'; b = stream.ReadByte())
+            if (b != '\r') line.Append((char)b);
+        return line.ToString();
+    }
+}
