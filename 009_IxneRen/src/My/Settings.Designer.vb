@@ -15,7 +15,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl), _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/Service.asmx")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8123/Service.asmx")> _
         Public ReadOnly Property IxneRen_com_briverel_www_Service() As String
             Get
                 Return CType(Me("IxneRen_com_briverel_www_Service"), String)
