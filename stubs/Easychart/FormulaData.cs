@@ -9,7 +9,7 @@ namespace Easychart.Finance
     /// <summary>What a drawing function asked for; Normal is a plain line.</summary>
     public enum FormulaRenderType { Normal, Stock, Icon, Text, Number, Line, PolyLine, PartLine, StickLine, FillRgn, FillArea, AxisY, TextAxisY }
 
-    public class FormulaData
+    public partial class FormulaData
     {
         // The bar count of the formula being run: a number turned into a series gets this length.
         [ThreadStatic] internal static int CurrentLength;

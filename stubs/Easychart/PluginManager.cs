@@ -2,6 +2,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 
 namespace Easychart.Finance
@@ -9,9 +10,13 @@ namespace Easychart.Finance
     public static class PluginManager
     {
         private static readonly List<Assembly> plugins = new List<Assembly>();
+        private static readonly Dictionary<string, byte[]> images = new Dictionary<string, byte[]>();
         private static Dictionary<string, Type> formulas;
 
-        /// <summary>Loads every formula DLL in Folder; a DLL that is no .NET assembly is passed over.</summary>
+        /// <summary>
+        /// Loads every formula DLL in Folder; a DLL that is no .NET assembly is passed over. A DLL that FormulaSpace
+        /// compiled again since it was loaded is loaded again, and its formulas take the place of the old ones.
+        /// </summary>
         public static void Load(string Folder)
         {
             if (!Directory.Exists(Folder)) return;
@@ -19,7 +24,10 @@ namespace Easychart.Finance
             {
                 try
                 {
-                    Assembly a = Assembly.LoadFrom(file);
+                    byte[] image = File.ReadAllBytes(file), was;
+                    lock (images) if (images.TryGetValue(file, out was) && was.SequenceEqual(image)) continue;
+                    Assembly a = was == null ? Assembly.LoadFrom(file) : Assembly.Load(image);
+                    lock (images) images[file] = image;
                     lock (plugins) if (!plugins.Contains(a)) plugins.Add(a);
                 }
                 catch (BadImageFormatException) { }

@@ -172,6 +172,9 @@ namespace METALIBLib
         public string sMaSecSymbol { get; private set; } = "";
         public string sMaSecFileName { get; private set; } = "";
         public PERIODICITY MaPeriodicity { get; private set; } = PERIODICITY.PERIOD_DAILY;
+        public int iMaInterval { get; private set; }
+        public int iMaFirstDate { get; private set; }
+        public int iMaLastDate { get; private set; }
 
         public int iSeDate { get; private set; }
         public int iSeTime { get; private set; }
@@ -312,6 +315,9 @@ namespace METALIBLib
             sMaSecSymbol = e.Symbol;
             sMaSecFileName = mFolder.FileOf(e);
             MaPeriodicity = e.Periodicity;
+            iMaInterval = e.Interval;
+            iMaFirstDate = e.FirstDate;
+            iMaLastDate = e.LastDate;
         }
 
         private void SetRecord(Bar b)

@@ -42,7 +42,7 @@ namespace FML.Tests
             return dp;
         }
 
-        static string Plugins()
+        internal static string Plugins()
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory;
             while (!File.Exists(Path.Combine(dir, "Fendadex.slnx"))) dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar));
