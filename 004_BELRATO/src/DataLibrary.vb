@@ -20,7 +20,7 @@ Public Class DataLibrary
 		End Try
 	End Function
 
-	Public Shared Function GetColumnValue(ByRef dreader As SqlClient.SqlDataReader, ByVal sCol As String) _
+	Public Shared Function GetColumnValue(ByRef dreader As SqlDataReader, ByVal sCol As String) _
 		As String
 		Try
 			If dreader(sCol) Is DBNull.Value Then

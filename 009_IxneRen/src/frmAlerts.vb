@@ -60,10 +60,10 @@ Public Class frmAlerts
                 dAttentionValue = Val(GetColumnValue(line, "Price1"))
                 If GetColumnValue(line, "FilePath") = "" Then
                     ' Security by symbol
-                    lRetCode = GetSecurityMasterInformation_ID(, GetColumnValue(line, "StockCode"), , , , , dLastPrice, , , 5)
+                    lRetCode = GetSecurityMasterInformation_ID("", GetColumnValue(line, "StockCode"), "", "", Nothing, Nothing, dLastPrice, , , 5)
                 Else
                     ' Security by file path
-                    lRetCode = GetSecurityMasterInformation(GetColumnValue(line, "FilePath"), , GetColumnValue(line, "StockCode"), , , , , dLastPrice)
+                    lRetCode = GetSecurityMasterInformation(GetColumnValue(line, "FilePath"), "", GetColumnValue(line, "StockCode"), "", "", Nothing, Nothing, dLastPrice)
                 End If
                 ' A price is compared only when the lookup returns 0; otherwise the alert is
                 ' listed without a mark.
@@ -119,10 +119,10 @@ Public Class frmAlerts
                 dAttentionValue = Val(GetColumnValue(line, "Price2"))
                 If GetColumnValue(line, "FilePath") = "" Then
                     ' Security by symbol
-                    lRetCode = GetSecurityMasterInformation_ID(, GetColumnValue(line, "StockCode"), , , , , dLastPrice, , , 5)
+                    lRetCode = GetSecurityMasterInformation_ID("", GetColumnValue(line, "StockCode"), "", "", Nothing, Nothing, dLastPrice, , , 5)
                 Else
                     ' Security by file path
-                    lRetCode = GetSecurityMasterInformation(GetColumnValue(line, "FilePath"), , GetColumnValue(line, "StockCode"), , , , , dLastPrice)
+                    lRetCode = GetSecurityMasterInformation(GetColumnValue(line, "FilePath"), "", GetColumnValue(line, "StockCode"), "", "", Nothing, Nothing, dLastPrice)
                 End If
                 If lRetCode = 0 Then
                     Select Case GetColumnValue(line, "Condition2")

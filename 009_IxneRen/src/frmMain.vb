@@ -19,6 +19,19 @@ Public Class frmMain
         Me.Text = LicensedTo()
         tbbComment.Enabled = False
         mnuComment.Enabled = False
+        mnuAdmin.Visible = gbAdminMode
+        AddScannersToMenu()
+    End Sub
+
+    ''' <summary>
+    ''' F1 over a toolbar button explains it.
+    ''' </summary>
+    Private Sub frmMain_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+        Dim item As ToolStripItem = tbMain.GetItemAt(tbMain.PointToClient(Cursor.Position))
+        If TypeOf item Is ToolStripButton Then
+            General.ShowContextHelp(item.Name, "", "")
+            hlpevent.Handled = True
+        End If
     End Sub
 
 #Region "Messages and lists"
@@ -232,36 +245,35 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The comment button and menu are on when the stock of the active chart has a comment in the
-    ''' daily recommendations.
+    ''' The comment button and menu are on when the stock of the active chart has a comment, which
+    ''' the data updater keeps in StockComment by stock code and its folder under the data path.
     ''' </summary>
     Public Sub EnableDisableCommentButton(ByVal sSymbol As String, ByVal sFilePath As String)
-        Dim bComment As Boolean = (GetStockComment(sSymbol) <> "")
+        Dim bComment As Boolean = (GetStockComment(sSymbol, sFilePath) <> "")
         tbbComment.Enabled = bComment
         mnuComment.Enabled = bComment
     End Sub
 
-    Private Function GetStockComment(ByVal sSymbol As String) As String
+    Private Function GetStockComment(ByVal sSymbol As String, ByVal sFilePath As String) As String
         Dim con As OleDbConnection = Nothing
         Dim cmd As OleDbCommand
         Dim dr As OleDbDataReader
         Dim sComment As String = ""
 
         If sSymbol = "" Then Return ""
+        sFilePath = sFilePath.Replace("/", "\").TrimEnd("\"c).ToUpper
         Try
             con = New OleDbConnection(gsConStr)
             con.Open()
-            For Each sTable As String In New String() {"PTDailyReco", "PTDailyRecoComm"}
-                cmd = New OleDbCommand("SELECT RecoDate, Comment FROM " & sTable & " WHERE SecurityCode = ? ORDER BY RecoDate DESC", con)
-                cmd.Parameters.AddWithValue("SecurityCode", sSymbol)
-                dr = cmd.ExecuteReader()
-                While dr.Read
-                    If DataLibrary.GetColumnValue(dr, "Comment").Trim <> "" Then
-                        sComment &= DataLibrary.GetColumnValue(dr, "RecoDate") & ": " & DataLibrary.GetColumnValue(dr, "Comment") & vbCrLf
-                    End If
-                End While
-                dr.Close()
-            Next
+            cmd = New OleDbCommand("SELECT SecurityFilename, Comment FROM StockComment WHERE StockCode = ?", con)
+            cmd.Parameters.AddWithValue("StockCode", sSymbol)
+            dr = cmd.ExecuteReader()
+            While dr.Read
+                If sFilePath.EndsWith(DataLibrary.GetColumnValue(dr, "SecurityFilename").Replace("/", "\").TrimEnd("\"c).ToUpper) Then
+                    sComment = DataLibrary.GetColumnValue(dr, "Comment")
+                End If
+            End While
+            dr.Close()
         Catch ex As Exception
         Finally
             If con IsNot Nothing Then con.Close()
@@ -273,9 +285,454 @@ Public Class frmMain
         Dim frm As Object = Me.ActiveMdiChild
         If frm Is Nothing Then Exit Sub
         Try
-            MessageBox.Show(GetStockComment(frm.SecuritySymbol), frm.SecuritySymbol, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(GetStockComment(frm.SecuritySymbol, frm.SecurityFilePath), frm.SecuritySymbol, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The chart buttons act on the active chart window; the others open their windows.
+    ''' </summary>
+    Private Sub tbbChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbbFileOpenBrowse.Click, tbbFileOpenSearch.Click, tbbSave.Click, tbbPrintPreview.Click, tbbFundInfo.Click, tbbRefresh.Click, tbbAlert.Click, tbbCopy.Click, tbbToggleDataWindow.Click, tbbOpenPortfolio.Click, tbbOpenPortfolioID.Click, tbbToggleTM.Click, tbbCursorCrossHair.Click, tbbCursorPointer.Click, tbbPriceLine.Click, tbbDrawTrendline.Click, tbbDrawText.Click, tbbDrawCircle.Click, tbbDrawFibo.Click, tbbDrawTriangle.Click, tbbDrawRect.Click, tbbDrawErrorChannel.Click, tbbDrawHorizLine.Click, tbbDrawVertline.Click, tbbColor.Click, tbbImage.Click, tbbZoomAll.Click, tbbCandleCount.Click
+        Dim frm As Object = Me.ActiveMdiChild
+
+        Select Case sender.Name
+            Case "fileopenbrowse" : mnuFileOpenBrowse_Click(Nothing, Nothing)
+            Case "fileopensearch" : mnuFileOpenSearch_Click(Nothing, Nothing)
+            Case "openportfolio" : mnuPortfolioTracker_Click(Nothing, Nothing)
+            Case "openportfolioid" : mnuPortfolioTrackerID_Click(Nothing, Nothing)
+        End Select
+        If Not (TypeOf frm Is frmChart Or TypeOf frm Is frmChartIntraday) Then Exit Sub
+        Select Case sender.Name
+            Case "save" : frm.Save()
+            Case "printpreview" : frm.PrintPreview()
+            Case "fundinfo" : frm.ShowFundInfo()
+            Case "refresh" : frm.RefreshData()
+            Case "alert" : frm.AddAlert()
+            Case "copy" : frm.CopyToClipboard()
+            Case "toggledatawindow" : frm.ShowHideStatWindow()
+            Case "toggletm"
+                If Not frm.AddAdvisor("TEJIMANDIIDNEW") Then frm.DeleteFormula("MAIN", -1, "TEJIMANDIIDNEW")
+            Case "tbbCursorCrossHair" : frm.chart.ShowCrossCursor = True
+            Case "tbbCursorPointer" : frm.chart.ShowCrossCursor = False
+            Case "tbbPriceLine" : frm.Draw_PriceLine()
+            Case "tbbDrawTrendline" : frm.Draw_TrendLine()
+            Case "tbbDrawText" : frm.Draw_Label()
+            Case "tbbDrawCircle" : frm.Draw_Circle()
+            Case "tbbDrawFibo" : frm.Draw_Fibonacci()
+            Case "tbbDrawTriangle" : frm.Draw_Triangle()
+            Case "tbbDrawRect" : frm.Draw_Rect()
+            Case "tbbDrawErrorChannel" : frm.Draw_ErrChannel()
+            Case "tbbDrawHorizLine" : frm.Draw_HLine()
+            Case "tbbDrawVertline" : frm.Draw_VLine()
+            Case "tbbColor" : frm.ChangeColor()
+            Case "tbbImage" : frm.InsertImage()
+            Case "tbbZoomAll" : frm.ZoomAll()
+            Case "tbbCandleCount" : frm.Draw_CandleCount()
+        End Select
+    End Sub
+
+    Private Sub mnuDeliveryData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeliveryData.Click
+        Dim frm As Object = Me.ActiveMdiChild
+        If frm Is Nothing Then Exit Sub
+        Dim frmDD As New frmDeliveryData
+        frmDD.Initialise(frm.SecuritySymbol)
+        frmDD.ShowDialog()
+        frmDD.Dispose()
+    End Sub
+
+#End Region
+
+#Region "Menus"
+
+    Private mfrmDownloadIntraDB As frmDownloadIntraDB
+    Private mfrmDownloadIntraDBCommodities As frmDownloadIntraDBCommodities
+
+    ''' <summary>
+    ''' Each built-in scanner row becomes an item of the Scanner menu, in its Ordering; the
+    ''' user-defined ones are picked through the trading system scanner.
+    ''' </summary>
+    Private Sub AddScannersToMenu()
+        Dim dr As OleDbDataReader
+        Dim mnu As ToolStripMenuItem
+        Dim i As Integer = 0
+
+        dr = OleDBLibrary.GetDataReader("SELECT ScannerName, ScannerFormulaName FROM Scanner WHERE UserDefined = 0 OR UserDefined IS NULL ORDER BY Ordering", gsConStr, Nothing, 0)
+        Do While dr.Read
+            mnu = New ToolStripMenuItem(DataLibrary.GetColumnValue(dr, "ScannerName"), Nothing, AddressOf mnuScannerRun_Click)
+            mnu.Tag = DataLibrary.GetColumnValue(dr, "ScannerFormulaName")
+            mnuScanner.DropDownItems.Insert(i, mnu)
+            i = i + 1
+        Loop
+        dr.Close()
+    End Sub
+
+    Private Sub mnuScannerRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim objExplorer As New CExplorer
+        objExplorer.ExecuteExplorer(sender.Tag, sender.Text)
+    End Sub
+
+    Private Sub mnuScannerTS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScannerTS.Click
+        Dim frm As New SelectTS
+        If frm.ShowDialog() = DialogResult.OK Then
+            Dim objExplorer As New CExplorer
+            objExplorer.ExecuteExplorerCustom(frm.li.SubItems(1).Text, frm.li.Text, frm.li.SubItems(2).Text = "1")
+        End If
+        frm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The periodicity the scanners run on (ScannerParams.Param2: D, W, M, Q or Y).
+    ''' </summary>
+    Private Sub mnuScannerParam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScannerParam.Click
+        Dim frm As New frmExplorerParam
+        frm.ChartDisplayPeriodicity = 1
+        frm.Initialise(frmExplorerParam.enmEntryType.etPeriodicity)
+        If frm.ShowDialog() = DialogResult.OK Then
+            OleDBLibrary.FireSQL("UPDATE ScannerParams SET Param2 = " & DataLibrary.EncloseStrInQuotes(Mid("DWMQY", frm.cboPeriodicity.SelectedIndex + 1, 1)), , gsConStr)
+        End If
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuScannerHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScannerHelp.Click, mnuHelpTradingSystems.Click
+        Dim frm As New frmScannerHelp
+        frm.Initialise(IIf(sender Is mnuScannerHelp, "ScannerHelp.htm", "TradingSystemsHelp.htm"))
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuFileOpenBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenBrowse.Click
+        Dim frm As New frmOpenBrowse
+        frm.Initialise(frmOpenBrowse.enmOpenType.otBrowseFile, Nothing, "", "")
+        If frm.ShowDialog() = DialogResult.OK Then
+            For Each sItem As String In frm.mList
+                OpenChart(sItem.Split(Chr(255))(0), sItem.Split(Chr(255))(1), True, True, frm.msGroupName, frm.mbGroupIsFav)
+            Next
+        End If
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuFileOpenSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenSearch.Click
+        Dim frm As New frmOpenSearch
+        If frm.ShowDialog() = DialogResult.OK Then OpenChart(frm.msSelectedStockFilename, frm.msSelectedStockSymbol)
+        frm.Dispose()
+        ShowDataWindow()
+    End Sub
+
+    Private Sub mnuFileOpenIntraday_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenIntraday.Click, mnuFileOpenIntradayOptions.Click
+        Dim frm As Object
+        If sender Is mnuFileOpenIntradayOptions Then frm = New frmOpenIntradayChartOptions Else frm = New frmOpenIntradayChart
+        HideDataWindow()
+        If frm.ShowDialog() = DialogResult.OK Then
+            For Each sStock As String In CStr(frm.msSelStock).Split(","c)
+                OpenChart("", sStock, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+            Next
+        End If
+        frm.Dispose()
+        ShowDataWindow()
+    End Sub
+
+    Private Sub mnuDefineTS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDefineTS.Click
+        Dim frm As New frmDefineTS
+        frm.Initialise()
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuDefineGroups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDefineGroups.Click
+        Dim frm As New frmDefineGroups
+        frm.Initialise()
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuAlerts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAlerts.Click
+        Dim frm As New frmAlerts
+        frm.Initialise()
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Forms that are shown as dialogs without setting anything first.
+    ''' </summary>
+    Private Sub ShowDialogForm(ByVal frm As Form)
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuCreateSGFromExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCreateSGFromExcel.Click
+        ShowDialogForm(New CreateSGFromExcel)
+    End Sub
+
+    Private Sub mnuPortfolioTracker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTracker.Click
+        Dim frm As New frmPortfolioMaster
+        frm.Initialise(False)
+        ShowDialogForm(frm)
+    End Sub
+
+    ''' <summary>
+    ''' The intraday portfolio tracker made at the start, with today's portfolio selected.
+    ''' </summary>
+    Private Sub mnuPortfolioTrackerID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTrackerID.Click
+        gfrmPM.ShowDialog()
+    End Sub
+
+    Private Sub mnuIntradayProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntradayProfile.Click
+        Dim frm As New frmIntradayProfile
+        If frm.ShowDialog() = DialogResult.OK Then gobjIntradayRiskProfile.ReadProfile()
+        frm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The amount a trade may cost, from which the intraday chart shows the quantity.
+    ''' </summary>
+    Private Sub mnuMaxLoss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMaxLoss.Click
+        Dim frm As New frmMaxLossInput
+        frm.ShowDialog()
+        gdMaxInvestment = frm.dMaxLoss
+        frm.Dispose()
+    End Sub
+
+    Private Sub mnuDownloadIntraDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDownloadIntraDB.Click
+        If mfrmDownloadIntraDB Is Nothing Then
+            mfrmDownloadIntraDB = New frmDownloadIntraDB
+            mfrmDownloadIntraDB.MdiParent = Me
+        End If
+        mfrmDownloadIntraDB.Show()
+        mfrmDownloadIntraDB.BringToFront()
+    End Sub
+
+    Private Sub mnuDownloadIntraDBCommodities_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDownloadIntraDBCommodities.Click
+        If mfrmDownloadIntraDBCommodities Is Nothing Then
+            mfrmDownloadIntraDBCommodities = New frmDownloadIntraDBCommodities
+            mfrmDownloadIntraDBCommodities.MdiParent = Me
+        End If
+        mfrmDownloadIntraDBCommodities.Show()
+        mfrmDownloadIntraDBCommodities.BringToFront()
+    End Sub
+
+    Private Sub mnuMarketAction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMarketAction.Click
+        OpenDataWindow()
+    End Sub
+
+    Private Sub mnuMarketActionCommodities_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMarketActionCommodities.Click
+        OpenDataWindowComm()
+    End Sub
+
+    Private Sub mnuStochastics_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStochastics.Click
+        OpenTrialWindow()
+    End Sub
+
+    Private Sub mnuOBOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOBOS.Click
+        OpenOBOS()
+    End Sub
+
+    Private Sub mnuMorningBreakout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMorningBreakout.Click
+        OpenDataWindowIDB()
+    End Sub
+
+    Private Sub mnuIntraQuote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntraQuote.Click
+        OpenDataWindowIntraQuote()
+    End Sub
+
+    Private Sub mnuTM1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTM1.Click
+        OpenDataWindowTM1()
+    End Sub
+
+    Private Sub mnuTM2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTM2.Click
+        OpenDataWindowTM2()
+    End Sub
+
+    Private Sub mnuIntradayVolumeQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntradayVolumeQuery.Click
+        OpenIVQWindow()
+    End Sub
+
+    Private Sub mnuIntraStockPicks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntraStockPicks.Click
+        OpenIDSP()
+    End Sub
+
+    Private Sub mnuStockAction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStockAction.Click
+        If mfrmStockAction Is Nothing Then
+            mfrmStockAction = New VolumeBreakout
+            mfrmStockAction.MdiParent = Me
+            mfrmStockAction.Show()
+        End If
+        mfrmStockAction.BringToFront()
+    End Sub
+
+    Private Sub mnuIDStockPicker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIDStockPicker.Click
+        If gfrmISP Is Nothing Then
+            gfrmISP = New frmIDSTockPicker
+            gfrmISP.MdiParent = Me
+            gfrmISP.Show()
+        End If
+        gfrmISP.BringToFront()
+    End Sub
+
+    Private Sub mnuDataWindowSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDataWindowSettings.Click
+        ShowDialogForm(New DataWindowSettings)
+    End Sub
+
+    Private Sub mnuPTOptionsTrader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPTOptionsTrader.Click
+        OpenPTOptionsTrader()
+    End Sub
+
+    Private Sub mnuDashboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDashboard.Click
+        OpenFendadexDashboard()
+    End Sub
+
+    Private Sub mnuOptionAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptionAssist.Click
+        ShowDialogForm(New OptionAssist)
+    End Sub
+
+    Private Sub mnuSwingAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSwingAssist.Click
+        ShowDialogForm(New SwingAssist)
+    End Sub
+
+    Private Sub mnuTrendAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTrendAssistFO.Click, mnuTrendAssistCash.Click
+        Dim frm As New TrendDecider
+        frm.Initialise(sender Is mnuTrendAssistFO)
+        ShowDialogForm(frm)
+    End Sub
+
+    Private Sub mnuCommodityAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommodityAssist.Click
+        If gfrmCTClient Is Nothing Then
+            gfrmCTClient = New CTMainClient
+            gfrmCTClient.MdiParent = Me
+            gfrmCTClient.Show()
+        End If
+        gfrmCTClient.BringToFront()
+    End Sub
+
+    Private Sub mnuPrecisionAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrecisionAssist.Click
+        If gfrmPA Is Nothing Then
+            gfrmPA = New frmPrecisionAssist
+            gfrmPA.MdiParent = Me
+            gfrmPA.Initialise()
+        End If
+        gfrmPA.Show()
+        gfrmPA.BringToFront()
+    End Sub
+
+    Private Sub mnuMarketActivity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMarketActivity.Click, mnuCommodityActivity.Click
+        Dim frm As New frmMarketActivity
+        If sender Is mnuMarketActivity Then frm.Initialise("fo", "F&O Market Activity") Else frm.Initialise("ca", "Commodity Assist")
+        ShowDialogForm(frm)
+    End Sub
+
+    Private Sub mnuLotSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLotSize.Click
+        ShowDialogForm(New frmLotSize)
+    End Sub
+
+    Private Sub mnuPTReco_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPTRecoStocks.Click, mnuPTRecoCommodities.Click
+        Dim frm As New frmPTReco
+        frm.mbStocks = (sender Is mnuPTRecoStocks)
+        ShowDialogForm(frm)
+    End Sub
+
+    Private Sub mnuViewDeals_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewDeals.Click
+        ShowDialogForm(New frmViewDeals)
+    End Sub
+
+    Private Sub mnuViewProMessages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewProMessages.Click
+        ShowDialogForm(New frmViewProMessages)
+    End Sub
+
+    Private Sub mnuProTrader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProTrader.Click
+        ShowDialogForm(New frmProTrader)
+    End Sub
+
+    Private Sub mnuProGuidelines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProGuidelines.Click
+        ShowDialogForm(New frmProGuidelines)
+    End Sub
+
+    Private Sub mnuProWelcome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProWelcome.Click
+        ShowDialogForm(New frmFendadexProWelcome)
+    End Sub
+
+    Private Sub mnuPivotPoint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPivotPoint.Click
+        ShowDialogForm(New frmPivotPoint)
+    End Sub
+
+    Private Sub mnuPivotPointPerformance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPivotPointPerformance.Click
+        ShowDialogForm(New PivotPointPerformance)
+    End Sub
+
+    Private Sub mnuRRCalculator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRRCalculator.Click
+        ShowDialogForm(New RRCalculator)
+    End Sub
+
+    Private Sub mnuViewReco_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuViewReco.Click
+        ShowDialogForm(New frmViewReco)
+    End Sub
+
+    Private Sub mnuRegisterIDSP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegisterIDSP.Click
+        ShowDialogForm(New frmRegisterIDSP)
+    End Sub
+
+    Private Sub mnuToolsSystemSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsSystemSettings.Click
+        ShowDialogForm(New frmSystemParam)
+    End Sub
+
+    Private Sub mnuInstallationAssist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInstallationAssist.Click
+        Dim frm As New InstallationAssist
+        frm.Initialise(1)
+        ShowDialogForm(frm)
+    End Sub
+
+    Private Sub mnuInstallationAssistPro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInstallationAssistPro.Click
+        Dim frm As New InstallationAssistPro
+        frm.Initialise(1)
+        ShowDialogForm(frm)
+    End Sub
+
+    ''' <summary>
+    ''' Compacts pa.pad into corrpa.pad, which then takes its place; the old file stays as pabak.pad.
+    ''' </summary>
+    Private Sub mnuCompactDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCompactDB.Click
+        If compactDB(gsConStr, gsConStr.Replace("pa.pad", "corrpa.pad")) Then
+            MsgBox("The database has been compacted.", MsgBoxStyle.OkOnly, LicensedTo())
+        End If
+    End Sub
+
+    Private Sub mnuHelpLicence_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpLicence.Click
+        MsgBox("Licensed to: " & GetKeyValue("LT", "") & vbCrLf & _
+               "Username: " & GetKeyValue("UN", "") & vbCrLf & _
+               "Serial number: " & BELRATO.SecurityLibrary.GenerateSerialNumber() & vbCrLf & vbCrLf & _
+               "FENDADEX valid till: " & GetKeyValue("ValidTill", "") & vbCrLf & _
+               "Pro valid till: " & GetKeyValue("ProValidTill", "") & vbCrLf & _
+               "Pro Commodities valid till: " & GetKeyValue("CommProValidTill", "") & vbCrLf & _
+               "Pro Forex valid till: " & GetKeyValue("ForexProValidTill", ""), MsgBoxStyle.OkOnly, LicensedTo())
+    End Sub
+
+    Private Sub mnuCTMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCTMain.Click
+        If gfrmCT Is Nothing Then
+            gfrmCT = New CTMain
+            gfrmCT.MdiParent = Me
+        End If
+        gfrmCT.Show()
+        gfrmCT.BringToFront()
+    End Sub
+
+    Private Sub mnuProEvents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProEvents.Click
+        ShowDialogForm(New ProEvents)
+    End Sub
+
+    Private Sub mnuRecoMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRecoMain.Click
+        ShowDialogForm(New frmRecoMain)
+    End Sub
+
+    Private Sub mnuUpdateIntraStockPicks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUpdateIntraStockPicks.Click
+        ShowDialogForm(New frmUpdateIntraStockPicks)
+    End Sub
+
+    Private Sub mnuRegisteredMobileNumbers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegisteredMobileNumbers.Click
+        ShowDialogForm(New frmRegisteredMobileNumbers)
+    End Sub
+
+    Private Sub mnuDBDumpData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDBDumpData.Click
+        ShowDialogForm(New frmDBDumpData)
     End Sub
 
 #End Region

@@ -17,7 +17,7 @@ Public Class frmRegisteredMobileNumbers
         ' Load is called again after adding a number, so the list is cleared first to avoid
         ' duplicate rows.
         lvMobiles.Items.Clear()
-        Dim dtr As SqlClient.SqlDataReader
+        Dim dtr As SqlDataReader
         dtr = GetDataReader("SELECT * FROM MobileNumbers", gsPTNewServercon, Nothing, 0)
         Dim MobileNo As String = Nothing
         Dim lvi As ListViewItem
@@ -50,8 +50,8 @@ Public Class frmRegisteredMobileNumbers
         ' username.
         Dim sMobile As String = lvi.Text
         Try
-            Using con As New SqlClient.SqlConnection(gsPTNewServercon)
-                Using cmd As New SqlClient.SqlCommand("DELETE FROM MobileNumbers WHERE MobileNumber = @MobileNumber", con)
+            Using con As New SqlConnection(gsPTNewServercon)
+                Using cmd As New SqlCommand("DELETE FROM MobileNumbers WHERE MobileNumber = @MobileNumber", con)
                     cmd.Parameters.AddWithValue("@MobileNumber", sMobile)
                     con.Open()
                     cmd.ExecuteNonQuery()

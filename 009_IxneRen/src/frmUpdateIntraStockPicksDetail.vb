@@ -49,7 +49,7 @@ Public Class frmUpdateIntraStockPicksDetail
             ' CLng(Val()) keeps only the leading number of the id, so text that is not numeric
             ' becomes 0.
             Dim strSQL As String = "SELECT * FROM IntraCashPicks WHERE SerID = " & CLng(Val(sSerID))
-            Dim objReader As SqlClient.SqlDataReader = GetDataReader(strSQL, gsPTNewServercon, Nothing, 0)
+            Dim objReader As SqlDataReader = GetDataReader(strSQL, gsPTNewServercon, Nothing, 0)
 
             If objReader.Read Then
                 Dim sRecoDate As String = GetColumnValue(objReader, "RecoDate")
@@ -157,7 +157,7 @@ Public Class frmUpdateIntraStockPicksDetail
     End Sub
 
     Private Sub SendSMS()
-        Dim objTPReader As SqlClient.SqlDataReader = BELRATO.SQLDbLibrary.GetDataReader("SELECT * FROM MobileNumbers", gsPTNewServercon, Nothing, 0)
+        Dim objTPReader As SqlDataReader = BELRATO.SQLDbLibrary.GetDataReader("SELECT * FROM MobileNumbers", gsPTNewServercon, Nothing, 0)
         Dim sMobileNumber As String = Nothing
         Do While (objTPReader.Read())
             sMobileNumber = BELRATO.DataLibrary.GetColumnValue(objTPReader, "MobileNumber")

@@ -39,6 +39,10 @@ public sealed class OleDbCommandBuilder : DbCommandBuilder
 
     protected override void SetRowUpdatingHandler(DbDataAdapter adapter)
     {
-        if (adapter == DataAdapter) ((OleDbDataAdapter)adapter).RowUpdating += (sender, e) => RowUpdatingHandler(e);
+        // Called with the new adapter before DataAdapter is set, and with the old one when it is replaced.
+        if (adapter == DataAdapter) ((OleDbDataAdapter)adapter).RowUpdating -= RowUpdating;
+        else ((OleDbDataAdapter)adapter).RowUpdating += RowUpdating;
     }
+
+    void RowUpdating(object sender, RowUpdatingEventArgs e) { RowUpdatingHandler(e); }
 }

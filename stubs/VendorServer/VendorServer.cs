@@ -1,12 +1,17 @@
-// Stand-in for the vendor's web site (update and market-data files, licence pages, SMS gateway, mobile registry, usage log):
-// the HTTP proxy that http_proxy=http://127.0.0.1:PORT names, so every call arrives here whatever host its URL names.
+// Stand-in for the vendor's web site (update and market-data files, licence pages, SMS gateway, mobile registry, usage log,
+// the SOAP service of intraday data): the HTTP proxy that http_proxy=http://127.0.0.1:PORT names, so every call arrives
+// here whatever host its URL names (and the SOAP URL http://127.0.0.1:PORT/Service.asmx reaches it directly).
 // Usage: VendorServer.exe <port> <folder of served files> <file that keeps what is sent>
 using System;
+using System.Data;
 using System.IO;
+using System.IO.Compression;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
 using System.Threading;
+using System.Xml.Linq;
 
 static class VendorServer
 {
@@ -107,8 +112,12 @@ static class VendorServer
             return Text("{\"ErrNumber\":\"0\",\"ErrorText\":\"\"}", "application/json");
         }
 
-        // The SOAP methods of com.briverel.www.Service (Namespace tempuri.org, the action in soapAction) come here,
-        // answered from data files, with the issue that needs them (intraday data).
+        // The SOAP methods of com.briverel.www.Service (Namespace tempuri.org, the action in soapAction).
+        if (soapAction != null && soapAction.StartsWith(Tempuri))
+        {
+            Response soap = Soap(soapAction.Substring(Tempuri.Length), body);
+            if (soap != null) return soap;
+        }
 
         // Everything else is a file of the site, found by the URL's path.
         string file = Path.Combine(site, Uri.UnescapeDataString(url.AbsolutePath).TrimStart('/'));
@@ -116,6 +125,74 @@ static class VendorServer
             return new Response { ContentType = "application/octet-stream", Body = File.ReadAllBytes(file) };
         Console.WriteLine("404 " + url);
         return new Response { Status = 404, Body = Encoding.ASCII.GetBytes("404 Not Found") };
+    }
+
+    const string Tempuri = "http://tempuri.org/";
+
+    // A SOAP method answers the rows of <site>/soap/<Method>/<sDate>.xml, or of <site>/soap/<Method>.xml where the
+    // method takes no date, a DataSet written as XML: gzipped (General.Decompress) as its Result, with bNoData False.
+    // The ticks (GetDataPB, GetDataPBCommodity) are the rows at TickTime sTickFrom, or from it on if bGetFromTickTime.
+    // No file or no rows: no Result and bNoData True. The ByRef outputs come back in the order the proxy declares them.
+    static Response Soap(string name, byte[] body)
+    {
+        string[] outputs;
+        switch (name)
+        {
+            case "GetDataPB": case "GetDataPBCommodity": case "GetEventsForDate": case "GetMessagesForDate":
+            case "GetCorrections": case "GetIDSP": case "GetTrendDecider":
+                outputs = new[] { "sError", "bNoData" };
+                break;
+            case "GetCommodityAssist":
+                outputs = new[] { "bNoData", "sError" };
+                break;
+            default:
+                return null;
+        }
+        XElement request = XDocument.Load(new MemoryStream(body)).Descendants(XName.Get(name, Tempuri)).First();
+        Func<string, string> input = parameter => (string)request.Element(XName.Get(parameter, Tempuri));
+        string date = input("sDate"), from = input("sTickFrom"), error = "";
+        string file = Path.Combine(site, "soap", date == null ? name + ".xml" : Path.Combine(name, date + ".xml"));
+        byte[] result = null;
+        try
+        {
+            if (File.Exists(file))
+            {
+                var data = new DataSet();
+                data.ReadXml(file);
+                if (from != null)
+                {
+                    bool onward = input("bGetFromTickTime") == "true";
+                    foreach (DataTable table in data.Tables)
+                        foreach (DataRow row in table.Select())
+                        {
+                            int order = string.CompareOrdinal(row["TickTime"].ToString(), from);
+                            if (onward ? order < 0 : order != 0) row.Delete();
+                        }
+                    data.AcceptChanges();
+                }
+                if (data.Tables.Cast<DataTable>().Any(table => table.Rows.Count > 0))
+                {
+                    var xml = new StringWriter();
+                    data.WriteXml(xml, XmlWriteMode.WriteSchema);
+                    byte[] bytes = Encoding.UTF8.GetBytes(xml.ToString());
+                    var packed = new MemoryStream();
+                    using (var gzip = new GZipStream(packed, CompressionMode.Compress))
+                        gzip.Write(bytes, 0, bytes.Length);
+                    result = packed.ToArray();
+                }
+            }
+        }
+        catch (Exception ex)
+        {
+            error = ex.Message;
+        }
+        var response = new XElement(XName.Get(name + "Response", Tempuri));
+        if (result != null) response.Add(new XElement(XName.Get(name + "Result", Tempuri), Convert.ToBase64String(result)));
+        foreach (string output in outputs)
+            response.Add(new XElement(XName.Get(output, Tempuri), output == "sError" ? error : result == null ? "true" : "false"));
+        XNamespace envelope = "http://schemas.xmlsoap.org/soap/envelope/";
+        return Text("<?xml version=\"1.0\" encoding=\"utf-8\"?>" + new XElement(envelope + "Envelope",
+            new XAttribute(XNamespace.Xmlns + "soap", envelope), new XElement(envelope + "Body", response)), "text/xml; charset=utf-8");
     }
 
     static void Keep(string method, Uri url, byte[] body)
