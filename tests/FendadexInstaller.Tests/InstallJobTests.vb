@@ -12,7 +12,7 @@ Public Class InstallJobTests
         File.Delete(Path.Combine(sInstaller, "Main", "IxneRen.exe"))
         Directory.CreateDirectory(sHome)
 
-        Dim display As Process = StartDisplay()
+        Dim sDisplay As String = Environment.GetEnvironmentVariable("DISPLAY"), display As Process = StartDisplay()
         Dim start As New ProcessStartInfo("mono", "FendadexInstaller.exe") With {.WorkingDirectory = sInstaller, .UseShellExecute = False}
         start.EnvironmentVariables("HOME") = sHome
         start.EnvironmentVariables("MONO_IOMAP") = "all"
@@ -43,6 +43,7 @@ Public Class InstallJobTests
             Finally
                 If Not installer.HasExited Then installer.Kill()
                 display.Kill()
+                Environment.SetEnvironmentVariable("DISPLAY", sDisplay)
             End Try
         End Using
 
