@@ -139,9 +139,9 @@ Public Class CExplorer
         frm.MdiParent = Main.gfrmMain
 
         ' This first pass only counts securities so the progress bar gets its maximum. Entries
-        ' containing ":" are folder paths; all others are group names.
+        ' that are rooted paths are folders; all others are group names.
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 AddSecurityCountInFolder(sDir, nCount)
             Else
                 AddSecurityCountInGroup(sDir, nCount)
@@ -167,7 +167,7 @@ Public Class CExplorer
         ' Folders are all scanned before any group, whatever the order of the list. Group entries
         ' are skipped here and handled in the second pass.
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 Dim mgr As New MSDataManager(sDir)
                 Dim dtStockList As DataTable = mgr.GetStockList
 
@@ -247,7 +247,7 @@ Public Class CExplorer
         Next
 
         For Each sDir In list
-            If (Not sDir.Contains(":")) Then
+            If (Not Path.IsPathRooted(sDir)) Then
                 Dim dtStockList As DataTable = Metastock.GetStocksInGroup(sDir)
                 For Each rowStock As DataRow In dtStockList.Rows
                     ' Reassigning the loop variable does not change which list entry comes next.
@@ -348,7 +348,7 @@ Public Class CExplorer
 
 
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 AddSecurityCountInFolder(sDir, nCount)
             Else
                 AddSecurityCountInGroup(sDir, nCount)
@@ -371,7 +371,7 @@ Public Class CExplorer
         ctr = 0
 
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 Dim mgr As New MSDataManager(sDir)
                 Dim dtStockList As DataTable = mgr.GetStockList
 
@@ -441,7 +441,7 @@ Public Class CExplorer
 
         ' Group pass, with the same side filter as the folder pass above.
         For Each sDir In list
-            If (Not sDir.Contains(":")) Then
+            If (Not Path.IsPathRooted(sDir)) Then
                 Dim dtStockList As DataTable = Metastock.GetStocksInGroup(sDir)
                 For Each rowStock As DataRow In dtStockList.Rows
                     sDir = Main.gsMainPath & BELRATO.DataLibrary.GetColumnValue(rowStock, "Path")
@@ -971,7 +971,7 @@ Public Class CExplorer
             frm.MdiParent = Main.gfrmMain
 
             For Each sDir In list
-                If (sDir.Contains(":")) Then
+                If (Path.IsPathRooted(sDir)) Then
                     AddSecurityCountInFolder(sDir, nCount)
                 Else
                     AddSecurityCountInGroup(sDir, nCount)
@@ -985,7 +985,7 @@ Public Class CExplorer
             ctr = 0
 
             For Each sDir In list
-                If (sDir.Contains(":")) Then
+                If (Path.IsPathRooted(sDir)) Then
                     Dim mgr As New MSDataManager(sDir)
                     Dim dtStockList As DataTable = mgr.GetStockList
 
@@ -1039,7 +1039,7 @@ Public Class CExplorer
             ' group entries.
             ctr = 0
             For Each sDir In list
-                If (Not sDir.Contains(":")) Then
+                If (Not Path.IsPathRooted(sDir)) Then
                     Dim dtStockList As DataTable = Metastock.GetStocksInGroup(sDir)
                     For Each rowStock As DataRow In dtStockList.Rows
                         sDir = Main.gsMainPath & BELRATO.DataLibrary.GetColumnValue(rowStock, "Path")
@@ -1166,7 +1166,7 @@ Public Class CExplorer
         frm.MdiParent = Main.gfrmMain
 
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 AddSecurityCountInFolder(sDir, nCount)
             Else
                 AddSecurityCountInGroup(sDir, nCount)
@@ -1180,7 +1180,7 @@ Public Class CExplorer
         ctr = 0
 
         For Each sDir In list
-            If (sDir.Contains(":")) Then
+            If (Path.IsPathRooted(sDir)) Then
                 Dim mgr As New MSDataManager(sDir)
                 Dim dtStockList As DataTable = mgr.GetStockList
 
@@ -1233,7 +1233,7 @@ Public Class CExplorer
         ' The counter restarts here, so the progress bar starts over for group entries.
         ctr = 0
         For Each sDir In list
-            If (Not sDir.Contains(":")) Then
+            If (Not Path.IsPathRooted(sDir)) Then
                 Dim dtStockList As DataTable = Metastock.GetStocksInGroup(sDir)
                 For Each rowStock As DataRow In dtStockList.Rows
                     sDir = Main.gsMainPath & BELRATO.DataLibrary.GetColumnValue(rowStock, "Path")

@@ -21,8 +21,6 @@ Public Class SwingAssist
         Dim dGLP As Double = 0
         Dim dPts As Double = 0
         Dim iQty As Integer = 0
-        ' Redraw is held until EndUpdate at the end, so the list is drawn once.
-        lvSignals.BeginUpdate()
         lvSignals.Items.Clear()
 
         PluginManager.Load(FormulaHelper.Root & "Plugins\")
@@ -205,7 +203,6 @@ Public Class SwingAssist
             lvSignals.Focus()
         End If
 
-        lvSignals.EndUpdate()
     End Sub
 
     Private Sub cmdCopyToClipboard_Click(sender As Object, e As EventArgs) Handles cmdCopyToClipboard.Click

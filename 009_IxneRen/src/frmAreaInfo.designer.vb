@@ -95,7 +95,7 @@ Partial Class frmAreaInfo
       'cboIndicators
       '
       Me.cboIndicators.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-      Me.cboIndicators.Items.AddRange(New Object() {"<Chart>", "<Volume>", "<Stochastic>", "<RSI>", "<MACD>"})
+      Me.cboIndicators.Items.AddRange(New Object() {"<Chart>", "<Volume>", "<Stochastic>", "<RSI>", "<MACD>", "<Moving Average>", "<Exponential MA>", "<Weighted MA>", "<Bollinger Bands>", "<Support/Resistance>", "<Williams A/D>"})
       Me.cboIndicators.Location = New System.Drawing.Point(4, 184)
       Me.cboIndicators.Name = "cboIndicators"
       Me.cboIndicators.Size = New System.Drawing.Size(296, 21)

@@ -122,7 +122,7 @@ Public Class frmAreaInfo
             ' Any failure of the removal is ignored; the list is rebuilt from the chart either
             ' way.
             Try
-               a.Formulas.Remove(a.Formulas(lstFormula.SelectedIndex + 1))
+               a.Formulas.Remove(a.Formulas.Cast(Of FormulaBase)().First(Function(f) f.Name = lstFormula.SelectedValue))
             Catch ex As Exception
 
             End Try

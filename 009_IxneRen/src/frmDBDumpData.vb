@@ -45,8 +45,9 @@ Public Class frmDBDumpData
                         ' show progress.
                         lblCounter.Refresh()
                         If chkLast.Checked Then
-                            myMSReader.SeekToEnd
-                            myMSReader.Seek(-1)
+                            myMSReaderSec.SeekToEnd
+                            myMSReaderSec.Seek(-1)
+                            myMSReaderSec.ReadDay()
                         Else
                             myMSReaderSec.ReadDay()
                         End If

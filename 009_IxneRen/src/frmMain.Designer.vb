@@ -373,6 +373,7 @@ Partial Class frmMain
         '
         Me.tbMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tbbFileOpenBrowse, Me.tbbFileOpenSearch, Me.tbbSep1, Me.tbbSave, Me.tbbPrintPreview, Me.tbbFundInfo, Me.tbbRefresh, Me.tbbAlert, Me.tbbCopy, Me.tbbToggleDataWindow, Me.tbbSep2, Me.tbbOpenPortfolio, Me.tbbOpenPortfolioID, Me.tbbSep3, Me.tbbToggleTM, Me.tbbCursorCrossHair, Me.tbbCursorPointer, Me.tbbPriceLine, Me.tbbDrawTrendline, Me.tbbDrawText, Me.tbbDrawCircle, Me.tbbDrawFibo, Me.tbbDrawTriangle, Me.tbbDrawRect, Me.tbbDrawErrorChannel, Me.tbbDrawHorizLine, Me.tbbDrawVertline, Me.tbbColor, Me.tbbImage, Me.tbbZoomAll, Me.tbbCandleCount, Me.tbbSep4, Me.tbbComment})
         Me.tbMain.Location = New System.Drawing.Point(0, 24)
+        Me.tbMain.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.tbMain.Name = "tbMain"
         Me.tbMain.Size = New System.Drawing.Size(1024, 25)
         Me.tbMain.TabIndex = 1

@@ -312,7 +312,15 @@ Public Class frmMain
             Case "copy" : frm.CopyToClipboard()
             Case "toggledatawindow" : frm.ShowHideStatWindow()
             Case "toggletm"
-                If Not frm.AddAdvisor("TEJIMANDIIDNEW") Then frm.DeleteFormula("MAIN", -1, "TEJIMANDIIDNEW")
+                ' The system picked in frmDefineTS goes on the main area as an overlay, or off again.
+                Dim frmTS As New frmDefineTS
+                frmTS.InitialiseForSelection()
+                If frmTS.ShowDialog() = DialogResult.OK Then
+                    gsOverlayFormulaName = frmTS.msSelectedTradingSystem
+                    If Not frm.AddAdvisor(gsOverlayFormulaName) Then frm.DeleteFormula("MAIN", -1, gsOverlayFormulaName)
+                    gsOverlayFormulaName = ""
+                End If
+                frmTS.Dispose()
             Case "tbbCursorCrossHair" : frm.chart.ShowCrossCursor = True
             Case "tbbCursorPointer" : frm.chart.ShowCrossCursor = False
             Case "tbbPriceLine" : frm.Draw_PriceLine()

@@ -9,13 +9,13 @@ Public Class frmMarketActivity
         rtfDoc.Clear()
         ' Initialise must run before View, or msPrefix is Nothing and ToUpper throws.
         If msPrefix.ToUpper() = "FO" Then
-            ' Path is relative to the working directory; the name is the prefix then ddMMyyyy.
-            If My.Computer.FileSystem.FileExists("MarketActivity\fo" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf") = True Then
-                rtfDoc.Rtf = My.Computer.FileSystem.ReadAllText("MarketActivity\fo" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf")
+            ' The report is in the program's folder; the name is the prefix then ddMMyyyy.
+            If My.Computer.FileSystem.FileExists(gsINIPath + "MarketActivity\fo" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf") = True Then
+                rtfDoc.Rtf = My.Computer.FileSystem.ReadAllText(gsINIPath + "MarketActivity\fo" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf")
             End If
         ElseIf msPrefix.ToUpper() = "CA" Then
-            If My.Computer.FileSystem.FileExists("CommodityAssist\ca" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf") = True Then
-                rtfDoc.Rtf = My.Computer.FileSystem.ReadAllText("CommodityAssist\ca" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf")
+            If My.Computer.FileSystem.FileExists(gsINIPath + "CommodityAssist\ca" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf") = True Then
+                rtfDoc.Rtf = My.Computer.FileSystem.ReadAllText(gsINIPath + "CommodityAssist\ca" + Format(DateTimePicker1.Value, "ddMMyyyy") + ".rtf")
             End If
         End If
     End Sub

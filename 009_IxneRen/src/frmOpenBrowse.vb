@@ -122,10 +122,10 @@ Public Class frmOpenBrowse
 
             If list IsNot Nothing Then
                 For Each item As String In list
-                    ' Saved scanner entries holding ":" are treated as folder paths with a drive
-                    ' letter. All others are stock group names, the same split cmdOpen uses when
+                    ' Saved scanner entries that are rooted paths are treated as folder paths.
+                    ' All others are stock group names, the same split cmdOpen uses when
                     ' it builds mList.
-                    If item.Contains(":") Then
+                    If Path.IsPathRooted(item) Then
                         lstSelectedDir.Items.Add(item)
                     Else
                         ' FindString matches by prefix and ignores case. The first group whose
@@ -672,7 +672,7 @@ Public Class frmOpenBrowse
             Next
         Else
             ' In scanner mode, folders go in first, then checked group names. Callers tell them
-            ' apart by the ":" in folder paths.
+            ' apart by the folder paths being rooted.
             For i = 0 To lstSelectedDir.Items.Count - 1
                 mList.add(lstSelectedDir.Items(i))
             Next

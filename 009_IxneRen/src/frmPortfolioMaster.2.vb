@@ -46,7 +46,7 @@ Partial Public Class frmPortfolioMaster
         ' continue so mbLoading is still cleared.
         Try
             If msSelectedPortfolio IsNot Nothing Then
-                cboPortfolio.SelectedValue = msSelectedPortfolio
+                cboPortfolio.SelectedValue = Convert.ChangeType(msSelectedPortfolio, oData.Columns("PortfolioID").DataType)
             Else
                 cboPortfolio.SelectedIndex = 0
             End If

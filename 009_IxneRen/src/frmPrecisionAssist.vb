@@ -7,7 +7,7 @@ Public Class frmPrecisionAssist
         Dim lsStock As String
 
         lsStrDate = Format(DateTimePicker1.Value, "yyyyMMdd")
-        lsStrFilePath = "ChartAssist\" + lsStrDate + "\"
+        lsStrFilePath = gsINIPath + "ChartAssist\" + lsStrDate + "\"
         If Dir(gsINIPath + "ChartAssist", FileAttribute.Directory) = "" Then
             MkDir(gsINIPath + "ChartAssist")
         End If
@@ -88,7 +88,7 @@ Public Class frmPrecisionAssist
             My.Computer.FileSystem.CreateDirectory("ChartAssist/" + lsStrDate)
         End If
 
-        lsStrFilePath = "ChartAssist/" + lsStrDate
+        lsStrFilePath = gsINIPath + "ChartAssist/" + lsStrDate
         lsServerPath = "marketdata/ChartAssist/" + lsStrDate
         lblStatus.Text = "Checking if charts available on server. Please wait..."
         lblStatus.Refresh()

@@ -61,9 +61,9 @@ Public Class frmUpdateIntraStockPicksDetail
                 txtTime.Text = GetColumnValue(objReader, "RecoTime")
                 txtStock.Text = GetColumnValue(objReader, "StockName")
 
-                If GetColumnValue(objReader, "StockView").ToUpper = "BUY" Then
+                If GetColumnValue(objReader, "StockView").ToUpper.StartsWith("BUY") Then
                     rbBuy.Checked = True
-                ElseIf GetColumnValue(objReader, "StockView").ToUpper = "SELL" Then
+                ElseIf GetColumnValue(objReader, "StockView").ToUpper.StartsWith("SELL") Then
                     rbSell.Checked = True
                 End If
                 txtPriceRange.Text = GetColumnValue(objReader, "PriceRange")

@@ -42,7 +42,13 @@ namespace Easychart.Finance.Win
         {
             DoubleBuffered = true;
             ResizeRedraw = true;
-            chart.Changed += (sender, e) => { if (!binding) Redraw(); };
+            chart.Changed += (sender, e) =>
+            {
+                if (binding) return;
+                // A formula added to or removed from a shown area stays in DefaultFormulas.
+                if (sender is FormulaArea) defaultFormulas = AreasToString();
+                Redraw();
+            };
         }
 
         /// <summary>Draws again, from whatever thread asks.</summary>
@@ -195,10 +201,15 @@ namespace Easychart.Finance.Win
         {
             EnsureBound();
             chart.Areas.Remove(Area);
+            defaultFormulas = AreasToString();
+            Redraw();
+        }
+
+        private string AreasToString()
+        {
             string[] areas = new string[chart.Areas.Count];
             for (int i = 0; i < areas.Length; i++) areas[i] = chart.Areas[i].FormulaToString('#');
-            defaultFormulas = string.Join(";", areas);
-            Redraw();
+            return string.Join(";", areas);
         }
 
         /// <summary>Fetches the data, builds the areas, runs their formulas and applies the skin, as far as something changed.</summary>

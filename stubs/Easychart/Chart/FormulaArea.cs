@@ -82,17 +82,17 @@ namespace Easychart.Finance
             Formulas.Changed = () =>
             {
                 Dirty = true;
-                if (Parent != null) Parent.OnChanged();
+                if (Parent != null) Parent.OnChanged(this);
             };
         }
 
         /// <summary>The area's Index-th formula.</summary>
         public FormulaBase this[int Index] { get { return Formulas[Index]; } }
 
-        /// <summary>Adds a formula by name; the first one names the area after its class, such as FML.MAIN.</summary>
+        /// <summary>Adds a formula by name, or several joined by "#" ("RSI(9,1)#RSI(14,2)"); the first one names the area after its class, such as FML.MAIN.</summary>
         public void AddFormula(string Name)
         {
-            Formulas.Add(Name);
+            foreach (string s in Name.Split('#')) Formulas.Add(s);
             if (this.Name == "") this.Name = Formulas[0].GetType().FullName;
         }
 
@@ -291,7 +291,7 @@ namespace Easychart.Finance
                     bool mono = fd.Attrs.Contains("MONOSTOCK");
                     for (int i = Start; i <= End; i++)
                     {
-                        if (!Finite(h.At(i)) || !Finite(l.At(i))) continue;
+                        if (!Finite(fd.At(i)) || !Finite(h.At(i)) || !Finite(l.At(i))) continue;
                         float x = Chart.X(i);
                         bool up = c.At(i) >= o.At(i);
                         Color col = mono ? pen.Color : up ? Color.Green : Color.Red;

@@ -62,7 +62,8 @@ namespace Easychart.Finance
 
         public FormulaChart() { Areas = new AreaCollection(this); }
 
-        internal void OnChanged() { if (Changed != null) Changed(this, EventArgs.Empty); }
+        /// <summary>Sender is the area whose formulas changed, else the chart.</summary>
+        internal void OnChanged(object Sender = null) { if (Changed != null) Changed(Sender ?? this, EventArgs.Empty); }
 
         public FormulaArea this[int Index] { get { return Areas[Index]; } }
 
