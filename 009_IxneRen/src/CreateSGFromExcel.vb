@@ -49,10 +49,10 @@ Public Class CreateSGFromExcel
         SQLStr = ""
         Cell = ""
         sPath = GetKeyValue("DDLPath", "")
-        ' The trailing backslash makes the stored paths relative with no leading "\"; e.g.
+        ' The trailing separator makes the stored paths relative with no leading "\"; e.g.
         ' "C:\Data\" and "C:\Data\NSE\ABC.dat" give "NSE\ABC.dat".
-        If sPath.EndsWith("\") = False Then
-            sPath = sPath & "\"
+        If sPath.EndsWith(IO.Path.DirectorySeparatorChar) = False Then
+            sPath = sPath & IO.Path.DirectorySeparatorChar
         End If
 
         If txtGroupName.Text = "" Then

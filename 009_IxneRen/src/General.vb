@@ -113,13 +113,13 @@ Module General
 
     Public Sub GetTimings()
         Main.gfrmMain.WriteToIntradayMsg("Retrieving Timing Information...", False, "")
-        If DownloadFileNew("idtiming.txt", "marketdata", "PAUpdate") = 0 Then
+        If DownloadFileNew("idtiming.txt", "marketdata", gsINIPath & "PAUpdate") = 0 Then
 
             Dim sTiming As String
             Dim sFileName As String
             Dim sErr As String = ""
 
-            sFileName = "PAUpdate\idtiming.txt"
+            sFileName = gsINIPath & "PAUpdate\idtiming.txt"
             sTiming = ""
             sTiming = GetFileContents(sFileName, sErr)
             'Format

@@ -616,7 +616,7 @@ Public Class frmBackTestSystem
                                 ' instead. This lets a position be opened at the start of the day.
                                 If nSignal = 0 Then
                                     Dim sFirstTime As String = sNewDate
-                                    Dim dtTmp As DateTime = BELRATO.DateLibrary.ConvertDateInternalToVB(Now.Date, sFirstTime)
+                                    Dim dtTmp As DateTime = BELRATO.DateLibrary.ConvertDateInternalToVB(Format(Now, "dd.MM.yyyy"), sFirstTime)
                                     ' The expected first bar time is shifted for longer bars.
                                     ' Example: first tick 09:55 gives 10:05 for 15 or 30 minute
                                     ' bars and 10:35 for 60 minute bars. 5 minute bars use 09:55
@@ -1033,7 +1033,7 @@ Public Class frmBackTestSystem
                 sExit = pkg(pkg.Count - 1)
             End If
             Dim fNSig As FormulaBase = FormulaBase.GetFormulaByName("SIGNALCONT_" & cboSystem.SelectedValue)
-            pkg = fNSig.Run(idp)
+            If cboSystem.SelectedValue <> TS_MACD Then pkg = fNSig.Run(idp)
             nSig = pkg(pkg.Count - 1)
 
             If sSig.Length > 0 Then
@@ -1059,7 +1059,7 @@ Public Class frmBackTestSystem
                                 If msPeriodicity = DataProvider.MetaStockTimeFrame.Intraday Then
                                     If nSignal = 0 Then
                                         Dim sFirstTime As String = sNewDate
-                                        Dim dtTmp As DateTime = BELRATO.DateLibrary.ConvertDateInternalToVB(Now.Date, sFirstTime)
+                                        Dim dtTmp As DateTime = BELRATO.DateLibrary.ConvertDateInternalToVB(Format(Now, "dd.MM.yyyy"), sFirstTime)
                                         If mnRepeat = 15 Or mnRepeat = 30 Then
                                             dtTmp = dtTmp.AddMinutes(10)
                                         ElseIf mnRepeat = 60 Then

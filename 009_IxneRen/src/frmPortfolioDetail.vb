@@ -223,7 +223,7 @@ Public Class frmPortfolioDetail
         ' The combo is positioned only when a name is passed; an ID alone loads the master but
         ' does not move the selection.
         If Trim(msPortfolioName) <> "" Then
-            cboPortfolio.SelectedValue = msPortfolioID
+            cboPortfolio.SelectedValue = Convert.ChangeType(msPortfolioID, dt.Columns("PortfolioID").DataType)
         End If
 
         txtActionDate.Text = ConvertDateVBToInternal(Date.Now, True)

@@ -23,8 +23,8 @@ Partial Public Class frmPortfolioMaster
         Dim objCurSellRec As New CPMSDetail, lCount As Integer, lBuyDated As Long
         Dim objPrevRecList As New Collection, objCurCopyRec As New CPMSDetail, sProjector As String
         Dim lSellPrice As Long, lBuyPrice As Long
-        Dim dblTarget As Double, lTotalCostValue As Long, lTotalMarketValue As Long
-        Dim lTotalRealisedPL As Long, lTotalUnrealizedPL As Long, sPLPeriod As String
+        Dim dblTarget As Double, lTotalCostValue As Double, lTotalMarketValue As Double
+        Dim lTotalRealisedPL As Double, lTotalUnrealizedPL As Double, sPLPeriod As String
         Dim objProxyHoldings As New Collection
 
         ' 1. Clear sort properties 

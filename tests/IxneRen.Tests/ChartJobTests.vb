@@ -1,0 +1,215 @@
+Imports System.Windows.Forms
+Imports Easychart.Finance
+
+' The end-of-day chart window behind the licence check, on a price folder of two securities that the METALIBLib stand-in
+' writes: each job through frmChart as frmMain opens it (General.OpenChart). Module Main and General are Friend, so their
+' globals and routines are reached by reflection.
+Public Class ChartJobTests
+    Implements IDisposable
+
+    Private ReadOnly msApp As String
+    Private ReadOnly msData As String
+    Private ReadOnly msConStr As String
+    Private Shared ReadOnly mMain As Type = GetType(IxneRen.frmMain).Assembly.GetType("IxneRen.Main")
+    Private Shared ReadOnly mGeneral As Type = GetType(IxneRen.frmMain).Assembly.GetType("IxneRen.General")
+    Private ReadOnly mfrmMain As IxneRen.frmMain
+
+    Public Sub New()
+        msApp = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
+        msData = msApp & "Data/NSE"
+        Directory.CreateDirectory(msApp)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msApp & "pa.pad")
+        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
+        mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
+        mMain.GetField("gsMainPath").SetValue(Nothing, msApp & "Data/")
+        mMain.GetField("gbAdminMode").SetValue(Nothing, False)
+        ' Closes 101, 102, ... 130 (ACC) and 201 ... 230 (INFY) on the weekdays from 1 January 2024.
+        MakeSecurity("ACC", "ACC LTD", 100)
+        MakeSecurity("INFY", "INFOSYS", 200)
+        ' The chart settings Sub Main writes before it shows frmMain.
+        General("SetKeyValue", "OverrideDefaultFormulas", "RSI(9,1)#RSI(14,2);MAIN#EMA(5);VOL")
+        General("SetKeyValue", "OverrideAreaPercent", "1;6;1")
+        mfrmMain = New IxneRen.frmMain
+        mMain.GetField("gfrmMain").SetValue(Nothing, mfrmMain)
+        mfrmMain.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mfrmMain.Dispose()
+        mMain.GetField("gfrmMain").SetValue(Nothing, Nothing)
+        Directory.Delete(msApp, True)
+    End Sub
+
+    Private Sub MakeSecurity(sSymbol As String, sName As String, dBase As Double)
+        Dim w As New METALIBLib.MLWriter
+        w.CreateDirectoryEx(msData, False)
+        w.AppendSecurity(sSymbol, sName, METALIBLib.PERIODICITY.PERIOD_DAILY)
+        Dim d As Date = #1/1/2024#
+        For i As Integer = 1 To 30
+            While d.DayOfWeek = DayOfWeek.Saturday OrElse d.DayOfWeek = DayOfWeek.Sunday
+                d = d.AddDays(1)
+            End While
+            w.AppendDataRec(CInt(Format(d, "yyyyMMdd")), 0, dBase + i - 1, dBase + i + 1, dBase + i - 2, dBase + i, 1000 * i, 0)
+            d = d.AddDays(1)
+        Next
+        w.CloseSecurity()
+        w.CloseDirectory()
+    End Sub
+
+    Private Shared Function General(sName As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = mGeneral.GetMethod(sName, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim all(m.GetParameters().Length - 1) As Object
+        For i As Integer = 0 To all.Length - 1
+            all(i) = If(i < args.Length, args(i), m.GetParameters()(i).DefaultValue)
+        Next
+        Return m.Invoke(Nothing, all)
+    End Function
+
+    Private Function OpenChart(sSymbol As String) As IxneRen.frmChart
+        General("OpenChart", msData, sSymbol)
+        Application.DoEvents()
+        Return CType(mfrmMain.ActiveMdiChild, IxneRen.frmChart)
+    End Function
+
+    ' A member of a form, Friend ones too (a WithEvents control is a property).
+    Private Shared Function Field(o As Object, sName As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim p As PropertyInfo = o.GetType().GetProperty(sName, flags)
+        Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(sName, flags).GetValue(o))
+    End Function
+
+    Private Shared Sub Click(o As Object, sName As String)
+        CallByName(Field(o, sName), "PerformClick", CallType.Method)
+    End Sub
+
+    ' Runs a job; each modal dialog it shows is handed to answer (an input box gets its text typed and OK).
+    Private Shared Sub WithDialogs(job As Action, answer As Action(Of Form))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If Not (frm.Modal AndAlso frm.Visible AndAlso frm.DialogResult = DialogResult.None) Then Continue For
+                                     ' A message box is read in the tests' output and closed.
+                                     Dim fMsg As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                     If fMsg IsNot Nothing Then Console.WriteLine(fMsg.GetValue(frm)) : frm.DialogResult = DialogResult.OK Else answer(frm)
+                                 Next
+                             End Sub
+        tmr.Start()
+        job()
+        tmr.Dispose()
+    End Sub
+
+    Private Shared Sub Type(frm As Form, sText As String)
+        frm.Controls.OfType(Of TextBox)().First().Text = sText
+        frm.DialogResult = DialogResult.OK
+    End Sub
+
+    Private Shared Function Areas(frm As IxneRen.frmChart) As String
+        Return String.Join(";", frm.chart.Chart.Areas.Cast(Of FormulaArea).Select(Function(a) a.FormulaToString("#"c)))
+    End Function
+
+    Private Shared Function Last(frm As IxneRen.frmChart, sArea As String, nData As Integer) As Double
+        Return Math.Round(frm.chart.Chart(sArea).FormulaDataArray(nData).LASTDATA, 2)
+    End Function
+
+    Private Function Rows(sSQL As String) As String
+        Return String.Join("|", BELRATO.OLEDBLibrary.GetDataTable(sSQL, "T", msConStr).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
+    End Function
+
+    <Fact>
+    Public Sub ChartOpensWithItsLastCloseChangesPeriodicityAndStepsToTheNextSecurity()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+
+        Assert.Equal("ACC - ACC LTD - Close: 130.00 [1.00] - Date: 09.02.2024", frm.Text)
+        ' EMA(5) of closes rising by 1 a day lags the last close by 2.
+        Assert.Equal(128.0, Last(frm, "FML.MAIN", 1))
+
+        CType(Field(frm, "cboPeriodicity"), ComboBox).SelectedIndex = 1
+        Assert.Equal(DataCycleBase.WEEK, frm.chart.Chart.DataProvider.DataCycle.CycleBase)
+        Assert.Equal("ACC - ACC LTD - Close: 130.00 [5.00] - Date: 09.02.2024", frm.Text)
+
+        Click(frm, "cmdNext")
+        Assert.Equal("INFY", frm.SecuritySymbol)
+        Click(frm, "cmdNext")
+        Assert.Equal("ACC", frm.SecuritySymbol)
+    End Sub
+
+    <Fact>
+    Public Sub IndicatorsGoOnFromTheMenusAndComeOffInTheIndicatorsDialog()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+
+        WithDialogs(Sub() Click(frm, "mnuAddSMA"), Sub(d) Type(d, "3"))
+        WithDialogs(Sub() Click(frm, "mnuAddAdx"), Sub(d) Type(d, "14"))
+        ' The overlay stays on the price area when an indicator takes an area of its own.
+        Assert.Equal("ADX(14);RSI(9,1)#RSI(14,2);MAIN#EMA(5)#MA(3);VOL", Areas(frm))
+        Assert.Equal(129.0, Last(frm, "FML.MAIN", 2))
+
+        ' The Indicators dialog takes off the indicator chosen in an area, not its neighbour.
+        WithDialogs(Sub() Click(frm, "mnuAddEditIndicators"),
+                    Sub(d)
+                        Dim lstArea As ListBox = CType(Field(d, "lstFormulaArea"), ListBox)
+                        lstArea.SelectedIndex = 1
+                        CType(Field(d, "lstFormula"), ListBox).SelectedIndex = 0
+                        Click(d, "cmdDelete")
+                        d.DialogResult = DialogResult.Cancel
+                    End Sub)
+        Assert.Equal("ADX(14);RSI(14,2);MAIN#EMA(5)#MA(3);VOL", Areas(frm))
+    End Sub
+
+    <Fact>
+    Public Sub DrawnTrendLineIsSavedInTheLayoutAndComesBackWithTheChart()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+        frm.chart.Refresh()
+        frm.Draw_TrendLine()
+        Dim onMouse As Func(Of String, Object) = Function(s) GetType(Control).GetMethod(s, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim main As System.Drawing.Rectangle = frm.chart.Chart("FML.MAIN").Rect
+        For Each sEvent As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+            Dim x As Integer = main.Left + If(sEvent = "OnMouseDown", 20, 120)
+            CType(onMouse(sEvent), MethodInfo).Invoke(frm.chart, {New MouseEventArgs(MouseButtons.Left, 1, x, main.Top + 30, 0)})
+        Next
+
+        Dim sLayout As String = msData & "/PASave/ACC.xml"
+        Assert.Contains("Easychart.Finance.Objects.LineObject", File.ReadAllText(sLayout))
+        frm.Close()
+        frm = OpenChart("ACC")
+        frm.chart.Refresh()
+        Application.DoEvents()
+        frm.GetType().GetMethod("LoadFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+        Dim manager As Object = Field(frm, "Manager")
+        Assert.Equal(1, CType(Field(manager, "Objects"), ICollection).Count)
+    End Sub
+
+    <Fact>
+    Public Sub CandleIsWrittenToThePriceFolderAndTheStockGoesToFavouritesAndAlerts()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+
+        ' The candle under a right click, its close edited.
+        frm.GetType().GetField("msRightClickBarDate", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, "09.02.2024")
+        WithDialogs(Sub() Click(frm, "mnuAddCandle"),
+                    Sub(d)
+                        Assert.Equal("129", CType(Field(d, "txtOpen"), Control).Text)
+                        CType(Field(d, "txtClose"), Control).Text = "135"
+                        Click(d, "cmdOpen")
+                    End Sub)
+        Dim r As New METALIBLib.MLReader
+        r.OpenDirectory(msData)
+        r.OpenSecurityBySymbol("ACC")
+        r.SeekToDate("20240209")
+        Assert.Equal({129.0, 131.0, 135.0}, {CDbl(r.dSeOpen), CDbl(r.dSeHigh), CDbl(r.dSeClose)})
+        r.CloseDirectory()
+
+        WithDialogs(Sub() Click(frm, "mnuAddToFavourites"),
+                    Sub(d)
+                        CType(Field(d, "lstFolders"), ListBox).SelectedIndex = 0
+                        Click(d, "cmdSave")
+                    End Sub)
+        Assert.Equal("ACC,ACC LTD," & msData, Rows("SELECT StockCode, StockName, FilePath FROM Favourites"))
+
+        WithDialogs(Sub() frm.AddAlert(),
+                    Sub(d)
+                        CType(Field(d, "txtPrice1"), TextBox).Text = "140"
+                        Click(d, "cmdSave")
+                    End Sub)
+        Assert.StartsWith("ACC,ACC LTD,", Rows("SELECT StockCode, StockName, FilePath, Price1 FROM Alerts"))
+    End Sub
+End Class
