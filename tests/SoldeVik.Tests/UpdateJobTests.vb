@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ' The update job as the program runs it: SoldeVik.exe under Mono in a copy of the application folder, its button
-' pressed through xdotool, the vendor's site stood in for by VendorServer through http_proxy.
+' pressed through xdotool on an X display of the test's own, the vendor's site stood in for by VendorServer through http_proxy.
 Public Class UpdateJobTests
     Implements IDisposable
 
@@ -11,6 +11,8 @@ Public Class UpdateJobTests
     Private ReadOnly msSite As String = msRoot & "site/paupdate/"
     Private ReadOnly mnPort As Integer
     Private ReadOnly mServer As Process
+    Private ReadOnly msDisplay As String
+    Private ReadOnly mDisplay As Process
 
     Public Sub New()
         Directory.CreateDirectory(msApp & "Plugins")
@@ -27,11 +29,17 @@ Public Class UpdateJobTests
         mServer = Process.Start(New ProcessStartInfo("mono", String.Format("VendorServer.exe {0} ""{1}site"" ""{1}received.txt""", mnPort, msRoot)) With {
             .WorkingDirectory = msApp, .UseShellExecute = False, .RedirectStandardOutput = True})
         mServer.StandardOutput.ReadLine()
+        msDisplay = ":" & (6000 + mnPort Mod 3000)
+        mDisplay = Process.Start(New ProcessStartInfo("Xvfb", msDisplay & " -screen 0 1024x768x24") With {.UseShellExecute = False})
+        Do Until File.Exists("/tmp/.X11-unix/X" & msDisplay.Substring(1))
+            Threading.Thread.Sleep(100)
+        Loop
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mServer.Kill()
         mServer.WaitForExit()
+        mDisplay.Kill()
         Directory.Delete(msRoot, True)
     End Sub
 
@@ -68,6 +76,7 @@ Public Class UpdateJobTests
         Dim info As New ProcessStartInfo("mono", "SoldeVik.exe") With {.WorkingDirectory = msApp, .UseShellExecute = False, .RedirectStandardOutput = True}
         info.EnvironmentVariables("http_proxy") = "http://127.0.0.1:" & mnPort
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("DISPLAY") = msDisplay
         Using program As Process = Process.Start(info)
             Dim output = program.StandardOutput.ReadToEndAsync()
             Try
@@ -81,8 +90,10 @@ Public Class UpdateJobTests
         End Using
     End Function
 
-    Private Shared Function Xdotool(ByVal sArguments As String) As String
-        Using xdo As Process = Process.Start(New ProcessStartInfo("xdotool", sArguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Private Function Xdotool(ByVal sArguments As String) As String
+        Dim info As New ProcessStartInfo("xdotool", sArguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables("DISPLAY") = msDisplay
+        Using xdo As Process = Process.Start(info)
             Dim sOut = xdo.StandardOutput.ReadToEndAsync()
             If Not xdo.WaitForExit(60000) Then xdo.Kill()
             Assert.Equal(0, xdo.ExitCode)
