@@ -197,7 +197,7 @@ Public Class frmFendadexInstaller
 
         MsgBox("Installation complete!")
 
-        path = """" & webAppPath & "FENDADEX\IxneRen.exe"""
+        path = """" & IO.Path.Combine(webAppPath.TrimEnd("\"c), "FENDADEX", "IxneRen.exe") & """"
         ' With Wait False, Shell returns a process ID rather than an exit code, and the program
         ' keeps running after End.
         retVal = Shell(path, AppWinStyle.NormalFocus, False)

@@ -439,7 +439,7 @@ NextLine:
                     Else
                         MsgBox("No new updates! Press OK to start the program.")
                     End If
-                    Shell(sAppPath & "Ixneren.exe", AppWinStyle.NormalFocus)
+                    Shell(IO.Path.Combine(Application.StartupPath, "IxneRen.exe"), AppWinStyle.NormalFocus)
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                     End
                 End If
@@ -452,7 +452,7 @@ NextLine:
                 MsgBox("No new updates! Press OK to start the program.")
             End If
 
-            Shell(sAppPath & "Ixneren.exe", AppWinStyle.NormalFocus)
+            Shell(IO.Path.Combine(Application.StartupPath, "IxneRen.exe"), AppWinStyle.NormalFocus)
             System.Windows.Forms.Cursor.Current = Cursors.Default
             End
         Else
