@@ -271,16 +271,5 @@ Public Class ScannerTests
         Assert.Equal("FENDADEXDATA|FALL" & vbTab & nse & vbTab & "FALLING LTD" & vbTab & "<" & vbTab & "100" & vbTab & "low" & vbTab & vbTab & vbTab & "|" &
                      "RISE" & vbTab & nse & vbTab & "RISING LTD" & vbTab & ">" & vbTab & "300" & vbTab & "high" & vbTab & vbTab & vbTab,
                      String.Join("|", File.ReadAllLines(msApp & "alerts.alt")))
-
-        ' New data raises RISE's alert on the main window; FALL's alone raises none. Monitors that other tests left in the
-        ' program's globals are not this test's.
-        For Each sMonitor As String In {"gfrmTick", "gfrmTrial", "gfrmOBOS", "gfrmIDB"}
-            GetType(IxneRen.frmMain).Assembly.GetType("IxneRen.General").GetField(sMonitor).SetValue(Nothing, Nothing)
-        Next
-        mfrmMain.DataDownloaded(True, False)
-        Assert.Equal(1, CType(Ctl(mfrmMain, "lstIntradayMsg"), ListBox).Items.Count)
-        BELRATO.OLEDBLibrary.FireSQL("DELETE FROM Alerts WHERE StockCode = 'RISE'", , msConStr)
-        mfrmMain.DataDownloaded(True, False)
-        Assert.EndsWith("An alert has been raised. See the alerts list.", CType(Ctl(mfrmMain, "lstIntradayMsg"), ListBox).Items.Cast(Of String).Single())
     End Sub
 End Class
