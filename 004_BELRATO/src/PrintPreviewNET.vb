@@ -385,6 +385,8 @@ Public Class PrintPreviewNET
         mnCurPage = mnPrintStart
         ppMain.Document = PrintDocument1
         ppMain.StartPage = 0
+        ' Mono's preview leaves its own controller on the document; the printer gets the standard one.
+        PrintDocument1.PrintController = New StandardPrintController
         If stRes = DialogResult.OK Then PrintDocument1.Print()
     End Sub
     Sub DrawText(ByVal X As Single, ByVal Y As Single, ByVal sText As String, Optional ByVal TextWidth As Single = -1)

@@ -1525,9 +1525,7 @@ Public Class CExplorer
         PluginManager.Load(FormulaHelper.Root & "Plugins\")
         Dim Fb As FormulaBase = FormulaBase.GetFormulaByName(sSystem)
 
-        ' Nothing runs unless the IntradayPath setting contains ":", even though the bars come
-        ' from DBDataManager.
-        If (sActFileName.Contains(":")) Then
+        If (Path.IsPathRooted(sActFileName)) Then
             Dim mgr As New DBDataManager
             Dim dt As DataTable = mgr.GetTable("@@STK@@")
 
@@ -1909,7 +1907,7 @@ Skip_Run:
         Dim bLong As Boolean
         Cursor.Current = Cursors.WaitCursor
 
-        If (sActFileName.Contains(":")) Then
+        If (Path.IsPathRooted(sActFileName)) Then
             sSQL = "SELECT DISTINCT Stock FROM RTDATA ORDER BY Stock"
 
             Dim dt As DataTable = BELRATO.OleDBLibrary.GetDataTable(sSQL, "T", Main.gsIDConStr)
@@ -2374,7 +2372,7 @@ Skip:
         Dim nSingle As Double
         PluginManager.Load(FormulaHelper.Root & "Plugins\")
         Dim Fb As FormulaBase = FormulaBase.GetFormulaByName(sFormulaName)
-        If (sActFileName.Contains(":")) Then
+        If (Path.IsPathRooted(sActFileName)) Then
 
             Dim mgr As New DBDataManager
             Dim dt As DataTable = mgr.GetTable("@@STK@@")

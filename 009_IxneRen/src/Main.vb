@@ -1088,6 +1088,7 @@ L0:
 		Catch ex As Exception
 		End Try
 
+        AddTejiMandiEODScanner_ShortTerm()
         AddEODSCanner_Stocastics()
         AddEODSCanner_MACD()
         AddEODSCanner_EMACROSS()
@@ -1095,6 +1096,7 @@ L0:
             AddEODSCanner_OpenInterestChange()
         End If
         AddEODSCanner_52W_HL()
+        AddPerformanceEODScanner_ShortTerm()
         AddpriceVolMonthly()
         If gbAdminMode Then
             AddVolumeBreakScanner()

@@ -82,6 +82,9 @@ Partial Class frmMain
         Me.mnuViewProMessages = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAssistSep2 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuProTrader = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProTraderInv = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProTraderPos = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProTraderDer = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProGuidelines = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProWelcome = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuAssistSep3 = New System.Windows.Forms.ToolStripSeparator()
@@ -307,6 +310,13 @@ Partial Class frmMain
         Me.mnuAssistSep2.Name = "mnuAssistSep2"
         Me.mnuProTrader.Name = "mnuProTrader"
         Me.mnuProTrader.Text = "Pro Trader"
+        Me.mnuProTrader.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuProTraderInv, Me.mnuProTraderPos, Me.mnuProTraderDer})
+        Me.mnuProTraderInv.Name = "mnuProTraderInv"
+        Me.mnuProTraderInv.Text = "&Investment"
+        Me.mnuProTraderPos.Name = "mnuProTraderPos"
+        Me.mnuProTraderPos.Text = "&Positional"
+        Me.mnuProTraderDer.Name = "mnuProTraderDer"
+        Me.mnuProTraderDer.Text = "&Derivatives"
         Me.mnuProGuidelines.Name = "mnuProGuidelines"
         Me.mnuProGuidelines.Text = "Pro &Guidelines"
         Me.mnuProWelcome.Name = "mnuProWelcome"
@@ -621,6 +631,9 @@ Partial Class frmMain
     Friend WithEvents mnuViewProMessages As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAssistSep2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuProTrader As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProTraderInv As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProTraderPos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProTraderDer As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProGuidelines As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProWelcome As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAssistSep3 As System.Windows.Forms.ToolStripSeparator

@@ -20,6 +20,7 @@ Public Class frmMain
         tbbComment.Enabled = False
         mnuComment.Enabled = False
         mnuAdmin.Visible = gbAdminMode
+        mnuOBOS.Visible = gbAdminMode : mnuStochastics.Visible = gbAdminMode
         AddScannersToMenu()
     End Sub
 
@@ -647,8 +648,19 @@ Public Class frmMain
         ShowDialogForm(New frmViewProMessages)
     End Sub
 
-    Private Sub mnuProTrader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProTrader.Click
-        ShowDialogForm(New frmProTrader)
+    ''' <summary>
+    ''' The pro trader's strategy for the segment the item names (I, P or D), once the server confirms its subscription.
+    ''' </summary>
+    Private Sub mnuProTrader_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProTraderInv.Click, mnuProTraderPos.Click, mnuProTraderDer.Click
+        Dim st As ProTraderSubType = Array.IndexOf({mnuProTraderInv, mnuProTraderPos, mnuProTraderDer}, sender)
+        Dim bUnableToCheck As Boolean
+        If LicenceIsValidForProTrader(BELRATO.SecurityLibrary.GenerateSerialNumber(), GetKeyValue("PK", ""), GetKeyValue("UN", "").Trim, st, bUnableToCheck) Then
+            Dim frm As New frmProTrader
+            frm.cmdPerformance.Tag = "IPD".Substring(st, 1)
+            ShowDialogForm(frm)
+        ElseIf Not bUnableToCheck Then
+            MessageBox.Show(sExpMsg, LicensedTo(), MessageBoxButtons.OK)
+        End If
     End Sub
 
     Private Sub mnuProGuidelines_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProGuidelines.Click

@@ -1,4 +1,11 @@
 Public Class frmProTrader
+    ''' <summary>
+    ''' The strategy of the segment in cmdPerformance's Tag, from ptI.rtf, ptP.rtf or ptD.rtf in the program folder.
+    ''' </summary>
+    Private Sub frmProTrader_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If My.Computer.FileSystem.FileExists(gsINIPath & "pt" & cmdPerformance.Tag & ".rtf") Then RichTextBox1.LoadFile(gsINIPath & "pt" & cmdPerformance.Tag & ".rtf")
+    End Sub
+
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub

@@ -1014,8 +1014,8 @@ Public Class frmReport
         Dim nIndex As Integer
         Dim objCPMSDetailSell As New CPMSDetail
         Dim sOtherTaxes As String
-        Dim lBuyNetPrice As Long
-        Dim lSellNetPrice As Long
+        Dim lBuyNetPrice As Double
+        Dim lSellNetPrice As Double
         Dim lBuyNetQty As Long
         Dim lSellNetQty As Long
         Dim lBuyNetRate As Long

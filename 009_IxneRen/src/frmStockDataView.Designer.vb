@@ -68,6 +68,7 @@ Partial Class frmStockDataView
         '
         'dgData
         '
+        Me.dgData.AllowUserToAddRows = False
         Me.dgData.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgData.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colDate, Me.colOpen, Me.colHigh, Me.colLow, Me.colClose, Me.colVol, Me.colOI})
         Me.dgData.Location = New System.Drawing.Point(2, 28)

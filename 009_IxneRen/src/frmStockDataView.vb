@@ -53,9 +53,9 @@ Public Class frmStockDataView
                 c.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
             dgData.RowHeadersVisible = False
-            ' A security with no records makes this count negative, which throws; the Catch below
+            ' A security with no records makes this count zero, which throws; the Catch below
             ' then returns False.
-            dgData.Rows.Add(mlData.iSeRecordsLeft - 1)
+            dgData.Rows.Add(mlData.iSeRecordsLeft)
             j = mlData.iSeRecordsLeft
             Do While mlData.iSeRecordsLeft > 0
                 mlData.ReadDay()

@@ -9,15 +9,10 @@ Public Class frmTM
     Dim mbActive As Boolean = False
 
     Private Sub frmTM_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Dim dr As OleDbDataReader
         Me.Opacity = Val(GetKeyValue("WindowOpacity", "")) / 100
-        dr = OleDBLibrary.GetDataReader("SELECT * FROM TSBMaster ORDER BY TSName", gsConStr, Nothing, 0)
-        While dr.Read
-            cboSystem.Items.Add(New typPeriodicityDisplay(DataLibrary.GetColumnValue(dr, "TSName"), Val(DataLibrary.GetColumnValue(dr, "TSID"))))
-        End While
-        dr.Close()
-        cboSystem.DisplayMember = "Text"
-        If cboSystem.Items.Count > 0 Then cboSystem.SelectedIndex = 0
+        cboSystem.DataSource = OleDBLibrary.GetDataTable("SELECT TSID, TSName FROM TSBMaster ORDER BY TSName", "T", gsConStr)
+        cboSystem.DisplayMember = "TSName"
+        cboSystem.ValueMember = "TSID"
         If GetKeyValue("IntradayActive", "") <> "1" Then cmdStartStop.Enabled = False
     End Sub
 
@@ -44,7 +39,7 @@ Public Class frmTM
         If mbActive = False Then Exit Sub
         Dim objExplorer As New CExplorer
         Dim mgr As New DBDataManager
-        Dim sFormula As String = "SIGNAL_" & CType(cboSystem.SelectedItem, typPeriodicityDisplay).Value
+        Dim sFormula As String = "SIGNAL_" & cboSystem.SelectedValue
         Dim sSymbol As String, sTime As String = ""
         Dim dClose, dOpen, dHigh, dLow As Double
         Dim nSignal As Integer

@@ -52,7 +52,7 @@ Public Class frmTrial
         ListView1.Items.Clear()
         ' Gain is compared as text and StocksYN as a number. The newest checks come first, then
         ' the rows are sorted by name.
-        sSQL = "SELECT * FROM MarketAction WHERE Gain = '1' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName"
+        sSQL = "SELECT * FROM STOC WHERE Gain = '1' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName"
         r = BELRATO.OleDBLibrary.GetDataReader(sSQL, gsConstr, Nothing, 0)
         Do While r.Read
             li = ListView1.Items.Add(BELRATO.DataLibrary.GetColumnValue(r, "DisplayTime"))
@@ -75,7 +75,7 @@ Public Class frmTrial
         Dim li As ListViewItem
         '
         ListView2.Items.Clear()
-        sSQL = "SELECT * FROM MarketAction WHERE Gain = '0' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName"
+        sSQL = "SELECT * FROM STOC WHERE Gain = '0' AND StocksYN = 1 ORDER BY CheckDateTime DESC, SecurityName"
         r = BELRATO.OleDBLibrary.GetDataReader(sSQL, gsConstr, Nothing, 0)
         Do While r.Read
             li = ListView2.Items.Add(BELRATO.DataLibrary.GetColumnValue(r, "DisplayTime"))

@@ -133,7 +133,8 @@ namespace Easychart.Finance.DataProvider
         {
             int repeat = Math.Max(DataCycle.Repeat, 1);
             DateTime d = DateTime.FromOADate(Date);
-            long minutes = (long)Math.Round(Date * 1440);
+            // Minute and hour periods end on their last minute: the ticks of 09:20, 09:25 and 09:30 make the 15-minute bar of 09:30.
+            long minutes = (long)Math.Round(Date * 1440) - 1;
             switch (DataCycle.CycleBase)
             {
                 case DataCycleBase.TICK: return Index / repeat;

@@ -212,4 +212,112 @@ Public Class ChartJobTests
                     End Sub)
         Assert.StartsWith("ACC,ACC LTD,", Rows("SELECT StockCode, StockName, FilePath, Price1 FROM Alerts"))
     End Sub
+
+    <Fact>
+    Public Sub StockDataViewListsTheBarsNewestFirstAndTheYearsHighAndLowGoOnThePriceArea()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+        Dim sRows As String = Nothing
+        WithDialogs(Sub() Click(frm, "mnuViewData"),
+                    Sub(d)
+                        Dim rows As DataGridViewRowCollection = CType(Field(d, "dgData"), DataGridView).Rows
+                        sRows = String.Join("|", {rows(0), rows(rows.Count - 1)}.Select(Function(r) String.Join(",", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+                        d.DialogResult = DialogResult.Cancel
+                    End Sub)
+        ' Every bar, the oldest one last.
+        Assert.Equal("09.02.2024,129,131,128,130,30000,0|01.01.2024,100,102,99,101,1000,0", sRows)
+
+        ' The highest and the lowest close of the bars there are (up to 200).
+        Click(frm, "mnu52wHigh")
+        Click(frm, "mnu52WLow")
+        Assert.Equal({130.0, 101.0}, {Last(frm, "FML.MAIN", 2), Last(frm, "FML.MAIN", 3)})
+    End Sub
+
+    <Fact>
+    Public Sub RepairSortsTheRecordsAndTheFirstDateAndClosesTheChart()
+        Dim w As New METALIBLib.MLWriter
+        w.OpenDirectory(msData)
+        w.OpenSecurityBySymbol("INFY")
+        w.AppendDataRec(20231229, 0, 199, 201, 198, 200, 500, 0)
+        w.CloseSecurity()
+        w.CloseDirectory()
+        Dim frm As IxneRen.frmChart = OpenChart("INFY")
+
+        WithDialogs(Sub() Click(frm, "mnuRepairChartData"), Nothing)
+        Dim r As New METALIBLib.MLReader
+        r.OpenDirectory(msData)
+        r.OpenSecurityBySymbol("INFY")
+        r.ReadDay()
+        Assert.Equal({20231229, 20231229}, {r.iMaFirstDate, r.iSeDate})
+        r.CloseDirectory()
+        Assert.True(frm.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub StockCommentIsShownForItsStockOnly()
+        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO StockComment (StockCode, SecurityFilename, Comment) VALUES ('ACC', 'NSE', 'Results on Monday')", Nothing, msConStr)
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+        Dim tbbComment As ToolStripItem = CType(Field(mfrmMain, "tbbComment"), ToolStripItem)
+        Assert.True(tbbComment.Enabled)
+
+        Dim outBefore As TextWriter = Console.Out, sShown As New StringWriter
+        Console.SetOut(sShown)
+        WithDialogs(Sub() Click(mfrmMain, "tbbComment"), Nothing)
+        Console.SetOut(outBefore)
+        Assert.Contains("Results on Monday", sShown.ToString())
+
+        Click(frm, "cmdNext")
+        Assert.False(tbbComment.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub RecommendationIsStoredWithTheChartsCloseAndLastDate()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "reco.mdb"), msApp & "reco.mdb")
+        Dim sRecoConStr As String = msConStr.Replace("pa.pad", "reco.mdb")
+        mMain.GetField("gsRecoConstr").SetValue(Nothing, sRecoConStr)
+        mMain.GetField("gbAdminMode").SetValue(Nothing, True)
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+
+        WithDialogs(Sub() Click(frm, "mnuReco"),
+                    Sub(d)
+                        CType(Field(d, "txtRecoStopLoss"), Control).Text = "120"
+                        CType(Field(d, "txtRecoTarget"), Control).Text = "150"
+                        CType(Field(d, "cboView"), ComboBox).SelectedValue = "B"
+                        CType(Field(d, "cboTimeFrame"), ComboBox).SelectedValue = "DR"
+                        CType(Field(d, "txtLotSize"), Control).Text = "50"
+                        Click(d, "cmdSave")
+                    End Sub)
+        Dim row As DataRow = BELRATO.OLEDBLibrary.GetDataTable("SELECT * FROM Reco", "T", sRecoConStr).Rows(0)
+        Assert.Equal("ACC,ACC LTD,130,130,120,150,B,DR,50", String.Join(",", {"StockCode", "StockName", "CMP", "RecoPrice", "RecoStopLoss", "RecoTarget", "RecoView", "TimeFrame", "LotSize"}.Select(Function(c) row(c))))
+        Assert.Equal(#2/9/2024#, CDate(row("CMPDate")))
+    End Sub
+
+    <Fact>
+    Public Sub PracticalSheetComputesTheStopLossAndRiskRewardAndExportsTheStoredSheetToExcel()
+        Dim frm As IxneRen.frmChart = OpenChart("ACC")
+        WithDialogs(Sub() Click(frm, "mnuPSNew"),
+                    Sub(d)
+                        CType(Field(d, "cboPricePattern"), ComboBox).SelectedIndex = 2
+                        CType(Field(d, "txtTarget"), Control).Text = "135"
+                        CType(Field(d, "cboVerdict"), ComboBox).SelectedIndex = 2
+                        Click(d, "cmdSave")
+                    End Sub)
+
+        ' The export runs after the dialog's turn of the timer, as its message (the workbook not opened here) is a dialog too.
+        WithDialogs(Sub() Click(frm, "mnuPSView"),
+                    Sub(d)
+                        If d.Tag IsNot Nothing Then Return
+                        d.Tag = "export"
+                        CType(Field(d, "lvResult"), ListView).Items(0).Selected = True
+                        d.BeginInvoke(Sub()
+                                          Click(d, "cmdExport")
+                                          d.DialogResult = DialogResult.Cancel
+                                      End Sub)
+                    End Sub)
+        ' A Buy candle: the stop loss is 0.2% under the candle's middle (129.50) rounded down, risk 0.76 for a reward of 5.
+        Using xls As New OfficeOpenXml.ExcelPackage(New FileInfo(Directory.GetFiles(msApp, "PracticalSheet*.xlsx").Single()))
+            Dim sheet As OfficeOpenXml.ExcelWorksheet = xls.Workbook.Worksheets(1)
+            Assert.Equal("09.02.2024,ACC,Daily,130.00,Buy,Double Bottom,129.50,Buy,129.24,135,0.76,5.00,1:7",
+                         String.Join(",", {1, 2, 3, 4, 5, 8, 13, 19, 21, 22, 24, 25, 26}.Select(Function(c) sheet.Cells(2, c).Value)))
+        End Using
+    End Sub
 End Class

@@ -73,7 +73,9 @@ Public Class IntradayTests
         Next
         mfrmMain.Dispose()
         mMain.GetField("gfrmMain").SetValue(Nothing, Nothing)
-        mMain.Assembly.GetType("IxneRen.General").GetField("gfrmTick").SetValue(Nothing, Nothing)
+        For Each sForm As String In {"gfrmTick", "gfrmTrial"}
+            mMain.Assembly.GetType("IxneRen.General").GetField(sForm).SetValue(Nothing, Nothing)
+        Next
         mMain.GetField("gcolStocks").SetValue(Nothing, Nothing)
         mServer.Kill()
         mServer.Dispose()
@@ -157,6 +159,31 @@ Public Class IntradayTests
     End Sub
 
     <Fact>
+    Public Sub StochasticsPicksTheStocksClosingAtTheTopOrBottomOfTheirLastFiveBars()
+        ' Its table is made at the start in admin mode only; the setting holds a rooted path without a drive letter.
+        mMain.GetField("gbAdminMode").SetValue(Nothing, True)
+        mMain.GetMethod("AddStochasticsTable").Invoke(Nothing, Nothing)
+        BELRATO.OleDBLibrary.FireSQL("INSERT INTO KeyValue ([Key], KeyValue) VALUES ('IntradayPath', '" & msApp & "NSEIntra'), ('IntradayActive', '1')", Nothing, CStr(mMain.GetField("gsConStr").GetValue(Nothing)), -1, -1)
+        ' Six five-minute bars from 09:20 between 95 and 105; the last closes at 104, 96 or 100.
+        For i As Integer = 0 To 5
+            For Each sTick As String In {"HI,104", "LO,96", "MID,100"}
+                Dim v As String() = sTick.Split(","c)
+                BELRATO.OleDBLibrary.FireSQL("INSERT INTO RTDATA (TickDate, TickTime, Stock, OPENRATE, HIGHRATE, LOWRATE, CLOSERATE, StockVolume, CommodityYN) VALUES ('" &
+                                             Format(Now, "yyyyMMdd") & "', '" & Format(Today.AddMinutes(560 + 5 * i), "HH:mm") & "', '" & v(0) & "', 100, 105, 95, " & If(i = 5, v(1), "100") & ", 1000, 0)", Nothing, msIDConStr, -1, -1)
+            Next
+        Next
+
+        Click("mnuStochastics")
+        Dim frm As Form = Application.OpenForms.OfType(Of IxneRen.frmTrial).Single()
+        CType(Ctl(frm, "cmdStartStop"), Button).PerformClick()
+        mfrmMain.FilesDownloaded(False, False)
+
+        ' %K over the last five bars: HI 90 (over 80), LO 10 (under 20), MID 50.
+        Assert.Equal({"HI"}, CType(Ctl(frm, "ListView1"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        Assert.Equal({"LO"}, CType(Ctl(frm, "ListView2"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+    End Sub
+
+    <Fact>
     Public Sub IntradayChartHoldsTheFiveMinuteBarsOfTheTicks()
         For Each sTick As String In {"10:00,100,104,99,103,500", "10:03,103,106,102,105,300", "10:05,105,105,101,102,700"}
             Dim v As String() = sTick.Split(","c)
@@ -170,9 +197,11 @@ Public Class IntradayTests
         Assert.IsType(Of IxneRen.DBDataManager)(chart.DataManager)
         Dim dp As Easychart.Finance.DataProvider.CommonDataProvider = chart.DataManager(chart.Symbol)
         dp.DataCycle = chart.CurrentDataCycle
-        Assert.Equal({105.0, 102.0}, dp("CLOSE"))
-        Assert.Equal({100.0, 105.0}, dp("OPEN"))
-        Assert.Equal({106.0, 105.0}, dp("HIGH"))
-        Assert.Equal({800.0, 700.0}, dp("VOLUME"))
+        ' A bar ends at its period's end, as the vendor's ticks do (first tick 09:20 for 09:15 to 09:20).
+        Assert.Equal({"10:00", "10:05"}, dp("DATE").Select(Function(d) Format(Date.FromOADate(d), "HH:mm")))
+        Assert.Equal({103.0, 102.0}, dp("CLOSE"))
+        Assert.Equal({100.0, 103.0}, dp("OPEN"))
+        Assert.Equal({104.0, 106.0}, dp("HIGH"))
+        Assert.Equal({500.0, 1000.0}, dp("VOLUME"))
     End Sub
 End Class

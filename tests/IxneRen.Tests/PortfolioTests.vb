@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ' The portfolio tracker behind the licence check on a fresh application folder with a price folder written by the
-' METALIBLib replacement: today's intraday portfolio (charges from the settings), its transactions, holdings and profit,
+' METALIBLib replacement: today's intraday portfolio (charges from the settings), its transactions, holdings, profit and report,
 ' the portfolio file saved and loaded back, and the intraday risk profile's rules. Module Main is Friend: globals by reflection.
 Public Class PortfolioTests
     Implements IDisposable
@@ -146,15 +146,36 @@ Public Class PortfolioTests
     End Sub
 
     <Fact>
-    Public Sub StopLossBeyondTheProfilesMaximumLossIsWarned()
+    Public Sub ReportGivesTheSoldLotTheProfitTheTrackerShows()
+        TradeAccAndInfy()
+        Dim frm As New IxneRen.frmReport
+        frm.Initialise("01.04.2000", "31.03.2099", mMain.GetField("gsTodaysPortfolioID").GetValue(Nothing), Tracker)
+        Dim pp As New BELRATO.PrintPreviewNET
+        frm.GetType().GetMethod("GenerateReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {False, False})
+        frm.GetType().GetMethod("PrintReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {pp})
+
+        ' The 40 ACC sold at a net 119.196 close 40 of the lot bought at a net 100.6702: 741.03, not rounded to whole rupees.
+        Dim pages As Collection = GetType(BELRATO.Page).Assembly.GetType("BELRATO.General").GetField("gcollPages").GetValue(Nothing)
+        ' Disposed at once: unshown, the preview would still paint (and, with no printer, say so) in a later test's message loop.
+        pp.Dispose()
+        frm.Dispose()
+        Assert.Contains("741.03", pages.Cast(Of BELRATO.Page).SelectMany(Function(pg) pg.Items.Cast(Of BELRATO.PageItem)).Select(Function(i) i.Text))
+    End Sub
+
+    ' The intraday risk profile as frmIntradayProfile saves it, a maximum loss of 500 and the given maximum profit, read back as the start does.
+    Private Shared Sub SaveProfile(sMaxProfit As String)
         Dim frm As New IxneRen.frmIntradayProfile
-        For Each kv As String() In {({"txtTime", "09:15"}), ({"txtEndTime", "15:20"}), ({"txtMaxLoss", "500"}), ({"txtMaxTrades", "0"})}
+        For Each kv As String() In {({"txtTime", "09:15"}), ({"txtEndTime", "15:20"}), ({"txtMaxLoss", "500"}), ({"txtMaxProfit", sMaxProfit}), ({"txtMaxTrades", "0"})}
             Ctl(frm, kv(0)).Text = kv(1)
         Next
         Assert.Equal({"Your intraday trading profile has been saved!"}, Answer(frm, "cmdSave_Click"))
         frm.Dispose()
-        Dim profile As IxneRen.CIntradayRiskProfile = mMain.GetField("gobjIntradayRiskProfile").GetValue(Nothing)
-        profile.ReadProfile()
+        CType(mMain.GetField("gobjIntradayRiskProfile").GetValue(Nothing), IxneRen.CIntradayRiskProfile).ReadProfile()
+    End Sub
+
+    <Fact>
+    Public Sub StopLossBeyondTheProfilesMaximumLossIsWarned()
+        SaveProfile("")
 
         ' Stop loss 10 below on 100 shares risks 1000, over the 500 allowed; 20 below on 10 shares risks 200.
         AddTransaction(True, "ACC", "100", "100", "90")
@@ -163,5 +184,18 @@ Public Class PortfolioTests
         Dim lst As ListBox = Ctl(mfrmMain, "lstRiskMgmt")
         Assert.Equal(1, lst.Items.Count)
         Assert.EndsWith("The stop loss for this trade exceeds your maximum daily loss limit set in your intraday profile. Kindly take appropriate action.", CStr(lst.Items(0)))
+    End Sub
+
+    <Fact>
+    Public Sub NewTicksWarnOfTheDaysProfitBeyondTheProfileButNotOfALoss()
+        TradeAccAndInfy()
+        SaveProfile("700")
+
+        ' With positions open, the realised 741.03 is above the 700 profit allowed and not below the 500 loss.
+        mfrmMain.DataDownloaded(False, False)
+
+        Dim lst As ListBox = Ctl(mfrmMain, "lstRiskMgmt")
+        Assert.Equal(1, lst.Items.Count)
+        Assert.EndsWith("your profit now exceeds the maximum profit that you wish to make in a day. Kindly take appropriate action.", CStr(lst.Items(0)))
     End Sub
 End Class

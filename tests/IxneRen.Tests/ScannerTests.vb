@@ -22,8 +22,8 @@ Public Class ScannerTests
         mMain.GetField("gsMainPath").SetValue(Nothing, msApp & "Data\")
         mMain.GetField("gbAdminMode").SetValue(Nothing, True)
         BELRATO.OLEDBLibrary.FireSQL("INSERT INTO KeyValue ([Key], KeyValue) VALUES ('DDLPath', '" & msApp & "Data')", , msConStr)
-        For Each sName As String In {"AddEODSCanner_Stocastics", "AddEODSCanner_MACD", "AddEODSCanner_EMACROSS", "AddEODSCanner_OpenInterestChange",
-                                     "AddEODSCanner_52W_HL", "AddpriceVolMonthly", "AddVolumeBreakScanner"}
+        For Each sName As String In {"AddTejiMandiEODScanner_ShortTerm", "AddEODSCanner_Stocastics", "AddEODSCanner_MACD", "AddEODSCanner_EMACROSS", "AddEODSCanner_OpenInterestChange",
+                                     "AddEODSCanner_52W_HL", "AddPerformanceEODScanner_ShortTerm", "AddpriceVolMonthly", "AddVolumeBreakScanner"}
             mMain.GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         Next
         Dim nse As String = msApp & "Data/NSE"
@@ -151,6 +151,14 @@ Public Class ScannerTests
         Return String.Join(",", messages.Append(sSymbols).Where(Function(s) s <> ""))
     End Function
 
+    Private Shared Function Query(sDate As String, sVolume As String) As Action(Of Form)
+        Return Sub(frm)
+                   CType(Ctl(frm, "txtFirstDate"), Control).Text = sDate
+                   CType(Ctl(frm, "txtVolume"), TextBox).Text = sVolume
+                   CType(Ctl(frm, "cmdOpen"), Button).PerformClick()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub BuiltInScannersPickTheStocksWhoseLastBarMeetsTheirRule()
         Dim both As String() = {"NSE", "BSE"}
@@ -166,9 +174,16 @@ Public Class ScannerTests
         Assert.Equal("OIJUMP,TURNDN", Scan("MACD Negative Cross", both, none))
         Assert.Equal("TURNUP", Scan("Positive Crossover", both, none))
         Assert.Equal("OIJUMP,TURNDN", Scan("Negative Crossover", both, none))
+        ' EMA3 crosses EMA13 on the last bar: upwards on TURNUP's jump; downwards on TURNDN's fall and on OIJUMP's last 199.
+        Assert.Equal("TURNUP", Scan("PT Trader (Bullish)", both, none))
+        Assert.Equal("OIJUMP,TURNDN", Scan("PT Trader (Bearish)", both, none))
         ' Monthly: September's close 10% over August's on more than 1.5 times the volume average.
         Assert.Equal("MONTHUP", Scan("Turnaround Stocks", both, none))
         Assert.Equal("OIJUMP", Scan("OI Change", both, none))
+        ' A bar on the reference date and a last volume of at least the one asked; no bar on the day after the last.
+        Assert.Equal("MONTHUP", Scan("Performance Query", both, none, Query("01.08.2025", "1500")))
+        Assert.Equal("MONTHUP,220,10000,201,1000", Table("SELECT SecuritySymbol, [Close], Volume, CloseCompare, VolumeCompare FROM ScannerResult WHERE ScannerFormulaName = '@PERF@'"))
+        Assert.Equal("The Scanner did not find any stocks!", Scan("Performance Query", both, none, Query("08.09.2025", "")))
         ' The last bar's volume over the average of the last 20 bars.
         Assert.Equal("MONTHUP", Scan("Volume Breakout", both, none, Sub(frm) CType(Ctl(frm, "cmdOK"), Button).PerformClick()))
         ' The last scan's folders are kept for the scanner; its results stay under its name.
@@ -228,7 +243,7 @@ Public Class ScannerTests
     End Sub
 
     <Fact>
-    Public Sub FavouritesFromAScanAreListedInTheirSubFolderAndRaisedAlertsAreMarkedAndExportedAsText()
+    Public Sub FavouritesFromAScanAreListedInTheirSubFolderAndRaisedAlertsAreMarkedExportedAndLoadedAsText()
         Dim nse As String = msApp & "Data/NSE"
         ' RISE (349) and FALL from a scan's result go to the favourites sub folder LOWS.
         Dim fav As Action(Of Form) = Sub(frm)
@@ -255,21 +270,39 @@ Public Class ScannerTests
                                       End Sub)
         Assert.Equal("LOWS:RISE,07.09.2025," & nse, sListed)
 
-        ' An alert on RISE above 300 is raised, on FALL below 100 is not.
-        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO Alerts (StockCode, StockName, FilePath, Condition1, Price1, Rem1) VALUES ('FALL', 'FALLING LTD', '" & nse & "', '<', 100, 'low')", , msConStr)
-        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO Alerts (StockCode, StockName, FilePath, Condition1, Price1, Rem1) VALUES ('RISE', 'RISING LTD', '" & nse & "', '>', 300, 'high')", , msConStr)
+        ' An alert on RISE above 300 is raised, on FALL below 100 is not (rows as frmAlertData writes them, Price2 0); the
+        ' list is exported as text, then loaded back in place of the rows.
+        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO Alerts (StockCode, StockName, FilePath, Condition1, Price1, Rem1, Price2) VALUES ('FALL', 'FALLING LTD', '" & nse & "', '<', 100, 'low', 0)", , msConStr)
+        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO Alerts (StockCode, StockName, FilePath, Condition1, Price1, Rem1, Price2) VALUES ('RISE', 'RISING LTD', '" & nse & "', '>', 300, 'high', 0)", , msConStr)
         Dim sAlerts As String = Nothing
+        Dim sLoaded As String = Nothing
         Dim messages As List(Of String) = Menu("Alerts...", Sub(frm)
                                                                Dim lv As ListView = CType(Ctl(frm, "lvAlerts"), ListView)
                                                                sAlerts = Rows(lv, 4) & ":" & String.Join(",", lv.Items.Cast(Of ListViewItem).Select(Function(it) it.ImageIndex))
                                                                msDialogFile = msApp & "alerts.alt"
                                                                CType(Ctl(frm, "cmdExport"), Button).PerformClick()
+                                                               BELRATO.OLEDBLibrary.FireSQL("DELETE FROM Alerts", , msConStr)
+                                                               CType(Ctl(frm, "cmdLoad"), Button).PerformClick()
+                                                               sLoaded = Rows(lv, 4)
                                                                frm.DialogResult = DialogResult.Cancel
                                                            End Sub)
         Assert.Equal("FALL,FALLING LTD,<100,low|RISE,RISING LTD,>300,high:-1,0", sAlerts)
-        Assert.Equal({"Alerts saved to file: " & msApp & "alerts.alt"}, messages)
-        Assert.Equal("FENDADEXDATA|FALL" & vbTab & nse & vbTab & "FALLING LTD" & vbTab & "<" & vbTab & "100" & vbTab & "low" & vbTab & vbTab & vbTab & "|" &
-                     "RISE" & vbTab & nse & vbTab & "RISING LTD" & vbTab & ">" & vbTab & "300" & vbTab & "high" & vbTab & vbTab & vbTab,
+        Assert.Equal({"Alerts saved to file: " & msApp & "alerts.alt", "Alerts loaded from file: " & msApp & "alerts.alt"}, messages)
+        Assert.Equal("FENDADEXDATA|FALL" & vbTab & nse & vbTab & "FALLING LTD" & vbTab & "<" & vbTab & "100" & vbTab & "low" & vbTab & vbTab & "0" & vbTab & "|" &
+                     "RISE" & vbTab & nse & vbTab & "RISING LTD" & vbTab & ">" & vbTab & "300" & vbTab & "high" & vbTab & vbTab & "0" & vbTab,
                      String.Join("|", File.ReadAllLines(msApp & "alerts.alt")))
+        Assert.Equal("FALL,FALLING LTD,<100,low|RISE,RISING LTD,>300,high", sLoaded)
+
+        ' New data raises RISE's alert on the main window; FALL's alone raises none. DataDownloaded first hands the data to
+        ' the windows in the globals, which other test classes leave (StartTests' gfrmPM has no risk profile beside it).
+        For Each f As FieldInfo In {"gfrmPM", "gcolStocks"}.Select(Function(s) mMain.GetField(s)).Concat(
+                {"gfrmTick", "gfrmTrial", "gfrmOBOS", "gfrmIDB"}.Select(Function(s) mMain.Assembly.GetType("IxneRen.General").GetField(s)))
+            f.SetValue(Nothing, Nothing)
+        Next
+        mfrmMain.DataDownloaded(True, False)
+        Assert.Equal(1, CType(Ctl(mfrmMain, "lstIntradayMsg"), ListBox).Items.Count)
+        BELRATO.OLEDBLibrary.FireSQL("DELETE FROM Alerts WHERE StockCode = 'RISE'", , msConStr)
+        mfrmMain.DataDownloaded(True, False)
+        Assert.EndsWith("An alert has been raised. See the alerts list.", CType(Ctl(mfrmMain, "lstIntradayMsg"), ListBox).Items.Cast(Of String).Single())
     End Sub
 End Class

@@ -43,8 +43,8 @@ Public Class StartTests
             Run("AddStochasticsTable")
         End If
         Run("AddPracticalSheetTable")
-        For Each sName As String In {"AddEODSCanner_Stocastics", "AddEODSCanner_MACD", "AddEODSCanner_EMACROSS", "AddEODSCanner_OpenInterestChange",
-                                     "AddEODSCanner_52W_HL", "AddpriceVolMonthly", "AddVolumeBreakScanner"}
+        For Each sName As String In {"AddTejiMandiEODScanner_ShortTerm", "AddEODSCanner_Stocastics", "AddEODSCanner_MACD", "AddEODSCanner_EMACROSS", "AddEODSCanner_OpenInterestChange",
+                                     "AddEODSCanner_52W_HL", "AddPerformanceEODScanner_ShortTerm", "AddpriceVolMonthly", "AddVolumeBreakScanner"}
             If bAdmin OrElse Not (sName = "AddEODSCanner_OpenInterestChange" OrElse sName = "AddVolumeBreakScanner") Then Run(sName)
         Next
     End Sub
@@ -85,9 +85,9 @@ Public Class StartTests
         Assert.Contains("PracticalSheet", Tables())
         Assert.DoesNotContain("OBOS", Tables())
         Assert.DoesNotContain("STOC", Tables())
-        Assert.Equal("Overbought stocks=Overbought@100;Oversold stocks=Oversold@101;MACD Positive Cross=MACDPOS@110;MACD Negative Cross=MACDNEG@111;" &
+        Assert.Equal("PT Trader (Bullish)=TMBullish@80;PT Trader (Bearish)=TMBearish@81;Performance Query=@PERF@@90;Overbought stocks=Overbought@100;Oversold stocks=Oversold@101;MACD Positive Cross=MACDPOS@110;MACD Negative Cross=MACDNEG@111;" &
                      "52 Week High=WH52@114;52 Week Low=WL52@115;Turnaround Stocks=Scanner.PSSM@1000", Scanners())
-        Assert.Equal(7, Table("SELECT * FROM ScannerParams").Rows.Count)
+        Assert.Equal(10, Table("SELECT * FROM ScannerParams").Rows.Count)
 
         Dim sToday As String = Format(Now, "dd.MM.yyyy")
         Assert.Equal("02.01.2020;" & sToday, String.Join(";", Table("SELECT PortfolioName FROM TPMSMaster WHERE Intraday = 1 ORDER BY PortfolioID").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
@@ -101,7 +101,7 @@ Public Class StartTests
 
         Assert.Contains("OBOS", Tables())
         Assert.Contains("STOC", Tables())
-        Assert.Equal("Volume Breakout=@@VOLBRK@@@71;OI Change=OICHG5DAYS@100;Overbought stocks=Overbought@100;Oversold stocks=Oversold@101;" &
+        Assert.Equal("Volume Breakout=@@VOLBRK@@@71;PT Trader (Bullish)=TMBullish@80;PT Trader (Bearish)=TMBearish@81;Performance Query=@PERF@@90;OI Change=OICHG5DAYS@100;Overbought stocks=Overbought@100;Oversold stocks=Oversold@101;" &
                      "MACD Positive Cross=MACDPOS@110;MACD Negative Cross=MACDNEG@111;Positive Crossover=POSCROSS@112;Negative Crossover=NEGCROSS@113;" &
                      "52 Week High=WH52@114;52 Week Low=WL52@115;Turnaround Stocks=Scanner.PSSM@1000", Scanners())
     End Sub
