@@ -24,9 +24,10 @@ namespace FML
             FormulaData LD = REF(LOW, 1) - LOW;
             FormulaData DMP = IF(HD > 0 & HD > LD, HD, 0);
             FormulaData DMM = IF(LD > 0 & LD > HD, LD, 0);
-            FormulaData PDI = SMA(DMP, N, 1) / SMA(TR, N, 1) * 100;
+            FormulaData STR = SMA(TR, N, 1);
+            FormulaData PDI = SMA(DMP, N, 1) / STR * 100;
             PDI.Name = "+DI";
-            FormulaData MDI = SMA(DMM, N, 1) / SMA(TR, N, 1) * 100;
+            FormulaData MDI = SMA(DMM, N, 1) / STR * 100;
             MDI.Name = "-DI";
             FormulaData ADX = SMA(ABS(PDI - MDI) / (PDI + MDI) * 100, N, 1);
             ADX.Name = "ADX";

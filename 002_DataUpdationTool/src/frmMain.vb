@@ -1022,9 +1022,9 @@ NoCopy:
                     For Each en In z
                         WriteToReport("Extracting: " & en.FileName)
                         If File.Exists(gsAppPath & "DataUpdateTemp\" & en.FileName) Then
-                            File.Delete("DataUpdateTemp\" & en.FileName)
+                            File.Delete(gsAppPath & "DataUpdateTemp\" & en.FileName)
                         End If
-                        en.Extract("DataUpdateTemp")
+                        en.Extract(gsAppPath & "DataUpdateTemp")
                     Next
                     z.Dispose()
                     en = Nothing
@@ -1083,15 +1083,15 @@ NoCopy:
                 If System.IO.File.Exists( _
                         gsAppPath & "DataUpdateTemp\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
                     Try
-                        If My.Computer.FileSystem.DirectoryExists("MarketActivity") = False Then
-                            My.Computer.FileSystem.CreateDirectory("MarketActivity")
+                        If My.Computer.FileSystem.DirectoryExists(gsAppPath & "MarketActivity") = False Then
+                            My.Computer.FileSystem.CreateDirectory(gsAppPath & "MarketActivity")
                         End If
                         If System.IO.File.Exists( _
                                     gsAppPath & "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf") Then
-                            My.Computer.FileSystem.DeleteFile("MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf")
+                            My.Computer.FileSystem.DeleteFile(gsAppPath & "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf")
                         End If
                         My.Computer.FileSystem.MoveFile( _
-                                "DataUpdateTemp\fo" & Format(dt, "ddMMyyyy") & ".rtf", "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf")
+                                gsAppPath & "DataUpdateTemp\fo" & Format(dt, "ddMMyyyy") & ".rtf", gsAppPath & "MarketActivity\fo" & Format(dt, "ddMMyyyy") & ".rtf")
                     Catch ex As Exception
                         WriteToReport(ex.Message)
                     End Try
@@ -1161,9 +1161,9 @@ NoCopy:
                 z = Ionic.Zip.ZipFile.Read(sFNZip)
                 For Each en In z
                     If File.Exists(gsAppPath & "DataUpdateTemp\" & en.FileName) Then
-                        File.Delete("DataUpdateTemp\" & en.FileName)
+                        File.Delete(gsAppPath & "DataUpdateTemp\" & en.FileName)
                     End If
-                    en.Extract("DataUpdateTemp")
+                    en.Extract(gsAppPath & "DataUpdateTemp")
                 Next
                 z.Dispose()
                 en = Nothing
@@ -1201,16 +1201,16 @@ NoCopy:
             If System.IO.File.Exists( _
                     gsAppPath & "DataUpdateTemp\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
                 Try
-                    If My.Computer.FileSystem.DirectoryExists("CommodityAssist") = False Then
-                        My.Computer.FileSystem.CreateDirectory("CommodityAssist")
+                    If My.Computer.FileSystem.DirectoryExists(gsAppPath & "CommodityAssist") = False Then
+                        My.Computer.FileSystem.CreateDirectory(gsAppPath & "CommodityAssist")
                     End If
                     If System.IO.File.Exists( _
                                 gsAppPath & "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf") Then
-                        My.Computer.FileSystem.DeleteFile("CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf")
+                        My.Computer.FileSystem.DeleteFile(gsAppPath & "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf")
                     End If
                     My.Computer.FileSystem.MoveFile( _
-                            "DataUpdateTemp\ca" & Format(dt, "ddMMyyyy") & ".rtf", _
-                            "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf")
+                            gsAppPath & "DataUpdateTemp\ca" & Format(dt, "ddMMyyyy") & ".rtf", _
+                            gsAppPath & "CommodityAssist\ca" & Format(dt, "ddMMyyyy") & ".rtf")
                 Catch ex As Exception
                     WriteToReport(ex.Message)
                 End Try

@@ -210,7 +210,7 @@ Module Main
 
             strURL = sUrl & sFilename & "?t=" & Now.Ticks.ToString
 
-            x.DownloadFile(strURL, "DataUpdateFiles\" & sFilename)
+            x.DownloadFile(strURL, gsAppPath & "DataUpdateFiles\" & sFilename)
             If Not System.IO.File.Exists(gsAppPath & "DataUpdateFiles\" & sFilename) Then DownloadFile = 1
 
         Catch ex As Exception

@@ -238,11 +238,7 @@ Public Class frmMain
     End Sub
 
     Private Sub SetZoomOptions(ByVal bEnabled As Boolean)
-        For Each sKey As String In New String() {"save", "toggletm"}
-            For Each item As ToolStripItem In tbMain.Items.Find(sKey, True)
-                item.Enabled = bEnabled
-            Next
-        Next
+        tbbSave.Enabled = bEnabled : tbbToggleTM.Enabled = bEnabled
     End Sub
 
     ''' <summary>
@@ -292,17 +288,11 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The chart buttons act on the active chart window; the others open their windows.
+    ''' The chart buttons act on the active chart window.
     ''' </summary>
-    Private Sub tbbChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbbFileOpenBrowse.Click, tbbFileOpenSearch.Click, tbbSave.Click, tbbPrintPreview.Click, tbbFundInfo.Click, tbbRefresh.Click, tbbAlert.Click, tbbCopy.Click, tbbToggleDataWindow.Click, tbbOpenPortfolio.Click, tbbOpenPortfolioID.Click, tbbToggleTM.Click, tbbCursorCrossHair.Click, tbbCursorPointer.Click, tbbPriceLine.Click, tbbDrawTrendline.Click, tbbDrawText.Click, tbbDrawCircle.Click, tbbDrawFibo.Click, tbbDrawTriangle.Click, tbbDrawRect.Click, tbbDrawErrorChannel.Click, tbbDrawHorizLine.Click, tbbDrawVertline.Click, tbbColor.Click, tbbImage.Click, tbbZoomAll.Click, tbbCandleCount.Click
+    Private Sub tbbChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbbSave.Click, tbbPrintPreview.Click, tbbFundInfo.Click, tbbRefresh.Click, tbbAlert.Click, tbbCopy.Click, tbbToggleDataWindow.Click, tbbToggleTM.Click, tbbCursorCrossHair.Click, tbbCursorPointer.Click, tbbPriceLine.Click, tbbDrawTrendline.Click, tbbDrawText.Click, tbbDrawCircle.Click, tbbDrawFibo.Click, tbbDrawTriangle.Click, tbbDrawRect.Click, tbbDrawErrorChannel.Click, tbbDrawHorizLine.Click, tbbDrawVertline.Click, tbbColor.Click, tbbImage.Click, tbbZoomAll.Click, tbbCandleCount.Click
         Dim frm As Object = Me.ActiveMdiChild
 
-        Select Case sender.Name
-            Case "fileopenbrowse" : mnuFileOpenBrowse_Click(Nothing, Nothing)
-            Case "fileopensearch" : mnuFileOpenSearch_Click(Nothing, Nothing)
-            Case "openportfolio" : mnuPortfolioTracker_Click(Nothing, Nothing)
-            Case "openportfolioid" : mnuPortfolioTrackerID_Click(Nothing, Nothing)
-        End Select
         If Not (TypeOf frm Is frmChart Or TypeOf frm Is frmChartIntraday) Then Exit Sub
         Select Case sender.Name
             Case "save" : frm.Save()
@@ -346,8 +336,7 @@ Public Class frmMain
         If frm Is Nothing Then Exit Sub
         Dim frmDD As New frmDeliveryData
         frmDD.Initialise(frm.SecuritySymbol)
-        frmDD.ShowDialog()
-        frmDD.Dispose()
+        ShowDialogForm(frmDD)
     End Sub
 
 #End Region
@@ -406,11 +395,10 @@ Public Class frmMain
     Private Sub mnuScannerHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuScannerHelp.Click, mnuHelpTradingSystems.Click
         Dim frm As New frmScannerHelp
         frm.Initialise(IIf(sender Is mnuScannerHelp, "ScannerHelp.htm", "TradingSystemsHelp.htm"))
-        frm.ShowDialog()
-        frm.Dispose()
+        ShowDialogForm(frm)
     End Sub
 
-    Private Sub mnuFileOpenBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenBrowse.Click
+    Private Sub mnuFileOpenBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenBrowse.Click, tbbFileOpenBrowse.Click
         Dim frm As New frmOpenBrowse
         frm.Initialise(frmOpenBrowse.enmOpenType.otBrowseFile, Nothing, "", "")
         If frm.ShowDialog() = DialogResult.OK Then
@@ -421,7 +409,7 @@ Public Class frmMain
         frm.Dispose()
     End Sub
 
-    Private Sub mnuFileOpenSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenSearch.Click
+    Private Sub mnuFileOpenSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpenSearch.Click, tbbFileOpenSearch.Click
         Dim frm As New frmOpenSearch
         If frm.ShowDialog() = DialogResult.OK Then OpenChart(frm.msSelectedStockFilename, frm.msSelectedStockSymbol)
         frm.Dispose()
@@ -444,26 +432,23 @@ Public Class frmMain
     Private Sub mnuDefineTS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDefineTS.Click
         Dim frm As New frmDefineTS
         frm.Initialise()
-        frm.ShowDialog()
-        frm.Dispose()
+        ShowDialogForm(frm)
     End Sub
 
     Private Sub mnuDefineGroups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDefineGroups.Click
         Dim frm As New frmDefineGroups
         frm.Initialise()
-        frm.ShowDialog()
-        frm.Dispose()
+        ShowDialogForm(frm)
     End Sub
 
     Private Sub mnuAlerts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAlerts.Click
         Dim frm As New frmAlerts
         frm.Initialise()
-        frm.ShowDialog()
-        frm.Dispose()
+        ShowDialogForm(frm)
     End Sub
 
     ''' <summary>
-    ''' Forms that are shown as dialogs without setting anything first.
+    ''' Shows the form as a dialog and disposes of it.
     ''' </summary>
     Private Sub ShowDialogForm(ByVal frm As Form)
         frm.ShowDialog()
@@ -474,7 +459,7 @@ Public Class frmMain
         ShowDialogForm(New CreateSGFromExcel)
     End Sub
 
-    Private Sub mnuPortfolioTracker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTracker.Click
+    Private Sub mnuPortfolioTracker_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTracker.Click, tbbOpenPortfolio.Click
         Dim frm As New frmPortfolioMaster
         frm.Initialise(False)
         ShowDialogForm(frm)
@@ -483,7 +468,7 @@ Public Class frmMain
     ''' <summary>
     ''' The intraday portfolio tracker made at the start, with today's portfolio selected.
     ''' </summary>
-    Private Sub mnuPortfolioTrackerID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTrackerID.Click
+    Private Sub mnuPortfolioTrackerID_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPortfolioTrackerID.Click, tbbOpenPortfolioID.Click
         gfrmPM.ShowDialog()
     End Sub
 

@@ -84,11 +84,11 @@ Public Class frmPrecisionAssist
         End If
         PrecisionAssistDownloaded(lsSerialNo, lsProductKey, lsStrDate + " 09:00:00")
 
-        If Not My.Computer.FileSystem.DirectoryExists("ChartAssist/" + lsStrDate) Then
-            My.Computer.FileSystem.CreateDirectory("ChartAssist/" + lsStrDate)
+        lsStrFilePath = gsINIPath + "ChartAssist/" + lsStrDate
+        If Not My.Computer.FileSystem.DirectoryExists(lsStrFilePath) Then
+            My.Computer.FileSystem.CreateDirectory(lsStrFilePath)
         End If
 
-        lsStrFilePath = gsINIPath + "ChartAssist/" + lsStrDate
         lsServerPath = "marketdata/ChartAssist/" + lsStrDate
         lblStatus.Text = "Checking if charts available on server. Please wait..."
         lblStatus.Refresh()

@@ -109,10 +109,10 @@ namespace Easychart.Finance.DataProvider
             foreach (KeyValuePair<string, double[]> p in raw)
             {
                 double[] r = new double[starts.Count];
+                string name = p.Key.ToUpperInvariant();
                 for (int j = 0; j < starts.Count; j++)
                 {
                     int from = starts[j], to = j + 1 < starts.Count ? starts[j + 1] : n;
-                    string name = p.Key.ToUpperInvariant();
                     double v = name == "OPEN" ? p.Value[from] : name == "VOLUME" ? 0 : p.Value[to - 1];
                     for (int i = from; i < to; i++)
                     {

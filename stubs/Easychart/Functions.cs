@@ -14,6 +14,10 @@ namespace Easychart.Finance
             return r;
         }
 
+        /// <summary>The greatest and the least of the values that are numbers; NaN if none is.</summary>
+        private static double Highest(double[] w) { double m = double.NaN; foreach (double d in w) if (!double.IsNaN(d) && !(d <= m)) m = d; return m; }
+        private static double Lowest(double[] w) { double m = double.NaN; foreach (double d in w) if (!double.IsNaN(d) && !(d >= m)) m = d; return m; }
+
         /// <summary>f over the last n values up to each bar (the bars so far when n is 0 or Partial); NaN before n bars.</summary>
         private static FormulaData Window(FormulaData X, double N, bool Partial, Func<double[], double> f)
         {
@@ -68,15 +72,13 @@ namespace Easychart.Finance
         /// <summary>The greatest value of the whole series, at every bar.</summary>
         public static FormulaData MAXVALUE(FormulaData X)
         {
-            double m = double.NaN;
-            foreach (double d in X.Data) if (!double.IsNaN(d) && !(d <= m)) m = d;
+            double m = Highest(X.Data);
             return FormulaData.Map(X, d => m);
         }
 
         public static FormulaData MINVALUE(FormulaData X)
         {
-            double m = double.NaN;
-            foreach (double d in X.Data) if (!double.IsNaN(d) && !(d >= m)) m = d;
+            double m = Lowest(X.Data);
             return FormulaData.Map(X, d => m);
         }
         #endregion
@@ -95,12 +97,12 @@ namespace Easychart.Finance
         /// <summary>Highest value of the last N bars (of the bars so far while fewer, all bars for 0).</summary>
         public static FormulaData HHV(FormulaData X, double N)
         {
-            return Window(X, N, true, w => { double m = double.NaN; foreach (double d in w) if (!double.IsNaN(d) && !(d <= m)) m = d; return m; });
+            return Window(X, N, true, Highest);
         }
 
         public static FormulaData LLV(FormulaData X, double N)
         {
-            return Window(X, N, true, w => { double m = double.NaN; foreach (double d in w) if (!double.IsNaN(d) && !(d >= m)) m = d; return m; });
+            return Window(X, N, true, Lowest);
         }
 
         /// <summary>Sum of the last N bars; N = 0 gives the running total.</summary>
@@ -216,10 +218,9 @@ namespace Easychart.Finance
         #endregion
 
         #region Zig-zag of the close
-        /// <summary>Turning points of the close that reverses by N percent; the last is the last bar. Peaks have Kind 1, troughs -1.</summary>
-        private List<KeyValuePair<int, int>> Turns(double N)
+        /// <summary>Turning points of the close p that reverses by N percent; the last is the last bar. Peaks have Kind 1, troughs -1.</summary>
+        private static List<KeyValuePair<int, int>> Turns(double[] p, double N)
         {
-            double[] p = CLOSE.Data;
             double r = N / 100;
             List<KeyValuePair<int, int>> turns = new List<KeyValuePair<int, int>>();
             if (p.Length == 0) return turns;
@@ -252,7 +253,7 @@ namespace Easychart.Finance
         public FormulaData ZIG(double N)
         {
             double[] p = CLOSE.Data;
-            List<KeyValuePair<int, int>> t = Turns(N);
+            List<KeyValuePair<int, int>> t = Turns(p, N);
             FormulaData r = New(p.Length);
             for (int k = 0; k + 1 < t.Count; k++)
             {
@@ -267,7 +268,7 @@ namespace Easychart.Finance
         public FormulaData ZIGP(double N)
         {
             double[] p = CLOSE.Data;
-            List<KeyValuePair<int, int>> t = Turns(N);
+            List<KeyValuePair<int, int>> t = Turns(p, N);
             FormulaData r = New(p.Length);
             for (int k = 0; k + 1 < t.Count; k++)
                 for (int i = t[k].Key + 1; i <= t[k + 1].Key; i++) r.Data[i] = (p[t[k + 1].Key] - p[t[k].Key]) / p[t[k].Key] * 100;
@@ -276,8 +277,9 @@ namespace Easychart.Finance
 
         private FormulaData Marks(double N, int Kind)
         {
-            FormulaData r = new FormulaData(CLOSE.Length);
-            foreach (KeyValuePair<int, int> t in Turns(N)) if (t.Value == Kind) r.Data[t.Key] = 1;
+            double[] p = CLOSE.Data;
+            FormulaData r = new FormulaData(p.Length);
+            foreach (KeyValuePair<int, int> t in Turns(p, N)) if (t.Value == Kind) r.Data[t.Key] = 1;
             return r;
         }
 
@@ -290,7 +292,7 @@ namespace Easychart.Finance
         {
             double[] p = CLOSE.Data;
             List<int> seen = new List<int>();
-            List<KeyValuePair<int, int>> t = Turns(N);
+            List<KeyValuePair<int, int>> t = Turns(p, N);
             FormulaData r = New(p.Length);
             for (int i = 0, k = 0; i < p.Length; i++)
             {

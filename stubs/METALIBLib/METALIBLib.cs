@@ -115,6 +115,23 @@ namespace METALIBLib
             return Securities.FirstOrDefault(e => FileOf(e) == sFullPath);
         }
 
+        // Find and FindByFile for a security that must be there: else the SecurityNotFound error.
+        public SecurityEntry Get(string sSymbol)
+        {
+            SecurityEntry e = Find(sSymbol);
+            if (e == null)
+                throw Errors.Raise(Errors.SecurityNotFound, "No such security: " + sSymbol);
+            return e;
+        }
+
+        public SecurityEntry GetByFile(string sFullPath, string sAsGiven)
+        {
+            SecurityEntry e = FindByFile(sFullPath);
+            if (e == null)
+                throw Errors.Raise(Errors.SecurityNotFound, "No such security file: " + sAsGiven);
+            return e;
+        }
+
         public static List<Bar> ReadBars(string sFile)
         {
             var bars = new List<Bar>();
@@ -234,9 +251,7 @@ namespace METALIBLib
         {
             if (mFolder == null)
                 throw Errors.Raise(Errors.NoSecurities, "No directory open");
-            SecurityEntry e = mFolder.Find(sSymbol);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security: " + sSymbol);
+            SecurityEntry e = mFolder.Get(sSymbol);
             OpenSecurity(e);
         }
 
@@ -249,9 +264,7 @@ namespace METALIBLib
                 CloseDirectory();
                 mFolder = Folder.Load(sDir);
             }
-            SecurityEntry e = mFolder.FindByFile(sFile);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security file: " + sFilename);
+            SecurityEntry e = mFolder.GetByFile(sFile, sFilename);
             OpenSecurity(e);
         }
 
@@ -395,9 +408,7 @@ namespace METALIBLib
         public void OpenSecurityBySymbol(string sSymbol)
         {
             RequireFolder();
-            SecurityEntry e = mFolder.Find(sSymbol);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security: " + sSymbol);
+            SecurityEntry e = mFolder.Get(sSymbol);
             OpenSecurity(e);
         }
 
@@ -406,9 +417,7 @@ namespace METALIBLib
             string sFile = Folder.Normalize(sFilename);
             string sDir = Path.GetDirectoryName(sFile);
             if (mFolder == null || mFolder.Path != sDir) OpenDirectory(sDir);
-            SecurityEntry e = mFolder.FindByFile(sFile);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security file: " + sFilename);
+            SecurityEntry e = mFolder.GetByFile(sFile, sFilename);
             OpenSecurity(e);
         }
 
@@ -430,9 +439,7 @@ namespace METALIBLib
         public void DeleteSecurity(string sSymbol)
         {
             RequireFolder();
-            SecurityEntry e = mFolder.Find(sSymbol);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security: " + sSymbol);
+            SecurityEntry e = mFolder.Get(sSymbol);
             Delete(e);
         }
 
@@ -451,9 +458,7 @@ namespace METALIBLib
         public void ChangeSecurityRecord(string sSymbol, string sNewName, string sNewSymbol)
         {
             RequireFolder();
-            SecurityEntry e = mFolder.Find(sSymbol);
-            if (e == null)
-                throw Errors.Raise(Errors.SecurityNotFound, "No such security: " + sSymbol);
+            SecurityEntry e = mFolder.Get(sSymbol);
             if (sNewSymbol != "-1")
             {
                 SecurityEntry other = mFolder.Find(sNewSymbol);
@@ -514,7 +519,10 @@ namespace METALIBLib
         public void Sort()
         {
             RequireSecurity();
-            mBars = mBars.OrderBy(b => b.Date).ThenBy(b => b.Time).ToList();
+            List<Bar> sorted = mBars.OrderBy(b => b.Date).ThenBy(b => b.Time).ToList();
+            // Records appended in order are in the file already.
+            if (sorted.SequenceEqual(mBars)) return;
+            mBars = sorted;
             Folder.WriteBars(mFolder.FileOf(mSecurity), mBars);
         }
 

@@ -1,5 +1,3 @@
-Imports System.Net.Sockets
-
 ' The updater's jobs, run from just behind its subscription check: what Sub Main sets is set, frmMain is made and shown,
 ' and ProcessCmdLine reads the command line given; the stand-in server serves the day's files through http_proxy.
 Public Class JobTests
@@ -29,22 +27,7 @@ Public Class JobTests
         Next
         File.WriteAllLines(msApp & "fendadex.ini", {"[General]", "DDLPath=" & msDDLPath})
 
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim nPort As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        mServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VendorServer.exe") & """ " &
-                                nPort & " """ & msSite & """ """ & sRoot & "received.txt""") With {.UseShellExecute = False})
-        For i As Integer = 1 To 100
-            Try
-                Using c As New TcpClient("127.0.0.1", nPort)
-                End Using
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & nPort)
+        mServer = StartVendorServer(msSite, sRoot & "received.txt", 0)
 
         ' What Sub Main sets before its check; the relative paths need the application folder as current directory.
         Environment.CurrentDirectory = msApp

@@ -1,4 +1,3 @@
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 
 ' The admin jobs that publish to the vendor's SQL Server, behind the licence check in admin mode: the server's catalogs
@@ -24,23 +23,7 @@ Public Class AdminJobTests
         mMain.GetField("gsPTNewServercon").SetValue(Nothing, msRemote)
         mMain.GetField("gbAdminMode").SetValue(Nothing, True)
 
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim nPort As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Directory.CreateDirectory(msRoot & "site")
-        mServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VendorServer.exe") & """ " &
-                                nPort & " """ & msRoot & "site"" """ & msRoot & "received.txt""") With {.UseShellExecute = False})
-        For i As Integer = 1 To 100
-            Try
-                Using c As New TcpClient("127.0.0.1", nPort)
-                End Using
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & nPort)
+        mServer = StartVendorServer(msRoot & "site", msRoot & "received.txt", 0)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,4 +1,3 @@
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 
 ' The intraday jobs behind the licence check: ticks downloaded from the SOAP service (VendorServer answering from the
@@ -31,22 +30,8 @@ Public Class IntradayTests
         mMain.GetField("gsIntraday").SetValue(Nothing, msApp & "NSEIntra")
         File.WriteAllText(msApp & "site/marketdata/idtiming.txt", "09:05;09:10;15:30")
 
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim nPort As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        mServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VendorServer.exe") & """ " &
-                                nPort & " """ & msApp & "site"" """ & msApp & "received.txt""") With {.UseShellExecute = False})
-        For i As Integer = 1 To 100
-            Try
-                Using c As New TcpClient("127.0.0.1", nPort)
-                End Using
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & nPort)
+        Dim nPort As Integer
+        mServer = StartVendorServer(msApp & "site", msApp & "received.txt", nPort)
         Dim settings As Configuration.ApplicationSettingsBase = GetType(IxneRen.frmMain).Assembly.GetType("IxneRen.My.MySettings").GetProperty("Default").GetValue(Nothing)
         settings("IxneRen_com_briverel_www_Service") = "http://127.0.0.1:" & nPort & "/Service.asmx"
 

@@ -25,7 +25,6 @@ namespace Easychart.Finance.Win
         private bool needData, needAreas, needBind, needSkin, binding;
         private string areaPercent = "";
         private int stockBars = 200;
-        private StockRenderType stockRenderType = StockRenderType.Candle;
         private ScaleType scaleType = ScaleType.Normal;
         private DateTime startTime, endTime;
         private bool showCrossCursor, showStatistic, showIndicatorValues, showOverlayValues = true, intradayChart;
@@ -46,7 +45,7 @@ namespace Easychart.Finance.Win
             {
                 if (binding) return;
                 // A formula added to or removed from a shown area stays in DefaultFormulas.
-                if (sender is FormulaArea) defaultFormulas = AreasToString();
+                if (sender is FormulaArea) defaultFormulas = chart.AreasToString();
                 Redraw();
             };
         }
@@ -96,7 +95,7 @@ namespace Easychart.Finance.Win
         public bool IsDragging { get; private set; }
         /// <summary>How many bars are shown, the last ones up to EndTime; int.MaxValue shows them all.</summary>
         public int StockBars { get { return stockBars; } set { Set(ref stockBars, value); } }
-        public StockRenderType StockRenderType { get { return stockRenderType; } set { Set(ref stockRenderType, value); } }
+        public StockRenderType StockRenderType { get { return chart.StockRenderType; } set { chart.StockRenderType = value; Redraw(); } }
         public ScaleType ScaleType { get { return scaleType; } set { Set(ref scaleType, value); } }
         /// <summary>When set, the first bar shown.</summary>
         public DateTime StartTime { get { return startTime; } set { Set(ref startTime, value); } }
@@ -201,15 +200,8 @@ namespace Easychart.Finance.Win
         {
             EnsureBound();
             chart.Areas.Remove(Area);
-            defaultFormulas = AreasToString();
+            defaultFormulas = chart.AreasToString();
             Redraw();
-        }
-
-        private string AreasToString()
-        {
-            string[] areas = new string[chart.Areas.Count];
-            for (int i = 0; i < areas.Length; i++) areas[i] = chart.Areas[i].FormulaToString('#');
-            return string.Join(";", areas);
         }
 
         /// <summary>Fetches the data, builds the areas, runs their formulas and applies the skin, as far as something changed.</summary>
@@ -300,7 +292,6 @@ namespace Easychart.Finance.Win
                 start = 0;
                 while (start < end && dates[start] < StartTime.ToOADate()) start++;
             }
-            chart.StockRenderType = StockRenderType;
             bool log = ScaleType == ScaleType.Logarithm || ScaleType == ScaleType.Logarithmic || ScaleType == ScaleType.ArithmeticLogarithm;
             chart.Render(g, ClientRectangle, start, end, AreaPercent, log, currentSkin, PriceLabelFormat, ShowOverlayValues, ShowIndicatorValues, IntradayChart);
 

@@ -289,14 +289,14 @@ namespace Easychart.Finance
                     FormulaData o = (FormulaData)fd.RenderArgs[0], h = (FormulaData)fd.RenderArgs[1], l = (FormulaData)fd.RenderArgs[2], c = (FormulaData)fd.RenderArgs[3];
                     if (Chart.StockRenderType == StockRenderType.Line) { RenderLine(g, Chart, c, pen, Start, End); return; }
                     bool mono = fd.Attrs.Contains("MONOSTOCK");
-                    for (int i = Start; i <= End; i++)
-                    {
-                        if (!Finite(fd.At(i)) || !Finite(h.At(i)) || !Finite(l.At(i))) continue;
-                        float x = Chart.X(i);
-                        bool up = c.At(i) >= o.At(i);
-                        Color col = mono ? pen.Color : up ? Color.Green : Color.Red;
-                        using (Pen p = new Pen(col))
+                    using (Pen upPen = new Pen(mono ? pen.Color : Color.Green), downPen = new Pen(mono ? pen.Color : Color.Red))
+                    using (Brush upBrush = new SolidBrush(upPen.Color), downBrush = new SolidBrush(downPen.Color))
+                        for (int i = Start; i <= End; i++)
                         {
+                            if (!Finite(fd.At(i)) || !Finite(h.At(i)) || !Finite(l.At(i))) continue;
+                            float x = Chart.X(i);
+                            bool up = c.At(i) >= o.At(i);
+                            Pen p = up ? upPen : downPen;
                             g.DrawLine(p, x, Y(h.At(i)), x, Y(l.At(i)));
                             if (Chart.StockRenderType == StockRenderType.Bar)
                             {
@@ -306,10 +306,9 @@ namespace Easychart.Finance
                             else
                             {
                                 float top = Y(Math.Max(o.At(i), c.At(i))), bottom = Y(Math.Min(o.At(i), c.At(i)));
-                                using (Brush b = new SolidBrush(col)) g.FillRectangle(b, x - barWidth / 2, top, barWidth, Math.Max(1, bottom - top));
+                                g.FillRectangle(up ? upBrush : downBrush, x - barWidth / 2, top, barWidth, Math.Max(1, bottom - top));
                             }
                         }
-                    }
                     return;
                 case FormulaRenderType.StickLine:
                     for (int i = Start; i <= End; i++)

@@ -53,7 +53,7 @@ namespace Easychart.Finance
         public int CurrentYAxisWidth = 60;
         public StockRenderType StockRenderType = StockRenderType.Candle;
         // The bars drawn last and the width of each.
-        internal int StartBar, EndBar;
+        internal int StartBar;
         internal float BarWidth = 1;
         private Rectangle plot;
 
@@ -66,6 +66,14 @@ namespace Easychart.Finance
         internal void OnChanged(object Sender = null) { if (Changed != null) Changed(Sender ?? this, EventArgs.Empty); }
 
         public FormulaArea this[int Index] { get { return Areas[Index]; } }
+
+        /// <summary>Each area's formulas as FormulaToString('#') gives them, the areas joined with ";".</summary>
+        internal string AreasToString()
+        {
+            string[] areas = new string[Areas.Count];
+            for (int i = 0; i < areas.Length; i++) areas[i] = Areas[i].FormulaToString('#');
+            return string.Join(";", areas);
+        }
 
         /// <summary>The area of that name, without regard to case; null if none.</summary>
         public FormulaArea this[string Name]
@@ -119,7 +127,6 @@ namespace Easychart.Finance
             string PriceLabelFormat, bool ShowOverlayValues, bool ShowIndicatorValues, bool Intraday)
         {
             StartBar = Start;
-            EndBar = End;
             g.Clear(Skin.BackColor);
             if (Areas.Count == 0) return;
             string[] parts = (AreaPercent ?? "").Split(';');

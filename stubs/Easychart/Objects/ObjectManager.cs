@@ -276,9 +276,7 @@ namespace Easychart.Finance.Objects
             XmlElement root = doc.CreateElement("Chart");
             doc.AppendChild(root);
             FormulaChart chart = Canvas.Chart;
-            string[] areas = new string[chart.Areas.Count];
-            for (int i = 0; i < areas.Length; i++) areas[i] = chart.Areas[i].FormulaToString('#');
-            root.SetAttribute("Indicators", string.Join(";", areas));
+            root.SetAttribute("Indicators", chart.AreasToString());
             root.SetAttribute("AreaPercent", Canvas.AreaPercent);
             root.SetAttribute("Skin", Canvas.Skin);
             root.SetAttribute("StockRenderType", Canvas.StockRenderType.ToString());
