@@ -111,10 +111,10 @@ Public Class PivotPointPerformance
         bFirstFile = True
 
         li.SubItems(8).Text = "No Trade"
-        mlIntraday.OpenDirectory(Main.gsIntraday)
         ' This stays in force for the rest of the function. Err is checked only after opening the
         ' symbol and seeking, so later reader errors pass silently.
         On Error Resume Next
+        mlIntraday.OpenDirectory(Main.gsIntraday)
         mlIntraday.OpenSecurityBySymbol(sScripName)
         If Err.Number <> 0 Then
             li.SubItems(8).Text = "N: Err"

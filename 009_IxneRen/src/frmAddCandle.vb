@@ -70,6 +70,7 @@ Public Class frmAddCandle
         loWriter.CloseSecurity()
         loWriter.CloseDirectory()
         loWriter = Nothing
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
 
     End Sub

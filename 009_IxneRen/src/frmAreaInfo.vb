@@ -238,6 +238,7 @@ Public Class frmAreaInfo
       chart.DefaultFormulas = General.GetKeyValue("DefaultFormulas", "")
       chart.AreaPercent = General.GetKeyValue("AreaPercent", "")
       chart.NeedRedraw()
+      Me.DialogResult = System.Windows.Forms.DialogResult.OK
       Me.Hide()
    End Sub
 

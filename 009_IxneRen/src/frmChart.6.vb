@@ -348,7 +348,7 @@ Partial Public Class frmChart
         ' FileSystemWatcher1 is created only on OS major version 5 or later.
         If os.Version.Major >= 5 Then
             FileSystemWatcher1 = New System.IO.FileSystemWatcher
-            FileSystemWatcher1.Path = sFilename
+            FileSystemWatcher1.Path = System.IO.Path.GetFullPath(sFilename)
             SecurityFilename = System.IO.Path.GetFileName(CType(dmMeta, MSDataManager).LookupDataFile(SecuritySymbol, Nothing))
             ' The filter is the security's own data file name, so changes to other files in the
             ' directory raise no events.

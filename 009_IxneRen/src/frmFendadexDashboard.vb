@@ -5,6 +5,10 @@ Public Class frmFendadexDashboard
         Dispose()
     End Sub
 
+    Private Sub frmFendadexDashboard_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        gfrmFendadexDashboard = Nothing
+    End Sub
+
     Private Sub frmFendadexDashboard_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim arrstr As Object
         General.FillStockGroups(arrstr)

@@ -9,7 +9,7 @@ Public Class frmImageSelect
         iIndex = 0
         For Each sFile In files
             If sFile.ToUpper.IndexOf(".GIF") <> -1 Then
-                ImageList1.Images.Add(New Bitmap(sFile))
+                ImageList1.Images.Add(New Bitmap(System.IO.Path.GetFullPath(sFile)))
                 ImageCombo1.Items.Add(New ComboBoxImageItem(System.IO.Path.GetFileNameWithoutExtension(sFile), iIndex, System.IO.Path.GetFileName(sFile)))
                 ' Counts only the added GIFs, so each item's image index matches the position of
                 ' its bitmap in ImageList1.

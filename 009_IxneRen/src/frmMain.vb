@@ -21,6 +21,8 @@ Public Class frmMain
         mnuComment.Enabled = False
         mnuAdmin.Visible = gbAdminMode
         mnuOBOS.Visible = gbAdminMode : mnuStochastics.Visible = gbAdminMode
+        ' The stock intraday download is for an active intraday subscription, which the window checks again.
+        mnuDownloadIntraDB.Enabled = (GetKeyValue("IntradayActive", "") = "1")
         AddScannersToMenu()
     End Sub
 

@@ -942,14 +942,15 @@ Public Class frmPraticalSheet
 
     Private Sub frmPraticalSheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The Line boxes sit at x = 908. The narrower 911 width leaves them off the visible area
-        ' outside admin mode.
+        ' outside admin mode. Both widths grow as the controls were scaled for the font.
+        Dim dScale As Double = Me.CurrentAutoScaleDimensions.Width / 6
         If gbAdminMode Then
             Me.txtLine1.Visible = True
             Me.txtLine2.Visible = True
             Me.txtLine3.Visible = True
-            Me.Size = New Drawing.Size(1230, Me.Size.Height)
+            Me.Size = New Drawing.Size(1230 * dScale, Me.Size.Height)
         Else
-            Me.Size = New Drawing.Size(911, Me.Size.Height)
+            Me.Size = New Drawing.Size(911 * dScale, Me.Size.Height)
         End If
     End Sub
 

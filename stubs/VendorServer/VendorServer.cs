@@ -2,6 +2,8 @@
 // the SOAP service of intraday data): the HTTP proxy that http_proxy=http://127.0.0.1:PORT names, so every call arrives
 // here whatever host its URL names (and the SOAP URL http://127.0.0.1:PORT/Service.asmx reaches it directly).
 // Usage: VendorServer.exe <port> <folder of served files> <file that keeps what is sent>
+// The mobile-number registry writes MobileNumbers of the SqlClient stand-in's remote_data catalog, in the folder that
+// SQLSERVER_FOLDER names, else in the program's SqlServer folder (out/app/SqlServer beside out/server).
 using System;
 using System.Data;
 using System.IO;
@@ -12,6 +14,7 @@ using System.Net.Sockets;
 using System.Text;
 using System.Threading;
 using System.Xml.Linq;
+using Mono.Data.Sqlite;
 
 static class VendorServer
 {
@@ -104,6 +107,7 @@ static class VendorServer
         if (page == "send.aspx" || page == "addmobilenumber.asp" || page.EndsWith("assistdownloaded.asp"))
         {
             Keep(method, url, body);
+            if (page == "addmobilenumber.asp") Register(url);
             return Text("OK");
         }
         if (page == "fendadexused" && method == "POST")
@@ -193,6 +197,25 @@ static class VendorServer
         XNamespace envelope = "http://schemas.xmlsoap.org/soap/envelope/";
         return Text("<?xml version=\"1.0\" encoding=\"utf-8\"?>" + new XElement(envelope + "Envelope",
             new XAttribute(XNamespace.Xmlns + "soap", envelope), new XElement(envelope + "Body", response)), "text/xml; charset=utf-8");
+    }
+
+    // The registry's page: op=1 adds the number mn with the user name un to MobileNumbers, op=0 removes the number.
+    static void Register(Uri url)
+    {
+        var query = url.Query.TrimStart('?').Split('&').Select(p => p.Split(new[] { '=' }, 2))
+            .ToDictionary(p => p[0], p => p.Length > 1 ? Uri.UnescapeDataString(p[1]) : "");
+        string folder = Environment.GetEnvironmentVariable("SQLSERVER_FOLDER");
+        if (string.IsNullOrEmpty(folder)) folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "app", "SqlServer");
+        using (var con = new SqliteConnection("Data Source=" + Path.Combine(folder, "remote_data.db") + ";Version=3;"))
+        using (SqliteCommand cmd = con.CreateCommand())
+        {
+            con.Open();
+            cmd.CommandText = query["op"] == "1" ? "INSERT INTO MobileNumbers (MobileNumber, Username) VALUES (@mn, @un)"
+                : "DELETE FROM MobileNumbers WHERE MobileNumber = @mn";
+            cmd.Parameters.AddWithValue("@mn", query["mn"]);
+            cmd.Parameters.AddWithValue("@un", query["un"]);
+            cmd.ExecuteNonQuery();
+        }
     }
 
     static void Keep(string method, Uri url, byte[] body)

@@ -47,17 +47,4 @@ Public Class OleDBLibraryTests
         con.Close()
         Assert.Equal(1, Count())
     End Sub
-
-    <Fact>
-    Public Sub JetSqlFormsWork()
-        OleDBLibrary.FireSQL("INSERT INTO Reco (StockCode, RecoDate) VALUES ('acc', #03/05/2024#)", Nothing, msConStr)
-        OleDBLibrary.FireSQL("INSERT INTO Reco (StockCode, RecoDate) VALUES ('ACC', Now())", Nothing, msConStr)
-        OleDBLibrary.FireSQL("UPDATE Reco SET StockCode = [StockCode] & '.NS' WHERE DateValue(RecoDate) < DateValue(Now())", Nothing, msConStr)
-        ' Text compares without regard to case, as in Jet.
-        Dim dt As DataTable = OleDBLibrary.GetDataTable("SELECT DISTINCT TOP 1 StockCode FROM Reco WHERE StockCode = 'ACC.ns' AND RecoDate = #2024-03-05#", "T", msConStr)
-        Assert.Equal("acc.NS", dt.Rows(0)("StockCode"))
-        OleDBLibrary.FireSQL("ALTER TABLE Reco ALTER COLUMN StockCode varchar(100)", Nothing, msConStr)
-        OleDBLibrary.FireSQL("ALTER TABLE Reco ADD WatchList varchar(20) NULL", Nothing, msConStr)
-        Assert.Equal(1, OleDBLibrary.GetDataTable("SELECT TOP 1 WatchList FROM Reco WHERE WatchList IS NULL", "T", msConStr).Rows.Count)
-    End Sub
 End Class

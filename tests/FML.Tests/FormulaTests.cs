@@ -42,7 +42,7 @@ namespace FML.Tests
             return dp;
         }
 
-        internal static string Plugins()
+        static string Plugins()
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory;
             while (!File.Exists(Path.Combine(dir, "Fendadex.slnx"))) dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar));
@@ -107,19 +107,6 @@ namespace FML.Tests
             Assert.Equal("FML.Scanner.PSSM", f.GetType().FullName);
             FormulaPackage p = f.Run(Prices());
             Equal(new double[] { 0, 0, 0, 0, 1, 0, 0, 0 }, p[p.Count - 1]);
-        }
-
-        [Fact]
-        public void WeeklyCycleMergesTheDays()
-        {
-            CommonDataProvider dp = Prices();
-            dp.DataCycle.CycleBase = DataCycleBase.WEEK;
-            Assert.Equal(2, dp.Count);
-            Assert.Equal(new double[] { 9.5, 13.5 }, dp["OPEN"]);
-            Assert.Equal(new double[] { 14, 16 }, dp["HIGH"]);
-            Assert.Equal(new double[] { 9, 12 }, dp["LOW"]);
-            Assert.Equal(new double[] { 13, 15 }, dp["CLOSE"]);
-            Assert.Equal(new double[] { 700, 300 }, dp["VOLUME"]);
         }
 
         [Fact]

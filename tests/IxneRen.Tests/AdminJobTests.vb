@@ -18,6 +18,8 @@ Public Class AdminJobTests
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlServer", sFile), msRoot & "SqlServer/" & sFile)
         Next
         Environment.SetEnvironmentVariable("SQLSERVER_FOLDER", msRoot & "SqlServer")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msRoot & "pa.pad")
+        mMain.GetField("gsConStr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msRoot & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
         msRemote = "Data Source=203.0.113.10\SQLEXPRESS;Initial Catalog=remote_data;User Id=sa;Password=YOUR_SQL_PASSWORD;"
         mMain.GetField("gsINIPath").SetValue(Nothing, msRoot)
         mMain.GetField("gsPTNewServercon").SetValue(Nothing, msRemote)
@@ -36,8 +38,9 @@ Public Class AdminJobTests
         Return frm.Controls.Find(sName, True)(0)
     End Function
 
-    ' Clicks a button of a shown form; each message box it raises is answered Yes/OK and its text returned.
-    Private Shared Function Click(frm As Form, sButton As String) As List(Of String)
+    ' Clicks a button of a shown form; each message box it raises is answered Yes/OK and its text returned, and a
+    ' registration dialog it opens registers sMobile.
+    Private Shared Function Click(frm As Form, sButton As String, Optional sMobile As String = "") As List(Of String)
         Dim msgs As New List(Of String)
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
@@ -46,6 +49,10 @@ Public Class AdminJobTests
                                      If fMsg IsNot Nothing AndAlso f.Visible Then
                                          msgs.Add(CStr(fMsg.GetValue(f)))
                                          f.DialogResult = DialogResult.Yes
+                                     ElseIf TypeOf f Is IxneRen.frmRegisterIDSP AndAlso f.Modal AndAlso sMobile <> "" Then
+                                         CType(Ctl(f, "txtMobile"), Control).Text = sMobile
+                                         sMobile = ""
+                                         f.BeginInvoke(Sub() CType(Ctl(f, "cmdRegister"), Button).PerformClick())
                                      End If
                                  Next
                              End Sub
@@ -61,7 +68,22 @@ Public Class AdminJobTests
 
     <Fact>
     Public Sub PickIsPublishedTextedToEachRegisteredNumberAndEditedAgain()
-        BELRATO.SQLDbLibrary.FireSQL("INSERT INTO MobileNumbers (MobileNumber, Username) VALUES ('9800000001', 'ravi'), ('', 'blank'), ('9800000002', 'asha')", Nothing, msRemote)
+        ' Numbers reach MobileNumbers through the registry page: a user registers 9800000009, takes it off again and
+        ' registers 9800000001; the admin adds 9800000002. A blank number, which the page never sends, is skipped.
+        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO KeyValue ([Key], KeyValue) VALUES ('UN', 'ravi')", Nothing, CStr(mMain.GetField("gsConStr").GetValue(Nothing)))
+        For Each sMobile As String In {"9800000009", "", "9800000001"}
+            Using frm As New IxneRen.frmRegisterIDSP
+                frm.Show()
+                If sMobile <> "" Then CType(Ctl(frm, "txtMobile"), Control).Text = sMobile
+                Click(frm, "cmdRegister")
+            End Using
+        Next
+        BELRATO.SQLDbLibrary.FireSQL("INSERT INTO MobileNumbers (MobileNumber, Username) VALUES ('', 'blank')", Nothing, msRemote)
+        Using frm As New IxneRen.frmRegisteredMobileNumbers
+            frm.Show()
+            Click(frm, "cmdRegister", "9800000002")
+            Assert.Equal({"9800000001,ravi", ",blank", "9800000002,ravi"}, CType(Ctl(frm, "lvMobiles"), ListView).Items.Cast(Of ListViewItem).Select(Function(it) it.Text & "," & it.SubItems(1).Text))
+        End Using
 
         Using frm As New IxneRen.frmUpdateIntraStockPicksDetail
             frm.Init("")
@@ -79,7 +101,7 @@ Public Class AdminJobTests
         Assert.Equal("1,20240305,10:15,Nifty Future (Near Month),Buy Invitation,5000-5010,4980,,,,",
                      Rows("SELECT * FROM IntraCashPicks", msRemote))
         ' One SMS a registered number; the blank one is skipped.
-        Dim sends As String() = File.ReadAllLines(msRoot & "received.txt")
+        Dim sends As String() = File.ReadAllLines(msRoot & "received.txt").Where(Function(s) s.Contains("/send.aspx?")).ToArray()
         Assert.Equal(2, sends.Length)
         For Each sNumber As String In {"9800000001", "9800000002"}
             Assert.Contains(sends, Function(s) s.Contains("/send.aspx?") AndAlso s.Contains("numbers=" & sNumber & "&message=Nifty%20Future%20(Near%20Month)=BUY.Price%20Range=5000-5010."))
@@ -94,7 +116,7 @@ Public Class AdminJobTests
             Assert.Equal({"Sent to clients."}, Click(frm, "cmdSave"))
         End Using
         Assert.Equal("BUY,4990", Rows("SELECT StockView, StopLoss FROM IntraCashPicks", msRemote))
-        Assert.Equal(2, File.ReadAllLines(msRoot & "received.txt").Length)
+        Assert.Equal(2, File.ReadAllLines(msRoot & "received.txt").Count(Function(s) s.Contains("/send.aspx?")))
     End Sub
 
     <Fact>

@@ -73,9 +73,12 @@ Public Class AssistJobTests
         Return messages
     End Function
 
+    Private Function Item(sItem As String) As ToolStripItem
+        Return CType(GetType(IxneRen.frmMain).GetProperty(sItem, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mfrmMain), ToolStripItem)
+    End Function
+
     Private Function Menu(sItem As String, job As Action(Of Form)) As List(Of String)
-        Dim item As ToolStripItem = CType(GetType(IxneRen.frmMain).GetProperty(sItem, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mfrmMain), ToolStripItem)
-        Return Modal(Sub() item.PerformClick(), job)
+        Return Modal(Sub() Item(sItem).PerformClick(), job)
     End Function
 
     Private Shared Function Ctl(frm As Form, sName As String) As Object
@@ -101,6 +104,50 @@ Public Class AssistJobTests
         Dim sSaved As String = String.Join(",", BELRATO.OLEDBLibrary.GetDataTable("SELECT GroupName, StockCode, ClosingPrice, S2, S1, PivotPoint, R1, R2, CMPDate FROM PivotPoints", "T",
                                                                                  CStr(mMain.GetField("gsPPConstr").GetValue(Nothing))).Rows(0).ItemArray)
         Assert.Equal("FNO,ACC,100,80,90,100,110,120," & Format(Now, "dd.MM.yyyy"), sSaved)
+    End Sub
+
+    <Fact>
+    Public Sub PivotPointPerformanceReplaysTheDaysIntradayBarsAgainstTheSavedView()
+        ' Saved for 05.03.2024: close 100 under pivot 102, a buy view at 102 with stop S1 98 and targets R1 105, R2 108.
+        BELRATO.OLEDBLibrary.FireSQL("INSERT INTO PivotPoints (GroupName, StockCode, StockName, ClosingPrice, PivotPoint, S1, S2, R1, R2, CMPDate) VALUES ('FNO', 'ACC', 'ACC LTD', 100, 102, 98, 95, 105, 108, '05.03.2024')", ,
+                                     CStr(mMain.GetField("gsPPConstr").GetValue(Nothing)))
+        ' The day's bars close 101 at 09:30, 103 at 10:00 (over 102: bought), 104 at 10:30 and 106 at 11:00 (over R1 105).
+        Dim w As New METALIBLib.MLWriter
+        w.CreateDirectoryEx(msApp & "NSEIntra", False)
+        w.AppendSecurity("ACC", "ACC LTD", METALIBLib.PERIODICITY.Intraday)
+        w.AppendDataRec(20240304, 153000, 99, 101, 98, 100, 500, 0)
+        For Each sBar As String In {"93000,101", "100000,103", "103000,104", "110000,106"}
+            Dim v As String() = sBar.Split(","c)
+            w.AppendDataRec(20240305, CInt(v(0)), CSng(v(1)), CSng(v(1)), CSng(v(1)), CSng(v(1)), 100, 0)
+        Next
+        w.CloseSecurity()
+        w.CloseDirectory()
+
+        Dim sRows As String = Nothing
+        Menu("mnuPivotPointPerformance", Sub(frm)
+                                             CType(Ctl(frm, "txtFirstDate"), Control).Text = "05.03.2024"
+                                             CType(Ctl(frm, "cboGroups"), ComboBox).SelectedIndex = 0
+                                             CType(Ctl(frm, "cmdLoad"), Button).PerformClick()
+                                             ' First on an intraday folder that holds no data.
+                                             mMain.GetField("gsIntraday").SetValue(Nothing, msApp & "Data")
+                                             CType(Ctl(frm, "cmdCalcPerformance"), Button).PerformClick()
+                                             sRows = Rows(CType(Ctl(frm, "lvGroupItems"), ListView)) & "|"
+                                             mMain.GetField("gsIntraday").SetValue(Nothing, msApp & "NSEIntra")
+                                             CType(Ctl(frm, "cmdCalcPerformance"), Button).PerformClick()
+                                             sRows &= Rows(CType(Ctl(frm, "lvGroupItems"), ListView))
+                                         End Sub)
+
+        Assert.Equal("ACC,ACC LTD,100,B,102,98,105,108,N: Err,,,,,|ACC,ACC LTD,100,B,102,98,105,108,Y,103,10:00,C T1,106,11:00", sRows)
+    End Sub
+
+    <Fact>
+    Public Sub DashboardOpensAgainAfterItIsClosed()
+        Item("mnuDashboard").PerformClick()
+        CType(Ctl(mfrmMain.MdiChildren.OfType(Of IxneRen.frmFendadexDashboard).Single(), "cmdClose"), Button).PerformClick()
+        Item("mnuDashboard").PerformClick()
+        Dim frm As Form = mfrmMain.MdiChildren.OfType(Of IxneRen.frmFendadexDashboard).Single()
+        CType(Ctl(frm, "cboGroups"), ComboBox).SelectedIndex = 0
+        Assert.StartsWith("ACC,ACC LTD,100.00,", Rows(CType(Ctl(frm, "lvStocks"), ListView)))
     End Sub
 
     <Fact>

@@ -137,11 +137,15 @@ Public Class ChartJobTests
     <Fact>
     Public Sub IndicatorsGoOnFromTheMenusAndComeOffInTheIndicatorsDialog()
         Dim frm As IxneRen.frmChart = OpenChart("ACC")
+        Click(frm, "mnuRestoreDefaultView")
 
         WithDialogs(Sub() Click(frm, "mnuAddSMA"), Sub(d) Type(d, "3"))
         WithDialogs(Sub() Click(frm, "mnuAddAdx"), Sub(d) Type(d, "14"))
         ' The overlay stays on the price area when an indicator takes an area of its own.
         Assert.Equal("ADX(14);RSI(9,1)#RSI(14,2);MAIN#EMA(5)#MA(3);VOL", Areas(frm))
+        ' Each area keeps its height: the price area its six shares, the new area an indicator's one.
+        frm.chart.Refresh()
+        Assert.Equal({1, 1, 6, 1}, frm.chart.Chart.Areas.Cast(Of FormulaArea).Select(Function(a) CInt(a.Rect.Height * 9 / frm.chart.Height)))
         Assert.Equal(129.0, Last(frm, "FML.MAIN", 2))
 
         ' The Indicators dialog takes off the indicator chosen in an area, not its neighbour.
@@ -160,23 +164,31 @@ Public Class ChartJobTests
     Public Sub DrawnTrendLineIsSavedInTheLayoutAndComesBackWithTheChart()
         Dim frm As IxneRen.frmChart = OpenChart("ACC")
         frm.chart.Refresh()
-        frm.Draw_TrendLine()
         Dim onMouse As Func(Of String, Object) = Function(s) GetType(Control).GetMethod(s, BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim main As System.Drawing.Rectangle = frm.chart.Chart("FML.MAIN").Rect
-        For Each sEvent As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
-            Dim x As Integer = main.Left + If(sEvent = "OnMouseDown", 20, 120)
-            CType(onMouse(sEvent), MethodInfo).Invoke(frm.chart, {New MouseEventArgs(MouseButtons.Left, 1, x, main.Top + 30, 0)})
-        Next
+        Dim draw As Action = Sub()
+                                 For Each sEvent As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                                     Dim x As Integer = main.Left + If(sEvent = "OnMouseDown", 20, 120)
+                                     CType(onMouse(sEvent), MethodInfo).Invoke(frm.chart, {New MouseEventArgs(MouseButtons.Left, 1, x, main.Top + 30, 0)})
+                                 Next
+                             End Sub
+        frm.Draw_TrendLine()
+        draw()
+        ' Insert Image lists the program's Images folder, on the path Sub Main makes (a backslash after the folder).
+        mMain.GetField("gsINIPath").SetValue(Nothing, AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\")
+        WithDialogs(Sub() frm.InsertImage(), Sub(d) CType(Field(d, "ImageCombo1"), ComboBox).SelectedIndex = 0)
+        draw()
 
         Dim sLayout As String = msData & "/PASave/ACC.xml"
         Assert.Contains("Easychart.Finance.Objects.LineObject", File.ReadAllText(sLayout))
+        Assert.Contains("Easychart.Finance.Objects.ImageObject", File.ReadAllText(sLayout))
         frm.Close()
         frm = OpenChart("ACC")
         frm.chart.Refresh()
         Application.DoEvents()
         frm.GetType().GetMethod("LoadFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
         Dim manager As Object = Field(frm, "Manager")
-        Assert.Equal(1, CType(Field(manager, "Objects"), ICollection).Count)
+        Assert.Equal(2, CType(Field(manager, "Objects"), ICollection).Count)
     End Sub
 
     <Fact>
@@ -197,6 +209,7 @@ Public Class ChartJobTests
         r.SeekToDate("20240209")
         Assert.Equal({129.0, 131.0, 135.0}, {CDbl(r.dSeOpen), CDbl(r.dSeHigh), CDbl(r.dSeClose)})
         r.CloseDirectory()
+        Assert.True(mfrmMain.Enabled)
 
         WithDialogs(Sub() Click(frm, "mnuAddToFavourites"),
                     Sub(d)

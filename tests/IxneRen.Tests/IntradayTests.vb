@@ -92,10 +92,12 @@ Public Class IntradayTests
         Return String.Join(" | ", BELRATO.OleDBLibrary.GetDataTable(sSQL, "T", msIDConStr, con, 0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
     End Function
 
-    ' The historical tab of the download window fetches a day's ticks from the first tick time on.
+    ' The historical tab of the download window fetches a day's ticks from the first tick time on. Without an intraday
+    ' subscription (IntradayActive "1") the menu item can't be used, so the window is opened as the item opens it.
     Private Function Download(sDate As String) As Form
-        Click("mnuDownloadIntraDB")
-        Dim frm As Form = mfrmMain.MdiChildren.OfType(Of IxneRen.frmDownloadIntraDB).Single()
+        Assert.False(CType(mfrmMain.MainMenuStrip.Items("mnuIntraday"), ToolStripMenuItem).DropDownItems("mnuDownloadIntraDB").Enabled)
+        Dim frm As New IxneRen.frmDownloadIntraDB With {.MdiParent = mfrmMain}
+        frm.Show()
         CType(Ctl(frm, "TabControl1"), TabControl).SelectedIndex = 1
         CType(Ctl(frm, "txtDownloadDateFrom"), Control).Text = sDate
         CType(Ctl(frm, "txtDownloadDateTo"), Control).Text = sDate

@@ -1,6 +1,7 @@
 // Stand-in for Easychart.Finance.Win.ChartWinControl: keeps the chart settings the program sets, builds the areas from DefaultFormulas,
 // binds them to the symbol's data from the data manager, and draws them plainly; the drawing objects are drawn by the ObjectManager.
 using System;
+using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Printing;
 using System.Globalization;
@@ -22,7 +23,7 @@ namespace Easychart.Finance.Win
         private DataCycle currentDataCycle = DataCycle.Day;
         private DataManagerBase dataManager;
         private string symbol = "";
-        private bool needData, needAreas, needBind, needSkin, binding;
+        private bool needData, needAreas, needPercent, needBind, needSkin, binding;
         private string areaPercent = "";
         private int stockBars = 200;
         private ScaleType scaleType = ScaleType.Normal;
@@ -87,8 +88,16 @@ namespace Easychart.Finance.Win
             }
         }
 
-        /// <summary>The areas' shares of the height, in order ("1;1;6;1").</summary>
-        public string AreaPercent { get { return areaPercent; } set { Set(ref areaPercent, value ?? ""); } }
+        /// <summary>The areas' shares of the height, in order ("1;1;6;1"); each area keeps its share when areas come or go.</summary>
+        public string AreaPercent
+        {
+            get { return needAreas || needPercent ? areaPercent : chart.WeightsToString(); }
+            set
+            {
+                needPercent = true;
+                Set(ref areaPercent, value ?? "");
+            }
+        }
         public string FavoriteFormulas { get; set; } = "";
         /// <summary>While true, the mouse draws the ObjectManager's current object type.</summary>
         public bool Designing { get; set; }
@@ -241,6 +250,8 @@ namespace Easychart.Finance.Win
             if (needAreas)
             {
                 needAreas = false;
+                var shown = new List<FormulaArea>();
+                foreach (FormulaArea a in chart.Areas) shown.Add(a);
                 chart.Areas.Clear();
                 foreach (string area in defaultFormulas.Split(';'))
                 {
@@ -252,8 +263,17 @@ namespace Easychart.Finance.Win
                         }
                         catch (Exception) { }
                     if (a.Formulas.Count > 0) chart.Areas.Add(a);
+                    // An area shown before keeps its height; a new one gets an indicator's.
+                    FormulaArea old = shown.Find(o => o.FormulaToString('#') == a.FormulaToString('#'));
+                    if (old != null) a.Weight = old.Weight;
+                    shown.Remove(old);
                 }
                 needBind = needSkin = true;
+            }
+            if (needPercent)
+            {
+                needPercent = false;
+                chart.SetWeights(areaPercent);
             }
             foreach (FormulaArea a in chart.Areas)
                 if (needBind || a.Dirty) a.Bind(true);
@@ -293,7 +313,7 @@ namespace Easychart.Finance.Win
                 while (start < end && dates[start] < StartTime.ToOADate()) start++;
             }
             bool log = ScaleType == ScaleType.Logarithm || ScaleType == ScaleType.Logarithmic || ScaleType == ScaleType.ArithmeticLogarithm;
-            chart.Render(g, ClientRectangle, start, end, AreaPercent, log, currentSkin, PriceLabelFormat, ShowOverlayValues, ShowIndicatorValues, IntradayChart);
+            chart.Render(g, ClientRectangle, start, end, log, currentSkin, PriceLabelFormat, ShowOverlayValues, ShowIndicatorValues, IntradayChart);
 
             bool inside = ClientRectangle.Contains(cursor);
             if (WithCursor && inside)

@@ -75,6 +75,8 @@ namespace Easychart.Finance
         internal bool Log;
         // Set when the formulas change, until the area binds again.
         internal bool Dirty;
+        /// <summary>The area's share of the chart's height, against the other areas' (AreaPercent's "1;6;1").</summary>
+        internal double Weight = 1;
 
         public FormulaArea(FormulaChart Chart)
         {

@@ -119,24 +119,34 @@ namespace Easychart.Finance
             return h;
         }
 
+        /// <summary>Gives the areas, in order, the weights in AreaPercent ("1;1;6;1"); one without a weight gets 1.</summary>
+        internal void SetWeights(string AreaPercent)
+        {
+            string[] parts = (AreaPercent ?? "").Split(';');
+            for (int i = 0; i < Areas.Count; i++)
+                if (i >= parts.Length || !double.TryParse(parts[i], NumberStyles.Float, CultureInfo.InvariantCulture, out Areas[i].Weight) || Areas[i].Weight <= 0) Areas[i].Weight = 1;
+        }
+
+        /// <summary>The areas' weights in order, as AreaPercent gives them.</summary>
+        internal string WeightsToString()
+        {
+            string[] weights = new string[Areas.Count];
+            for (int i = 0; i < weights.Length; i++) weights[i] = Areas[i].Weight.ToString(CultureInfo.InvariantCulture);
+            return string.Join(";", weights);
+        }
+
         /// <summary>
-        /// Draws bars Start to End in Bounds: the areas share the height by the weights in AreaPercent ("1;1;6;1"),
+        /// Draws bars Start to End in Bounds: the areas share the height by their weights,
         /// dates under each area whose X axis is visible.
         /// </summary>
-        internal void Render(Graphics g, Rectangle Bounds, int Start, int End, string AreaPercent, bool Log, FormulaSkin Skin,
+        internal void Render(Graphics g, Rectangle Bounds, int Start, int End, bool Log, FormulaSkin Skin,
             string PriceLabelFormat, bool ShowOverlayValues, bool ShowIndicatorValues, bool Intraday)
         {
             StartBar = Start;
             g.Clear(Skin.BackColor);
             if (Areas.Count == 0) return;
-            string[] parts = (AreaPercent ?? "").Split(';');
-            double[] weights = new double[Areas.Count];
             double total = 0;
-            for (int i = 0; i < weights.Length; i++)
-            {
-                if (i >= parts.Length || !double.TryParse(parts[i], NumberStyles.Float, CultureInfo.InvariantCulture, out weights[i]) || weights[i] <= 0) weights[i] = 1;
-                total += weights[i];
-            }
+            foreach (FormulaArea a in Areas) total += a.Weight;
             double[] dates = DataProvider == null ? null : DataProvider["DATE"];
             float top = Bounds.Top;
             using (Font font = new Font(FontFamily.GenericSansSerif, 7.5f))
@@ -144,7 +154,7 @@ namespace Easychart.Finance
                 for (int i = 0; i < Areas.Count; i++)
                 {
                     FormulaArea a = Areas[i];
-                    float height = (float)(Bounds.Height * weights[i] / total);
+                    float height = (float)(Bounds.Height * a.Weight / total);
                     a.Rect = new Rectangle(Bounds.Left, (int)top, Bounds.Width, (int)height);
                     int left = a.AxisY.AxisPos == AxisPos.Left ? a.Rect.Left + CurrentYAxisWidth : a.Rect.Left;
                     a.Plot = new Rectangle(left, a.Rect.Top + 1, Math.Max(1, a.Rect.Width - CurrentYAxisWidth - 1), Math.Max(1, a.Rect.Height - (a.AxisX.Visible ? 16 : 2)));
