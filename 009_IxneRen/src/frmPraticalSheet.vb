@@ -942,7 +942,8 @@ Public Class frmPraticalSheet
 
     Private Sub frmPraticalSheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The Line boxes sit at x = 908. The narrower 911 width leaves them off the visible area
-        ' outside admin mode. Both widths grow as the controls were scaled for the font.
+        ' outside admin mode. Both widths grow as much as the controls were scaled for the font
+        ' (designed at 6 pixels a character).
         Dim dScale As Double = Me.CurrentAutoScaleDimensions.Width / 6
         If gbAdminMode Then
             Me.txtLine1.Visible = True
