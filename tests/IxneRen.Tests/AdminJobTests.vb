@@ -19,7 +19,7 @@ Public Class AdminJobTests
         Next
         Environment.SetEnvironmentVariable("SQLSERVER_FOLDER", msRoot & "SqlServer")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msRoot & "pa.pad")
-        mMain.GetField("gsConStr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msRoot & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
+        mMain.GetField("gsConStr").SetValue(Nothing, JetConStr(msRoot & "pa.pad"))
         msRemote = "Data Source=203.0.113.10\SQLEXPRESS;Initial Catalog=remote_data;User Id=sa;Password=YOUR_SQL_PASSWORD;"
         mMain.GetField("gsINIPath").SetValue(Nothing, msRoot)
         mMain.GetField("gsPTNewServercon").SetValue(Nothing, msRemote)
@@ -33,10 +33,6 @@ Public Class AdminJobTests
         mServer.Dispose()
         Directory.Delete(msRoot, True)
     End Sub
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
-    End Function
 
     ' Clicks a button of a shown form; each message box it raises is answered Yes/OK and its text returned, and a
     ' registration dialog it opens registers sMobile.

@@ -17,10 +17,10 @@ Public Class AssistJobTests
         For Each sFile As String In {"pa.pad", "reco.mdb", "PivotPoint.mdb"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sFile), msApp & sFile)
         Next
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
         mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
-        mMain.GetField("gsRecoConstr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "reco.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
+        mMain.GetField("gsRecoConstr").SetValue(Nothing, JetConStr(msApp & "reco.mdb"))
         mMain.GetField("gsPPConstr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "PivotPoint.mdb")
         mMain.GetField("gsMainPath").SetValue(Nothing, msApp & "Data\")
         mMain.GetField("gbAdminMode").SetValue(Nothing, False)
@@ -79,10 +79,6 @@ Public Class AssistJobTests
 
     Private Function Menu(sItem As String, job As Action(Of Form)) As List(Of String)
         Return Modal(Sub() Item(sItem).PerformClick(), job)
-    End Function
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
     End Function
 
     Private Shared Function Rows(lv As ListView) As String

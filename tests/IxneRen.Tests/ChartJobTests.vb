@@ -19,7 +19,7 @@ Public Class ChartJobTests
         msData = msApp & "Data/NSE"
         Directory.CreateDirectory(msApp)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msApp & "pa.pad")
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
         mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
         mMain.GetField("gsMainPath").SetValue(Nothing, msApp & "Data/")

@@ -22,9 +22,9 @@ Public Class IntradayTests
         For Each sFile As String In {"pa.pad", "id.mdb"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sFile), msApp & sFile)
         Next
-        msIDConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "id.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msIDConStr = JetConStr(msApp & "id.mdb")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
-        mMain.GetField("gsConStr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
+        mMain.GetField("gsConStr").SetValue(Nothing, JetConStr(msApp & "pa.pad"))
         mMain.GetField("gsIDConStr").SetValue(Nothing, msIDConStr)
         mMain.GetField("gbAdminMode").SetValue(Nothing, False)
         mMain.GetField("gsIntraday").SetValue(Nothing, msApp & "NSEIntra")
@@ -66,10 +66,6 @@ Public Class IntradayTests
         mServer.Dispose()
         Directory.Delete(msApp, True)
     End Sub
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
-    End Function
 
     Private Sub Click(sMenu As String)
         For Each it As ToolStripMenuItem In CType(mfrmMain.MainMenuStrip.Items("mnuIntraday"), ToolStripMenuItem).DropDownItems.OfType(Of ToolStripMenuItem)()

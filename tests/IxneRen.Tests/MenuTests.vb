@@ -14,7 +14,7 @@ Public Class MenuTests
         msApp = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
         Directory.CreateDirectory(msApp)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msApp & "pa.pad")
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
         mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
         mMain.GetField("gbAdminMode").SetValue(Nothing, False)
@@ -43,10 +43,6 @@ Public Class MenuTests
             End If
         Next
         Return Nothing
-    End Function
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
     End Function
 
     ' Clicks an item and reads the dialog it shows (a message box gives its text); the dialog is then cancelled unless

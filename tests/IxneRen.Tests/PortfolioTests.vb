@@ -17,7 +17,7 @@ Public Class PortfolioTests
         msData = msApp & "NSE/"
         Directory.CreateDirectory(msData)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msApp & "pa.pad")
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         SetGlobal("gsINIPath", msApp)
         SetGlobal("gsConStr", msConStr)
         SetGlobal("gbAdminMode", False)

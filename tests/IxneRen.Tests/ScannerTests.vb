@@ -16,7 +16,7 @@ Public Class ScannerTests
         msApp = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
         Directory.CreateDirectory(msApp)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "pa.pad"), msApp & "pa.pad")
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
         mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
         mMain.GetField("gsMainPath").SetValue(Nothing, msApp & "Data\")
@@ -116,10 +116,6 @@ Public Class ScannerTests
             menus = menus.SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripMenuItem))
         Loop
         Return Modal(Sub() item.PerformClick(), jobs)
-    End Function
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
     End Function
 
     Private Shared Function Rows(lv As ListView, Optional nColumns As Integer = 2) As String

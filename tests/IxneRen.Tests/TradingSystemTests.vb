@@ -19,10 +19,10 @@ Public Class TradingSystemTests
         For Each sFile As String In {"pa.pad", "id.mdb"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sFile), msApp & sFile)
         Next
-        msConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "pa.pad;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+        msConStr = JetConStr(msApp & "pa.pad")
         mMain.GetField("gsINIPath").SetValue(Nothing, msApp)
         mMain.GetField("gsConStr").SetValue(Nothing, msConStr)
-        mMain.GetField("gsIDConStr").SetValue(Nothing, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & msApp & "id.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;")
+        mMain.GetField("gsIDConStr").SetValue(Nothing, JetConStr(msApp & "id.mdb"))
         mMain.GetField("gbAdminMode").SetValue(Nothing, False)
         ' The trading-system scripts as they ship: none yet.
         Directory.CreateDirectory(FormulaHelper.Root & "Plugins")
@@ -72,10 +72,6 @@ Public Class TradingSystemTests
         show()
         tmr.Dispose()
         Return messages
-    End Function
-
-    Private Shared Function Ctl(frm As Form, sName As String) As Object
-        Return frm.Controls.Find(sName, True)(0)
     End Function
 
     Private Shared Function Rows(lv As ListView) As String
