@@ -136,7 +136,9 @@ namespace METALIBLib
         {
             var bars = new List<Bar>();
             if (!File.Exists(sFile)) return bars;
-            foreach (string sLine in File.ReadAllLines(sFile))
+            // A file that is still being written can end in a line cut short: it is left out, and the writer's next change reads it whole.
+            string sText = File.ReadAllText(sFile);
+            foreach (string sLine in sText.Substring(0, sText.LastIndexOf('\n') + 1).Split('\r', '\n'))
             {
                 if (sLine == "") continue;
                 string[] tok = sLine.Split('\t');

@@ -124,9 +124,24 @@ Public Class ChartJobTests
         ' EMA(5) of closes rising by 1 a day lags the last close by 2.
         Assert.Equal(128.0, Last(frm, "FML.MAIN", 1))
 
+        ' ACC's price file rewritten from outside in two pieces half a second apart, its last close now 131: the chart's
+        ' watcher reads the cut-off file in between, and the title shows the new close after the second piece.
+        Dim abData() As Byte = Text.Encoding.ASCII.GetBytes(File.ReadAllText(msData & "/F1.DAT").Replace(vbTab & "130" & vbTab & "30000", vbTab & "131" & vbTab & "30000"))
+        Using fs As New FileStream(msData & "/F1.DAT", FileMode.Create)
+            fs.Write(abData, 0, abData.Length \ 2)
+            fs.Flush()
+            Threading.Thread.Sleep(500)
+            fs.Write(abData, abData.Length \ 2, abData.Length - abData.Length \ 2)
+        End Using
+        Dim dtUntil As Date = Now.AddSeconds(10)
+        While Not frm.Text.Contains("131.00") AndAlso Now < dtUntil
+            Application.DoEvents()
+        End While
+        Assert.Equal("ACC - ACC LTD - Close: 131.00 [2.00] - Date: 09.02.2024", frm.Text)
+
         CType(Field(frm, "cboPeriodicity"), ComboBox).SelectedIndex = 1
         Assert.Equal(DataCycleBase.WEEK, frm.chart.Chart.DataProvider.DataCycle.CycleBase)
-        Assert.Equal("ACC - ACC LTD - Close: 130.00 [5.00] - Date: 09.02.2024", frm.Text)
+        Assert.Equal("ACC - ACC LTD - Close: 131.00 [6.00] - Date: 09.02.2024", frm.Text)
 
         Click(frm, "cmdNext")
         Assert.Equal("INFY", frm.SecuritySymbol)
