@@ -73,7 +73,7 @@ namespace METALIBLib
             string sIndex = System.IO.Path.Combine(sDir, IndexName);
             if (File.Exists(sIndex))
             {
-                foreach (string sLine in File.ReadAllLines(sIndex))
+                foreach (string sLine in ReadWholeLines(sIndex))
                 {
                     if (sLine == "") continue;
                     string[] tok = sLine.Split('\t');
@@ -132,13 +132,22 @@ namespace METALIBLib
             return e;
         }
 
+        // The lines of a file that may still be being written, here or by another program: the reader holds no writer off
+        // (under Mono a refused writer has already emptied the file), and a last line cut short is left out, as the writer's
+        // next change reads it whole.
+        public static string[] ReadWholeLines(string sFile)
+        {
+            string sText;
+            using (var reader = new StreamReader(new FileStream(sFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite | FileShare.Delete)))
+                sText = reader.ReadToEnd();
+            return sText.Substring(0, sText.LastIndexOf('\n') + 1).Split('\r', '\n');
+        }
+
         public static List<Bar> ReadBars(string sFile)
         {
             var bars = new List<Bar>();
             if (!File.Exists(sFile)) return bars;
-            // A file that is still being written can end in a line cut short: it is left out, and the writer's next change reads it whole.
-            string sText = File.ReadAllText(sFile);
-            foreach (string sLine in sText.Substring(0, sText.LastIndexOf('\n') + 1).Split('\r', '\n'))
+            foreach (string sLine in ReadWholeLines(sFile))
             {
                 if (sLine == "") continue;
                 string[] tok = sLine.Split('\t');
@@ -167,7 +176,8 @@ namespace METALIBLib
 
         public static void WriteBars(string sFile, List<Bar> bars)
         {
-            File.WriteAllLines(sFile, bars.Select(FormatBar));
+            // In one write, not in pieces, so that a reader started by the change event finds the file whole.
+            File.WriteAllBytes(sFile, System.Text.Encoding.UTF8.GetBytes(string.Concat(bars.Select(b => FormatBar(b) + Environment.NewLine))));
         }
     }
 
