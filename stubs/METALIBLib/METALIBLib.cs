@@ -94,7 +94,7 @@ namespace METALIBLib
 
         public void Save()
         {
-            File.WriteAllLines(System.IO.Path.Combine(Path, IndexName), Securities.Select(e => string.Join("\t",
+            WriteWholeLines(System.IO.Path.Combine(Path, IndexName), Securities.Select(e => string.Join("\t",
                 e.FileNumber.ToString(CultureInfo.InvariantCulture), e.Symbol, e.Name, ((char)e.Periodicity).ToString(),
                 e.Interval.ToString(CultureInfo.InvariantCulture), e.FirstDate.ToString(CultureInfo.InvariantCulture),
                 e.LastDate.ToString(CultureInfo.InvariantCulture))));
@@ -176,8 +176,13 @@ namespace METALIBLib
 
         public static void WriteBars(string sFile, List<Bar> bars)
         {
-            // In one write, not in pieces, so that a reader started by the change event finds the file whole.
-            File.WriteAllBytes(sFile, System.Text.Encoding.UTF8.GetBytes(string.Concat(bars.Select(b => FormatBar(b) + Environment.NewLine))));
+            WriteWholeLines(sFile, bars.Select(FormatBar));
+        }
+
+        // The lines in one write, not in pieces, so that a reader started by the change event finds the file whole.
+        public static void WriteWholeLines(string sFile, IEnumerable<string> lines)
+        {
+            File.WriteAllBytes(sFile, System.Text.Encoding.UTF8.GetBytes(string.Concat(lines.Select(sLine => sLine + Environment.NewLine))));
         }
     }
 
