@@ -256,14 +256,17 @@ Partial Public Class frmChart
 
     Private Sub FileSystemWatcher1_Changed1(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs) Handles FileSystemWatcher1.Changed
         ' mbInRefresh blocks re-entry while RefreshData runs. Changes to other files in the
-        ' watched folder are ignored, and the name comparison is case-insensitive.
-        If mbInRefresh Then Exit Sub
-        If SecurityFilename.ToUpper() = e.Name.ToUpper Then
-            mbInRefresh = True
-            ' Get most recent data
-            RefreshData()
-            mbInRefresh = False
-        End If
+        ' watched folder are ignored, and the name comparison is case-insensitive. Mono raises
+        ' the watcher's events on several pool threads at once, so they are taken one at a time.
+        SyncLock Me
+            If mbInRefresh Then Exit Sub
+            If SecurityFilename.ToUpper() = e.Name.ToUpper Then
+                mbInRefresh = True
+                ' Get most recent data
+                RefreshData()
+                mbInRefresh = False
+            End If
+        End SyncLock
     End Sub
 
     Private Sub mnuRestoreDefaultView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRestoreDefaultView.Click
