@@ -23,9 +23,9 @@ namespace FML
             FormulaData data3 = REF(data, 1.0);
             data3.Name = "LTP";
             // Bars whose typical price is unchanged count as positive.
-            FormulaData data4 = Easychart.Finance.FormulaBase.IF((data >= data3), data, 0.0);
+            FormulaData data4 = Easychart.Finance.FormulaBase.IF((data >= data3), data2, 0.0);
             data4.Name = "PMF";
-            FormulaData data5 = Easychart.Finance.FormulaBase.IF((data < data3), data, 0.0);
+            FormulaData data5 = Easychart.Finance.FormulaBase.IF((data < data3), data2, 0.0);
             data5.Name = "NMF";
             FormulaData data6 = SMA(data4, this.N, 1.0) / SMA(data5, this.N, 1.0);
             data6.Name = "MR";
