@@ -26,10 +26,10 @@ namespace FML{
             double xClose;
             for (i = 0; i < CLOSE.Length; i++)
             {
-                // There is no previous bar to average, so the series is seeded with 0, and the
-                // early values lean toward zero.
+                // There is no previous bar to average, so the series is seeded with the midpoint
+                // of the first bar's open and close.
                 if (i == 0)
-                    XOpen.Data[i] = 0;
+                    XOpen.Data[i] = (OPEN.Data[i] + CLOSE.Data[i]) / 2;
                 else
                 {
                     // The average price is the mean of the prior bar's open, high, low and close.
