@@ -86,6 +86,10 @@ namespace FML.Tests
             Equal(new[] { double.NaN, 100, 100, 50, 83.3333 }, Slice(Output("rsi(2)[RSI]"), 5));
             // MACD(4,2,2): EMA(C,2) - EMA(C,4) = 0, 10.6667-10.4, 11.5556-11.04.
             Equal(new[] { 0, 0.26667, 0.51556 }, Slice(Output("MACD(4,2,2)[MACD]"), 3));
+            // MFI(2): money flow close x volume; bar 3 falls, bar 4 rises on volume 300: 437.5/550, 2168.75/275.
+            Equal(new[] { double.NaN, 100, 100, 44.3038, 88.7468 }, Slice(Output("MFI(2)[MFI]"), 5));
+            // xOpen starts at the first bar's mid-body (9.5+10)/2, then halves with the prior bar's mean price 9.875.
+            Equal(new[] { 9.75, 9.8125 }, Slice(Output("xOpen"), 2));
 
             FormulaBase macd = FormulaBase.GetFormulaByName("macd(26,12,9)");
             Assert.Equal("FML.MACD", macd.GetType().FullName);
