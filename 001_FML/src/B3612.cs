@@ -16,11 +16,11 @@ namespace FML
         {
             base.DataProvider = DP;
             // Example: a 3-bar average of 10.5 and a 6-bar average of 10.0 give B36 = 0.5.
-            FormulaData data = MA(base.CLOSE, 3.0) - MA(base.CLOSE, 6.0);
-            data.Name = "B36";
-            FormulaData data2 = MA(base.CLOSE, 6.0) - MA(base.CLOSE, 12.0);
-            data2.Name = "B612";
-            return new FormulaPackage(new FormulaData[] { data, data2 }, "");
+            FormulaData B36 = MA(base.CLOSE, 3.0) - MA(base.CLOSE, 6.0);
+            B36.Name = "B36";
+            FormulaData B612 = MA(base.CLOSE, 6.0) - MA(base.CLOSE, 12.0);
+            B612.Name = "B612";
+            return new FormulaPackage(new FormulaData[] { B36, B612 }, "");
         }
 
         public override string Description =>

@@ -23,22 +23,19 @@ namespace FML
         {
             base.DataProvider = DP;
             // LC is the close one bar earlier; the first bar has no earlier close to compare with.
-            FormulaData data = REF(base.CLOSE, 1.0);
-            data.Name = "LC";
-            FormulaData[] args = new FormulaData[2];
-            args[0] = base.CLOSE - data;
+            FormulaData LC = REF(base.CLOSE, 1.0);
+            LC.Name = "LC";
             // Pairing the change with 0 under MAX keeps only gains; down bars count as 0.
-            args[1] = 0.0;
             // Example: an averaged gain of 2 over an averaged absolute move of 5 gives 40.
-            FormulaData data2 = (SMA(MAX(args), this.N1, 1.0) / SMA(ABS((base.CLOSE - data)), this.N1, 1.0)) * 100.0;
-            data2.Name = "RSI";
-            FormulaData data3 = 70.0;
-            data3.SetAttrs("HighSpeed,ColorBlue");
-            FormulaData data4 = 30.0;
-            data4.SetAttrs("HighSpeed,ColorBlue");
+            FormulaData RSI = (SMA(MAX(base.CLOSE - LC, 0.0), this.N1, 1.0) / SMA(ABS((base.CLOSE - LC)), this.N1, 1.0)) * 100.0;
+            RSI.Name = "RSI";
+            FormulaData UpperBand = 70.0;
+            UpperBand.SetAttrs("HighSpeed,ColorBlue");
+            FormulaData LowerBand = 30.0;
+            LowerBand.SetAttrs("HighSpeed,ColorBlue");
             // C selects the colour: 1 draws red, any other value black.
-            base.SETATTR(data2, (this.C == 1.0) ? "ColorRed" : "ColorBlack");
-            return new FormulaPackage(new FormulaData[] { data2, data3, data4 }, "");
+            base.SETATTR(RSI, (this.C == 1.0) ? "ColorRed" : "ColorBlack");
+            return new FormulaPackage(new FormulaData[] { RSI, UpperBand, LowerBand }, "");
         }
 
         public override string Description =>

@@ -21,25 +21,25 @@ namespace FML
             base.DataProvider = DP;
             // Raw stochastic: where the close sits within the N-bar low-high range. Example: low
             // 10, high 20, close 15 gives 50.
-            FormulaData data = (((base.CLOSE - LLV(base.LOW, this.N)) / (HHV(base.HIGH, this.N) - LLV(base.LOW, this.N))) * 100.0);
-            data.Name = "A";
+            FormulaData A = (((base.CLOSE - LLV(base.LOW, this.N)) / (HHV(base.HIGH, this.N) - LLV(base.LOW, this.N))) * 100.0);
+            A.Name = "A";
             // K smooths the raw value over M1 bars, and D smooths K again over M2 bars.
-            FormulaData data2 = MA(data, this.M1);
-            data2.Name = "K";
-            data2.SetAttrs("ColorRed");
-            FormulaData data3 = MA(data2, this.M2);
-            data3.Name = "D";
-            data3.SetAttrs("ColorBlack,StyleDash");
+            FormulaData K = MA(A, this.M1);
+            K.Name = "K";
+            K.SetAttrs("ColorRed");
+            FormulaData D = MA(K, this.M2);
+            D.Name = "D";
+            D.SetAttrs("ColorBlack,StyleDash");
             // S reuses the raw series A.
-            FormulaData data4 = data;
-            data4.Name = "S";
-            data4.SetAttrs("ColorGreen");
+            FormulaData S = A;
+            S.Name = "S";
+            S.SetAttrs("ColorGreen");
             // Guide levels at 80 and 20 mark the overbought and oversold bands.
-            FormulaData data5 = 80.0;
-            data5.SetAttrs("HighSpeed,ColorBlue");
-            FormulaData data6 = 20.0;
-            data6.SetAttrs("HighSpeed,ColorBlue");
-            return new FormulaPackage(new FormulaData[] { data2, data3, data4, data5, data6 }, "");
+            FormulaData UpperBand = 80.0;
+            UpperBand.SetAttrs("HighSpeed,ColorBlue");
+            FormulaData LowerBand = 20.0;
+            LowerBand.SetAttrs("HighSpeed,ColorBlue");
+            return new FormulaPackage(new FormulaData[] { K, D, S, UpperBand, LowerBand }, "");
         }
 
         public override string Description =>

@@ -25,12 +25,12 @@ namespace FML
         public override FormulaPackage Run(Easychart.Finance.DataProvider.IDataProvider DP)
         {
             base.DataProvider = DP;
-            FormulaData data = EMA(base.CLOSE, this.SHORT) - EMA(base.CLOSE, this.LONG);
-            data.Name = "MACDVAL";
+            FormulaData MACDVAL = EMA(base.CLOSE, this.SHORT) - EMA(base.CLOSE, this.LONG);
+            MACDVAL.Name = "MACDVAL";
             // With the default settings the signal is EMA(EMA12 - EMA26, 9).
-            FormulaData data2 = EMA(data, this.M);
-            data2.Name = "TSMACDSIGNAL";
-            return new FormulaPackage(new FormulaData[] { data2 }, "");
+            FormulaData TSMACDSIGNAL = EMA(MACDVAL, this.M);
+            TSMACDSIGNAL.Name = "TSMACDSIGNAL";
+            return new FormulaPackage(new FormulaData[] { TSMACDSIGNAL }, "");
         }
 
         public override string Description =>
