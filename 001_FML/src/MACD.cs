@@ -37,10 +37,10 @@ namespace FML
             FormulaData EMACD = EMA(MACD, M);
             EMACD.SetAttrs("ColorRed,StyleDash");
 
-            FormulaData HistValue = 0;
+            FormulaData ZeroLine = 0;
 
-            HistValue.SetAttrs("HighSpeed,ColorBlue");
-            return new FormulaPackage(new FormulaData[] { MACD, EMACD, HistValue});
+            ZeroLine.SetAttrs("HighSpeed,ColorBlue");
+            return new FormulaPackage(new FormulaData[] { MACD, EMACD, ZeroLine});
 		}
 
 		public override string LongName
