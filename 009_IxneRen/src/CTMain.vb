@@ -182,7 +182,7 @@ Public Class CTMain
         For Each li As ListViewItem In lvCTStocks.SelectedItems
             sItem = li.Text
             sStockFilePath = li.SubItems(2).Text
-            OpenChart(sStockFilePath, sItem, True, True, "", False, CType(1, MetaStockTimeFrame), False)
+            OpenChart(sStockFilePath, sItem, True, True, "", False, MetaStockTimeFrame.Minutes, False)
         Next
 
     End Sub

@@ -218,7 +218,7 @@ Public Class CTMainClient
             ' Column 2 is the Path column, hidden by its zero width; its text is appended to the
             ' main folder path.
             lsStockFilePath = Main.gsMainPath & litmStock.SubItems(2).Text
-            General.OpenChart(lsStockFilePath, lsStockCode, True, True, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), False)
+            General.OpenChart(lsStockFilePath, lsStockCode, True, True, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, False)
         Next
     End Sub
 

@@ -49,7 +49,7 @@ Partial Public Class frmChart
 
         'Initialize the combobox
 
-        ChartDataPeriodicity = 68
+        ChartDataPeriodicity = MetaStockTimeFrame.Day
 
         cboPeriodicity.DisplayMember = "Text"
         ' Items go in in array order, so combo index i matches PeriodicityDisplay(i); if several

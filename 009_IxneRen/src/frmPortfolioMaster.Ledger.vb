@@ -296,7 +296,7 @@ lbl_READ_NEXT_RECORD:
                 If mbIntraday = True Then
                     OpenChart("", sArray(0), True, True, "", False, CType(1, MetaStockTimeFrame), True)
                 Else
-                    OpenChart(sArray(0), sArray(1), True, True, "", False, CType(68, MetaStockTimeFrame), False)
+                    OpenChart(sArray(0), sArray(1), True, True, "", False, MetaStockTimeFrame.Day, False)
                 End If
             End If
         Next

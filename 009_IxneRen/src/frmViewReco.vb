@@ -224,7 +224,7 @@ Public Class frmViewReco
     Private Sub cmdOpenAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpenAll.Click
         For Each lvItem As ListViewItem In lvReco.Items
             ' Tag is read late-bound, so every item must hold a CReco.
-            General.OpenChart(lvItem.Tag.SecurityFilePath, lvItem.Tag.StockCode, True, False, "", False, CType(68, Easychart.Finance.DataProvider.MetaStockTimeFrame), False)
+            General.OpenChart(lvItem.Tag.SecurityFilePath, lvItem.Tag.StockCode, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Day, False)
         Next
         ' Setting DialogResult closes the form when it is shown with ShowDialog.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
