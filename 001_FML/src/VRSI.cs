@@ -19,13 +19,10 @@ namespace FML
         public override FormulaPackage Run(Easychart.Finance.DataProvider.IDataProvider DP)
         {
             base.DataProvider = DP;
-            FormulaData[] args = new FormulaData[2];
-            args[0] = base.VOL - REF(base.VOL, 1.0);
-            args[1] = 0.0;
             // Only rises in volume count in the numerator. Example: an averaged rise of 300 over
             // an averaged absolute change of 600 gives 50.
-            FormulaData data = (SMA(MAX(args), this.N, 1.0) / SMA(ABS((base.VOL - REF(base.VOL, 1.0))), this.N, 1.0)) * 100.0;
-            return new FormulaPackage(new FormulaData[] { data }, "");
+            FormulaData VRSI = (SMA(MAX(base.VOL - REF(base.VOL, 1.0), 0.0), this.N, 1.0) / SMA(ABS((base.VOL - REF(base.VOL, 1.0))), this.N, 1.0)) * 100.0;
+            return new FormulaPackage(new FormulaData[] { VRSI }, "");
         }
 
         public override string Description =>
