@@ -97,7 +97,7 @@ Public Class frmFundamentalInfo
     End Sub
 
     Public Sub Initialise(ByVal sCode As String)
-        Dim str600 As String = "500"
+        Dim sPrefix As String = "500"
         msCode = sCode
         If IsNumeric(msCode) Then
             cmdGoogleFinance.Visible = True
@@ -109,7 +109,7 @@ Public Class frmFundamentalInfo
             ' Pads to six digits from the front of "500". For example, "1234" becomes "501234" and
             ' "532" becomes "500532".
             If msCode.Length < 6 Then
-                msCode = str600.Substring(0, 6 - msCode.Length) & msCode
+                msCode = sPrefix.Substring(0, 6 - msCode.Length) & msCode
             End If
         Else
             cmdGoogleFinance.Enabled = False
