@@ -467,6 +467,7 @@ Failed:
         SetPBMax(fi.Length)
 
         sy = New StreamReader(sFilename)
+        Try
         sLine = sy.ReadLine()
         If sLine = "" Then
             bBadFile = True
@@ -500,6 +501,10 @@ Failed:
                 bBadFile = True
             End If
         End While
+        Catch ex As Exception
+            sy.Close()
+            Throw
+        End Try
 
         sy.Close()
 
@@ -744,7 +749,8 @@ Failed:
             End While
             sr.Close()
         Catch ex As Exception
-
+            sr.Close()
+            WriteToReport("Correction error: " & ex.Message)
         End Try
         Try
             My.Computer.FileSystem.DeleteFile(sFilename)
@@ -777,11 +783,11 @@ Failed:
                 'build call backup dir
                 sCall = sDir & "Call"
                 sBackupPath = sCall & "\Backup"
-                If My.Computer.FileSystem.DirectoryExists(sBackupPath) Then
+                If My.Computer.FileSystem.DirectoryExists(sBackupPath) = False Then
                     My.Computer.FileSystem.CreateDirectory(sBackupPath)
                 End If
                 sBackupPath = sBackupPath & "\" & nMonth.ToString().Trim()
-                If My.Computer.FileSystem.DirectoryExists(sBackupPath) Then
+                If My.Computer.FileSystem.DirectoryExists(sBackupPath) = False Then
                     My.Computer.FileSystem.CreateDirectory(sBackupPath)
                 End If
                 'enum contents of call folder and build collection
@@ -818,11 +824,11 @@ Failed:
                 'build put backup dir
                 sPut = sDir & "Put"
                 sBackupPath = sPut & "\Backup"
-                If My.Computer.FileSystem.DirectoryExists(sBackupPath & "Backup") Then
-                    My.Computer.FileSystem.CreateDirectory(sBackupPath & "Backup")
+                If My.Computer.FileSystem.DirectoryExists(sBackupPath) = False Then
+                    My.Computer.FileSystem.CreateDirectory(sBackupPath)
                 End If
                 sBackupPath = sBackupPath & "\" & nMonth.ToString().Trim()
-                If My.Computer.FileSystem.DirectoryExists(sBackupPath) Then
+                If My.Computer.FileSystem.DirectoryExists(sBackupPath) = False Then
                     My.Computer.FileSystem.CreateDirectory(sBackupPath)
                 End If
                 'enum contents of put folder and build collection
@@ -834,7 +840,8 @@ Failed:
                         reader.ReadMaster()
                         sTargetDir = RemoveUnPrintableChars(reader.sMaSecName)
                         nM = GetSecurityMonth(sTargetDir)
-                        If nM <> -1 And nM = nMonth Then
+                        nY = GetSecurityYear(sTargetDir)
+                        If nM <> -1 And nM = nMonth And nY = nYear Then
                             cfd = New CFileDetails
                             cfd.sFilename = reader.sMaSecFileName
                             cfd.sSymbol = RemoveUnPrintableChars(reader.sMaSecSymbol)
@@ -955,6 +962,7 @@ NoCopy:
                 zip.Dispose()
                 zip = Nothing
             Catch ex As Exception
+                If Not zip Is Nothing Then zip.Dispose()
                 zip = Nothing
                 WriteToReport("Archive extract error : " & ex.Message)
                 Exit Sub
@@ -1030,6 +1038,7 @@ NoCopy:
                     en = Nothing
                     z = Nothing
                 Catch ex As Exception
+                    If Not z Is Nothing Then z.Dispose()
                     en = Nothing
                     z = Nothing
                     WriteToReport("Error opening archive for : " & _
@@ -1260,6 +1269,7 @@ NoCopy:
         SetPBMax(fi.Length)
 
         sy = New StreamReader(sFilename)
+        Try
         sLine = sy.ReadLine()
         If sLine = "" Then
             bBadFile = True
@@ -1303,6 +1313,10 @@ NoCopy:
                 bBadFile = True
             End If
         End While
+        Catch ex As Exception
+            sy.Close()
+            Throw
+        End Try
 Failed:
         sy.Close()
 
@@ -1377,6 +1391,7 @@ Failed:
                     writer.CloseDirectory()
                     Exit Sub
                 End If
+                reader.CloseDirectory()
             Else
                 GoTo Failed
             End If
