@@ -186,8 +186,8 @@ Public Class DateControl
             sDt = DateSerial(CType(Trim(Str(Val(Mid("1910", 1, 2)) + 1.0)) + Mid(sDate, 1, 2), Integer), CType(Mid(sDate, 3, 2), Integer), CType(Mid(sDate, 5, 2), Integer))
         End If
 
-        ' The result always uses dots in dd.MM.yyyy order, whatever sSeperater holds.
-        sNewDate = Format$(sDt, "dd.MM.yyyy")
+        ' The result uses sSeperater in day, month, four-digit year order.
+        sNewDate = Format$(sDt.Day, "00") + sSeperater + Format$(sDt.Month, "00") + sSeperater + Format$(sDt.Year, "0000")
         AdjustCenturyForDate = sNewDate
     End Function
 
@@ -285,10 +285,10 @@ Public Class DateControl
                     'xx-y
                     If (DtFormat = enmDateFormat.DDMMYYYY) Then
                         dd = CType(Val(Mid(sUserInputDate, 1, 2)), Integer)
-                        mm = CType(Val(Mid(sUserInputDate, Len(sUserInputDate) - 1, 1)), Integer)
+                        mm = CType(Val(Mid(sUserInputDate, Len(sUserInputDate), 1)), Integer)
                     Else
                         mm = CType(Val(Mid(sUserInputDate, 1, 2)), Integer)
-                        dd = CType(Val(Mid(sUserInputDate, Len(sUserInputDate) - 1, 1)), Integer)
+                        dd = CType(Val(Mid(sUserInputDate, Len(sUserInputDate), 1)), Integer)
                     End If
                     BreakUpDate = 0
                 ElseIf (InStr(sUserInputDate, sSeperater) = 0) Then
@@ -449,6 +449,7 @@ Public Class DateControl
             ' separator.
             ShowCalendarAndGetDate = ConvDateVBToInternal(myCalendar.SelectedCalDate)
         End If
+        myCalendar.Dispose()
         myCalendar = Nothing
     End Function
 
