@@ -67,6 +67,7 @@ Public Class DateLibrary
                 Dim dt As Date = CDate(sSQLDate)
                 sDate = Format(dt, "dd.MM.yyyy")
                 sTime = Format(dt, "HH:mm")
+                Return True
             Catch ex As Exception
                 sDate = ""
                 sTime = ""
@@ -76,6 +77,7 @@ Public Class DateLibrary
             sDate = ""
             sTime = ""
         End If
+        Return False
     End Function
     Public Shared Function GetLastDayOfMonth(ByVal nYr As Integer, ByVal nMo As Integer) As DateTime
 
