@@ -48,7 +48,7 @@ Public Class GeneralLibrary
         Dim FI As New System.IO.FileInfo(sFileName)
         Dim DirName As String = FI.DirectoryName
         If Not DirName.EndsWith("\") Then DirName &= "\"
-        Dim Name As String = FI.Name.Replace(FI.Extension, "")
+        Dim Name As String = If(FI.Extension = "", FI.Name, FI.Name.Replace(FI.Extension, ""))
         Try
             lLogFileMaxSize = lLogFileMaxSize * 1024
             ' A missing file throws here and is swallowed, so the first write still creates the
@@ -129,7 +129,7 @@ Public Class GeneralLibrary
     ''' With a mask of several bits this is True when any one of them is set.
     ''' </summary>
     Public Shared Function IsBitSet(ByVal Ininteger As Integer, ByVal Bit As Integer) As Boolean
-        Return (Ininteger And Bit) > 0
+        Return (Ininteger And Bit) <> 0
     End Function
 
     ''' <summary>
@@ -449,7 +449,7 @@ Public Class GeneralLibrary
                     End If
 
                     'Do rest-check for only one numeric or one dec char
-                    lDelta = txt.textlength
+                    lDelta = txt.SelectionStart
                     'This is WEF numeric text validation
                     If Chr(nKey) = sDec Then
                         lPos = InStr(txt.Text, sDec, vbBinaryCompare)
