@@ -163,14 +163,13 @@ Public Class MultiLangINI
         For Each m As ToolStripMenuItem In ms.Items
             sControlName = m.Name
 
-            ' Here INIPath is the file itself, not a folder as in DumpMenuStripToINI. The default
-            ' is empty and the text is assigned unconditionally, so any item without a key ends up
-            ' with a blank caption.
-            m.Text = INILibrary.INIRead(INIPath, sForm, sControlName, "")
+            ' Here INIPath is the file itself, not a folder as in DumpMenuStripToINI. The current
+            ' caption is the default, so any item without a key keeps its text.
+            m.Text = INILibrary.INIRead(INIPath, sForm, sControlName, m.Text)
 
             For Each subM As ToolStripItem In m.DropDownItems
                 sControlName = subM.Name
-                subM.Text = INILibrary.INIRead(INIPath, sForm, sControlName, "")
+                subM.Text = INILibrary.INIRead(INIPath, sForm, sControlName, subM.Text)
             Next
 
         Next
