@@ -68,6 +68,7 @@ Public Class OleDBLibrary
             End If
         Catch Ex As Exception
             nErr = Err.Number
+            If (tr Is Nothing) AndAlso (Not (con Is Nothing)) Then con.Close()
             Throw New Exception(Ex.Message, Ex.InnerException)
         End Try
         Return nErr
@@ -97,6 +98,7 @@ Public Class OleDBLibrary
             da.Dispose()
         Catch Ex As Exception
             nErr = Err.Number
+            If (Not (con Is Nothing)) Then con.Close()
             Throw New Exception(Ex.Message, Ex.InnerException)
         End Try
     End Function
@@ -189,10 +191,12 @@ BeginMaxID:
     End Function
 
     Public Shared Function GetDataReader(ByVal sSQL As String, ByVal sConStr As String, Optional ByRef con As OleDbConnection = Nothing, Optional ByRef nErr As Integer = 0) As OleDbDataReader
+        Dim bOpenedHere As Boolean = False
         nErr = 0
         Try
             If (con Is Nothing) Then
                 con = New OleDbConnection(sConStr)
+                bOpenedHere = True
                 con.Open()
             End If
             Dim cmd As OleDbCommand
@@ -201,6 +205,7 @@ BeginMaxID:
             GetDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch Ex As Exception
             nErr = Err.Number
+            If (bOpenedHere) Then con.Close()
             Throw New Exception(Ex.Message, Ex.InnerException)
         End Try
 
