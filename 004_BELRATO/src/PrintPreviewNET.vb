@@ -92,6 +92,7 @@ Public Class PrintPreviewNET
 
         If sText = "" Then sText = "W"
         objSize = gr2.MeasureString(sText, objFont)
+        objFont.Dispose()
 
         TextWidth = objSize.Width / 10
 
@@ -320,6 +321,7 @@ Public Class PrintPreviewNET
                     Exit For
                 End If
             Next i
+            If msPrinter <> "" Then PrintDocument1.PrinterSettings.PrinterName = msPrinter
         End Set
     End Property
     Sub StartDoc()
@@ -443,6 +445,10 @@ Public Class PrintPreviewNET
         mobjCurPage.AddItem_Picture(X, Y, pict)
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        If mnPrintStart > 0 Then mnCurPage = mnPrintStart
+    End Sub
+
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Dim g As Graphics = e.Graphics
@@ -466,6 +472,7 @@ Public Class PrintPreviewNET
                 cPen = CType(Pens.Black.Clone, Pen)
                 cPen.Width = cItem.Width
                 g.DrawLine(cPen, cItem.X, cItem.Y, cItem.X1, cItem.Y1)
+                cPen.Dispose()
             ElseIf cItem.ItemType = PageItem.enmItemType.itBox Then
                 cPen = CType(Pens.Black.Clone, Pen)
                 cPen.Width = cItem.Width
@@ -474,6 +481,7 @@ Public Class PrintPreviewNET
                 Else
                     g.FillRectangle(cItem.FillBrush, cItem.X, cItem.Y, cItem.X1 - cItem.X, cItem.Y1 - cItem.Y)
                 End If
+                cPen.Dispose()
                 cPen = Nothing
             ElseIf cItem.ItemType = PageItem.enmItemType.itPicture Then
                 g.DrawImage(cItem.Img, cItem.X, cItem.Y)
@@ -482,6 +490,9 @@ Public Class PrintPreviewNET
                 sText = Replace(sText, "/@@CURPAGE@@/", mnCurPage.ToString)
                 sText = Replace(sText, "/@@TOTPAGE@@/", TotalPages.ToString)
                 Call SetFont(cItem.TextFont.Name, cItem.TextFont.Size)
+                FontBold = cItem.TextFont.Bold
+                FontItalics = cItem.TextFont.Italic
+                FontUnderline = cItem.TextFont.Underline
                 If cItem.Width <> -1 Then sText = ReturnTextAccordingToTheWidth(g, sText, cItem.Width)
                 If cItem.TextAlignment = PageItem.enmTextAlignment.LeftAlign Then
                     nLoc = cItem.X
