@@ -112,6 +112,9 @@ Public Class SQLDbLibrary
 
         Catch ex As Exception
             nErr = Err.Number
+            If tr Is Nothing AndAlso Not con Is Nothing Then
+                con.Close()
+            End If
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
 
@@ -152,6 +155,9 @@ Public Class SQLDbLibrary
 
         Catch ex As Exception
             nErr = Err.Number
+            If Not con Is Nothing Then
+                con.Close()
+            End If
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
 
@@ -188,6 +194,7 @@ Public Class SQLDbLibrary
         cn = New SqlConnection(sConStr)
         cn.Open()
 
+        Try
         Do
             Try
                 nErr = 0
@@ -229,7 +236,10 @@ Public Class SQLDbLibrary
 
             Catch ex As Exception
                 If Not tr Is Nothing Then
-                    tr.Rollback()
+                    Try
+                        tr.Rollback()
+                    Catch
+                    End Try
                 End If
                 nCount = nCount + 1
                 If nCount > nRetries Then
@@ -246,8 +256,9 @@ Public Class SQLDbLibrary
                 System.Threading.Thread.Sleep(5000)
             End Try
         Loop
-
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
 
         cn = Nothing
         command = Nothing
@@ -275,6 +286,7 @@ Public Class SQLDbLibrary
                    Optional ByRef con As SqlConnection = Nothing, Optional ByRef nErr As Integer = 0) As SqlDataReader
 
         Dim command As SqlCommand
+        Dim bOwnCon As Boolean = False
 
         nErr = 0
         Try
@@ -283,11 +295,15 @@ Public Class SQLDbLibrary
             If con Is Nothing Then
                 con = New SqlConnection(sConStr)
                 con.Open()
+                bOwnCon = True
             End If
             command = New SqlCommand(sSQL, con)
             GetDataReader = command.ExecuteReader(CommandBehavior.CloseConnection)
         Catch ex As Exception
             nErr = Err.Number
+            If bOwnCon Then
+                con.Close()
+            End If
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
 
@@ -379,6 +395,9 @@ Public Class SQLDbLibrary
             da.Dispose()
 
         Catch ex As Exception
+            If Not objConn Is Nothing Then
+                objConn.Close()
+            End If
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
 
