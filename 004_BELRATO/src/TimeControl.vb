@@ -15,8 +15,7 @@ Public Class TimeControl
 
     ''' <summary>
     ''' Splits the entry into hour and minute by its length only, returning 0 or -1. Range checks
-    ''' are left to VerifyAndFormatTime. Any other single character also returns 0 and leaves hh and
-    ''' mn untouched, so the caller's zeros format as 00:00.
+    ''' are left to VerifyAndFormatTime. Any other single character returns -1.
     ''' </summary>
     Private Function BreakUpTime(ByVal sUserInputTime As String, ByRef hh As Integer, ByRef mn As Integer) As Integer
 
@@ -49,14 +48,13 @@ Public Class TimeControl
                     mn = 0
                     iOK = 0
                 Else
-                    iOK = 0
+                    iOK = -1
                 End If
 
             Case 2      ' "H:" OR "H."
-                ' With Or, this branch takes every two-character entry that lacks either
-                ' separator. Val stops at the first non-digit, so "12" gives 12:00 and "9:" gives
-                ' 09:00.
-                If InStr(sUserInputTime, ":", CompareMethod.Binary) = 0 Or InStr(sUserInputTime, ".", CompareMethod.Binary) = 0 Then
+                ' This branch takes a numeric two-character entry with neither separator, so "12"
+                ' gives 12:00. "9:" is handled below and gives 09:00.
+                If InStr(sUserInputTime, ":", CompareMethod.Binary) = 0 And InStr(sUserInputTime, ".", CompareMethod.Binary) = 0 And IsNumeric(sUserInputTime) Then
                     hh = Val(sUserInputTime)
                     mn = 0
                     iOK = 0
@@ -78,10 +76,10 @@ Public Class TimeControl
                     iOK = -1
                 End If
 
-            Case 4      ' "HHMM"
-                ' With Or, "9:30" also lands here because it has no ".". Val("9:") is 9 and "30"
-                ' is the minute, giving 09:30. "0930" also gives 09:30.
-                If InStr(sUserInputTime, ":", CompareMethod.Binary) = 0 Or InStr(sUserInputTime, ".", CompareMethod.Binary) = 0 Then
+            Case 4      ' "HHMM" or "H:MM"
+                ' A numeric entry with neither separator, or a digit, a separator and two digits,
+                ' lands here. "0930", "9:30" and "9.30" give 09:30, as Val("9:") is 9.
+                If (InStr(sUserInputTime, ":", CompareMethod.Binary) = 0 And InStr(sUserInputTime, ".", CompareMethod.Binary) = 0 And IsNumeric(sUserInputTime)) Or ((InStr(sUserInputTime, ":", CompareMethod.Binary) = 2 Or InStr(sUserInputTime, ".", CompareMethod.Binary) = 2) And IsNumeric(Mid(sUserInputTime, 1, 1) & Mid(sUserInputTime, 3, 2))) Then
                     hh = Val(Mid(sUserInputTime, 1, 2))
                     mn = Val(Mid(sUserInputTime, 3, 2))
                     iOK = 0
