@@ -41,6 +41,7 @@ Public Class ImageCombo
         s = ImgList.ImageSize
         Dim bounds As New Rectangle
         bounds = ea.Bounds
+        Using br As New SolidBrush(ea.ForeColor)
         ' Items that are not ComboBoxImageItem, and the edit area with no selection (index -1),
         ' fail here and are drawn as plain text in the Catch.
         Try
@@ -49,22 +50,23 @@ Public Class ImageCombo
             ' -1 means no icon, so the text starts at the left edge.
             If CBII.ImageIndex <> -1 Then                                                               'Se non è senza immagine
                 Me.ImageList.Draw(ea.Graphics, bounds.Left, bounds.Top, CBII.ImageIndex)                'Disegno l'immagine
-                ea.Graphics.DrawString(CBII.Text, ea.Font, New SolidBrush _
-                (ea.ForeColor), bounds.Left + s.Width, bounds.Top)                                      'Imposto il testo come fosse senza immagine
+                ea.Graphics.DrawString(CBII.Text, ea.Font, br, _
+                bounds.Left + s.Width, bounds.Top)                                      'Imposto il testo come fosse senza immagine
             Else
-                ea.Graphics.DrawString(CBII.Text, ea.Font, New SolidBrush _
-                (ea.ForeColor), bounds.Left, bounds.Top)                                                'Carico direttamente il testo.
+                ea.Graphics.DrawString(CBII.Text, ea.Font, br, _
+                bounds.Left, bounds.Top)                                                'Carico direttamente il testo.
             End If
         Catch ex As Exception
             If ea.Index <> -1 Then                                                                      'Se non è vuoto
                 ea.Graphics.DrawString( _
-                    Me.Items(ea.Index).ToString, ea.Font, New SolidBrush _
-                    (ea.ForeColor), bounds.Left, bounds.Top)
+                    Me.Items(ea.Index).ToString, ea.Font, br, _
+                    bounds.Left, bounds.Top)
             Else
-                ea.Graphics.DrawString(Me.Text, ea.Font, New SolidBrush _
-                    (ea.ForeColor), bounds.Left, bounds.Top)
+                ea.Graphics.DrawString(Me.Text, ea.Font, br, _
+                    bounds.Left, bounds.Top)
             End If
         End Try
+        End Using
         ' The base call raises DrawItem after this drawing, so handlers can draw on top.
         MyBase.OnDrawItem(ea)
     End Sub
