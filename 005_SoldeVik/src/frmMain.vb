@@ -37,6 +37,7 @@ Public Class frmMain
             If tr Is Nothing Then con.Close()
         Catch ex As Exception
             nErr = Err.Number
+            If tr Is Nothing AndAlso Not con Is Nothing Then con.Close()
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
 
@@ -214,6 +215,7 @@ NextLine:
             sr.Close()
         Catch ex As Exception
             MsgBox("The file " & sFileName & " could not be read:" & ex.Message)
+            If Not sr Is Nothing Then sr.Close()
             bRetVal = False
         End Try
 
@@ -425,6 +427,8 @@ NextLine:
 
         Catch ex As Exception
             MsgBox("Updation not succesful! Error: " & ex.Message)
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            End
         End Try
 
         nRet = DownloadFile("DBSUpdate.txt", "Patch Modules")
@@ -535,6 +539,7 @@ NextLine:
             GetDataTable = newDT
         Catch ex As Exception
             nErr = Err.Number
+            If Not con Is Nothing Then con.Close()
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
     End Function
