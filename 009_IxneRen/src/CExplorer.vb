@@ -9,7 +9,7 @@ Imports System.Data
 
 Public Class CExplorer
     ''' <summary>
-    ''' This list is kept at class level and shared by both Execute methods across calls.
+    ''' This list is kept at class level; both Execute methods refill it on every call.
     ''' </summary>
     Dim list As New ArrayList
     ''' <summary>
@@ -1390,8 +1390,9 @@ Public Class CExplorer
 
         'Load all saved expl;orer settings.
         If (sFormulaName <> "") Then
-            ' Saved directories are appended to the class-level list, which the dialog then shows
-            ' and may replace.
+            ' The class-level list is refilled with the saved directories, which the dialog then
+            ' shows and may replace.
+            list = New ArrayList
             LoadExplorerParams(sFormulaName, list, sPeriod)
             ' An unknown or missing letter leaves the period at Day.
             If (sPeriod = "D") Then
@@ -1470,6 +1471,7 @@ Public Class CExplorer
 
         'Load all saved expl;orer settings.
         If (sFormulaName <> "") Then
+            list = New ArrayList
             LoadExplorerParams(sFormulaName, list, sPeriod)
             If (sPeriod = "D") Then
                 pMainPeriod = DataProvider.MetaStockTimeFrame.Day
