@@ -198,6 +198,8 @@ Public Class CTMain
             sSQL = "DELETE FROM [CommodityTrader] "
             BELRATO.SQLDbLibrary.FireSQL(sSQL, Nothing, gsPTNewServercon, -1, -1)
         Catch ex As Exception
+            MsgBox("Upload failed: " & ex.Message)
+            Exit Sub
         End Try
 
         For Each li In lvCTStocks.Items
@@ -219,6 +221,8 @@ Public Class CTMain
             Try
                 BELRATO.SQLDbLibrary.FireSQL(sSQL, Nothing, gsPTNewServercon, -1, -1)
             Catch ex As Exception
+                MsgBox("Upload failed: " & ex.Message)
+                Exit Sub
             End Try
         Next
         MsgBox("Uploaded")
