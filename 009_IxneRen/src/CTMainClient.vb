@@ -133,11 +133,9 @@ Public Class CTMainClient
 
         lvCTStocks.ListViewItemSorter = Nothing
 
-        ' This call is outside the Try, so a failure to reach the service is not handled by the
-        ' Catch below.
-        lbytStationActivity = objX.GetCommodityAssist(lbSuspended, lsError)
-
         Try
+            ' A failure to reach the service is handled by the Catch below.
+            lbytStationActivity = objX.GetCommodityAssist(lbSuspended, lsError)
 
             If lbSuspended = False Then
 
@@ -148,8 +146,8 @@ Public Class CTMainClient
                 Dim lds As DataSet
                 lds = New DataSet
 
-                ' ASCII decoding turns any byte above 127 into '?'.
-                lds.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(lbytStationActivityUnzipped)))
+                ' The data is UTF-8 text.
+                lds.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(lbytStationActivityUnzipped)))
 
                 Dim ldt As DataTable
                 For Each ldt In lds.Tables
@@ -177,15 +175,15 @@ Public Class CTMainClient
                         End If
                     Next
                 Next
+                Save()
             End If
 
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
 
-        ' This runs even when the service reported suspension or the read failed, so the file is
-        ' rewritten with whatever rows the list holds at this point.
-        Save()
+        ' The file is rewritten above only after a complete read, so a suspension or failed read
+        ' keeps the rows already stored.
         lvCTStocks.Sort()
     End Sub
 
