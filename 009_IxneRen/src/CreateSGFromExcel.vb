@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports System.Runtime.InteropServices
 Imports BELRATO.DataLibrary
 Imports BELRATO.OleDBLibrary
 
@@ -65,7 +66,7 @@ Public Class CreateSGFromExcel
         ' Any existing group of this name is removed first, so processing the same name again
         ' replaces its symbols rather than adding to them.
         ExecuteWithParameters("DELETE FROM GroupMaster WHERE GroupName = ?", txtGroupName.Text)
-        ExecuteWithParameters("DELETE FROM GroupDetail WHERE GroupName = ?", txtGroupName.Text)
+        ExecuteWithParameters("DELETE FROM GroupDetail WHERE GroupName = ?", Trim(txtGroupName.Text))
 
         SQLStr = "INSERT INTO GroupMaster (GroupName, GroupType) VALUES (?, ?)"
         ExecuteWithParameters(SQLStr, txtGroupName.Text, "0")
@@ -105,8 +106,15 @@ Public Class CreateSGFromExcel
         Catch ex As Exception
             ' Rows written before the error stay in GroupMaster and GroupDetail.
             MsgBox(ex.Message)
-            objExcel.quit()
+            If objExcel IsNot Nothing Then objExcel.quit()
             Exit Sub
+        Finally
+            If objExcelSheet IsNot Nothing Then Marshal.ReleaseComObject(objExcelSheet)
+            If objExcelWorkbook IsNot Nothing Then Marshal.ReleaseComObject(objExcelWorkbook)
+            If objExcel IsNot Nothing Then Marshal.ReleaseComObject(objExcel)
+            objExcelSheet = Nothing
+            objExcelWorkbook = Nothing
+            objExcel = Nothing
         End Try
 
         lblStatus.Text = ""
