@@ -123,7 +123,7 @@ Public Class DBDataManager
             ElseIf sSymbol = "@@STK@@" Then
                 sSQLString = sSQLString & " HAVING CommodityYN = 0"
             ElseIf sSymbol = "@@OPT@@" Then
-                sSQLString = sSQLString & " HAVING OptionYN = 1"
+                sSQLString = sSQLString.Replace(" GROUP BY", " WHERE OptionYN = 1 GROUP BY")
             Else
                 sSQLString = sSQLString & " HAVING Stock = " & EncloseStrInQuotes(sSymbol)
                 ' The type is limited only when exactly one of the two intraday settings is "1";
@@ -152,6 +152,7 @@ Public Class DBDataManager
         Dim dFirstDate As DateTime
         Dim dLastDate As DateTime
 
+        Try
         While dr.Read = True
             sFirstDate = GetColumnValue(dr, "FDate")
             sFirstDate = sFirstDate.Substring(6, 2) & "." & sFirstDate.Substring(4, 2) & "." & sFirstDate.Substring(0, 4)
@@ -164,6 +165,9 @@ Public Class DBDataManager
 
             dtNew.Rows.Add(GetColumnValue(dr, "Stock"), GetColumnValue(dr, "Stock"), METALIBLib.PERIODICITY.Intraday, 5, dFirstDate, dLastDate, GetColumnValue(dr, "CommodityYN"))
         End While
+        Finally
+            dr.Close()
+        End Try
 
         Return dtNew
     End Function
