@@ -658,6 +658,7 @@ Module General
                 OleDBLibrary.FireSQL(sSQL, Nothing, gsConStr, -1, -1)
             End If
         Catch ex As Exception
+            MsgBox("Error: " + ex.Message)
         End Try
 
     End Sub
@@ -1002,6 +1003,7 @@ Module General
             arr(nCount) = GetColumnValue(dr, "GroupName")
             nCount = nCount + 1
         End While
+        dr.Close()
     End Sub
 
     Public Sub FillPPStockGroups(ByRef arr As Object)
@@ -1016,6 +1018,7 @@ Module General
             arr(nCount) = GetColumnValue(dr, "GroupName")
             nCount = nCount + 1
         End While
+        dr.Close()
     End Sub
 
     Public Function RemoveUnPrintableChars(ByVal sStr As String) As String
@@ -1637,9 +1640,11 @@ Module General
         sLine = sLine & Environment.NewLine
 
         For Each dr As ListViewItem In lvList.Items
+            Dim bFirstCol As Boolean = True
             For i = 0 To dr.SubItems.Count - 1
                 If lvList.Columns(i).Width <> 0 Then
-                    If Not i = 0 Then sLine = sLine + ","
+                    If Not bFirstCol Then sLine = sLine + ","
+                    bFirstCol = False
                     If dr.SubItems(i).Text.Contains(",") Then
 
                         sLine = sLine + """" + Trim(dr.SubItems(i).Text) + """"
@@ -1674,7 +1679,7 @@ Module General
         Dim sFirstDate As String
         Dim sLastDate As String
         Dim sTillTime As String = ""
-        Dim chldChart As frmChart
+        Dim chldChart As Object = Nothing
         Dim nPeriodicity As Easychart.Finance.DataProvider.MetaStockTimeFrame
         Dim nInterval As Single
         Dim nRetCode As Integer
@@ -1723,6 +1728,7 @@ Module General
                 sLastDate = Easychart.Finance.Win.InputBox.ShowInputBox("Enter till date:", sLastDate)
                 sTillTime = Easychart.Finance.Win.InputBox.ShowInputBox("Enter till time:", "15:30")
             End If
+            chldChart = New frmChartIntraday
         Else
             chldChart = New frmChart
         End If
@@ -2038,8 +2044,9 @@ Module General
         Catch ex As System.Net.WebException
 
             If Not ex.Response Is Nothing Then
-                Dim reader As New IO.StreamReader(ex.Response.GetResponseStream)
-                sData = reader.ReadToEnd
+                Using reader As New IO.StreamReader(ex.Response.GetResponseStream)
+                    sData = reader.ReadToEnd
+                End Using
             Else
                 ''#13022020 added a check so that in case of internet interrupt we will get response if not at least we have ability to log error message at api side to servcies.
                 sData = ex.Message
