@@ -41,6 +41,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM PracticalSheet", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE PracticalSheet (" & _
 			"AnalysisDate varchar(10), " & _
@@ -76,6 +77,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM OBOS", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE OBOS (" & _
 			"CheckDateTime DateTime, " & _
@@ -107,6 +109,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM STOC", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE STOC (" & _
 			"CheckDateTime DateTime, " & _
@@ -137,6 +140,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM TSBMaster", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE TSBMaster (" & _
 			"TSID int, " & _
@@ -189,6 +193,7 @@ Module Main
         Try
             Cursor.Current = Cursors.WaitCursor
             rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM TSBDetail", gsConStr)
+            rs.Close()
         Catch ex As Exception
             sb = "CREATE TABLE TSBDetail (" &
             "TSID int, " &
@@ -242,6 +247,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM StopLossTarget", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE StopLossTarget (" & _
 			"StockCode varchar(20), " & _
@@ -279,6 +285,7 @@ Module Main
 		Try
 			Cursor.Current = Cursors.WaitCursor
 			rs = OLEDBLibrary.GetDataReader("SELECT TOP 1 * FROM TejiMandi", gsConStr)
+			rs.Close()
 		Catch ex As Exception
 			sb = "CREATE TABLE TejiMandi (" & _
             "CheckDateTime DateTime, " &
