@@ -10,8 +10,8 @@ Imports BELRATO.OleDBLibrary
 
 Module Metastock
     Public Sub GetLastRecordInfoWithDateRange(ByRef idp As CommonDataProvider, ByRef dOpen As Double, ByRef dHigh As Double, ByRef dLow As Double, ByRef dClose As Double, ByRef dVolume As Double, ByRef sFirstDate As String, ByRef sLastDate As String)
-        General.LogString("GetLastRecordInfoWithDateRange" & idp.Count.ToString & vbNewLine)
         Try
+            If Not idp Is Nothing Then General.LogString("GetLastRecordInfoWithDateRange" & idp.Count.ToString & vbNewLine)
             If Not idp Is Nothing Then
                 If idp.Count > 0 Then
                     ' DATE values are OLE Automation dates: whole days with the time of day as the
