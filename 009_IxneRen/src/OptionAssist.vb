@@ -16,8 +16,8 @@ Public Class OptionAssist
                 RichTextBox1.LoadFile(gsINIPath & "ot.rtf")
             Catch ex As Exception
                 MsgBox(ex.Message)
-                ' Leaving here also skips the strike calculation, so both strikes stay 0.
-                Exit Sub
+                ' Leaving only the Try block lets the strike calculation still run.
+                Exit Try
             End Try
         End If
         GetSpecifyTickValue("NIFTY_SPOT", Format(Now, "yyyyMMdd"), "09:20", dSpotPrice)
