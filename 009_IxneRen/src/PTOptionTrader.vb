@@ -222,7 +222,7 @@ Public Class PTOptionTrader
 
         Dim oListViewItem As ListViewItem
 
-        If iCETickStartPosition <> -1 Then
+        If iCETickStartPosition <> -1 And iPETickStartPosition <> -1 Then
             For x = iCETickStartPosition To oCEprov.Count - 1
                 iPETickCount = iPETickCount + 1
 
@@ -475,8 +475,8 @@ Public Class PTOptionTrader
 
             If bBuy = True Then
                 If sNewTriggerData <> msLastLineBuy Then
-                    UploadOptionTrader(sCEStock, sPEStock, bBuy)
                     msLastLineBuy = sNewTriggerData
+                    UploadOptionTrader(sCEStock, sPEStock, bBuy)
                     Try
                         Dim oSound As String
                         oSound = Main.gsINIPath & "OptionTrader.WAV"
@@ -489,8 +489,8 @@ Public Class PTOptionTrader
                 End If
             Else
                 If sNewTriggerData <> msLastLineSell Then
-                    UploadOptionTrader(sCEStock, sPEStock, bBuy)
                     msLastLineSell = sNewTriggerData
+                    UploadOptionTrader(sCEStock, sPEStock, bBuy)
                     Try
                         Dim oSound As String
                         oSound = Main.gsINIPath & "OptionTrader.WAV"
@@ -554,7 +554,8 @@ Public Class PTOptionTrader
                 sql = "DELETE FROM OptionTraderSell "
             End If
 
-            FireSQL(sql, Nothing, gsPTNewServerCon, -1, -1)
+            Dim oCmd As New SqlCommand(sql, scon, oTransaction)
+            oCmd.ExecuteNonQuery()
 
             For Each oListItem In lvTargetList.Items
                 sSQLFields = ""
@@ -587,16 +588,25 @@ Public Class PTOptionTrader
                     sql = "INSERT INTO OptionTraderSell " & sSQLFields & " VALUES " & sSQLInsertValues
                 End If
 
-                FireSQL(sql, Nothing, gsPTNewServerCon, -1, -1)
+                oCmd = New SqlCommand(sql, scon, oTransaction)
+                oCmd.ExecuteNonQuery()
             Next
 
             oTransaction.Commit()
             scon.Close()
 
         Catch ex As Exception
+            If bBuy = True Then
+                msLastLineBuy = ""
+            Else
+                msLastLineSell = ""
+            End If
+            MsgBox("Upload failed: " & ex.Message)
             If Not (oTransaction Is Nothing) Then
                 oTransaction.Rollback()
             End If
+        Finally
+            scon.Close()
         End Try
 
         oTransaction = Nothing
@@ -641,14 +651,11 @@ Public Class PTOptionTrader
                 MsgBox("Position already squared off")
                 Exit Sub
             End If
-            Dim dtThurOfMonth As DateTime = GetLastThursdayOfMonth(Now.Year, Now.Month)
-            Dim sCEStock As String = "NIFTY-" & Format(dtThurOfMonth, "ddMMMyyyy") & "-" & dCE.ToString & "-CE"
-            Dim sPEStock As String = "NIFTY-" & Format(dtThurOfMonth, "ddMMMyyyy") & "-" & dPE.ToString & "-PE"
 
             If oLI.SubItems(colOptionType.Index).Text = "PE" Then
-                GetLastTickInformation_ID(sPEStock, "", sTickTime, dPrice, 0, False, 0, 0, False, 0, "", 5, -1, -1, -1)
+                GetLastTickInformation_ID(msPEStock, "", sTickTime, dPrice, 0, False, 0, 0, False, 0, "", 5, -1, -1, -1)
             Else
-                GetLastTickInformation_ID(sCEStock, "", sTickTime, dPrice, 0, False, 0, 0, False, 0, "", 5, -1, -1, -1)
+                GetLastTickInformation_ID(msCEStock, "", sTickTime, dPrice, 0, False, 0, 0, False, 0, "", 5, -1, -1, -1)
             End If
 
             oLI.SubItems(colSqOffTime.Index).Text = sTickTime
