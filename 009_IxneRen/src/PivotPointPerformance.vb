@@ -75,6 +75,7 @@ Public Class PivotPointPerformance
         Dim pbRetVal As Boolean
 
         Cursor.Current = Cursors.WaitCursor
+        cmdLoad.Enabled = False
         lvGroupItems.BeginUpdate()
         For Each li In lvGroupItems.Items
             lblStatus.Text = "Processing: " & li.Text
@@ -84,6 +85,7 @@ Public Class PivotPointPerformance
             pbRetVal = ProcessStock(li)
         Next
         lvGroupItems.EndUpdate()
+        cmdLoad.Enabled = True
         lblStatus.Text = "..."
         Cursor.Current = Cursors.Default
 
@@ -190,34 +192,34 @@ Public Class PivotPointPerformance
                                     li.SubItems(11).Text = "C T2"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 ElseIf mlIntraday.dSeClose >= Val(li.SubItems(6).Text) Then
                                     li.SubItems(11).Text = "C T1"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 ElseIf mlIntraday.dSeClose <= Val(li.SubItems(5).Text) Then
                                     li.SubItems(11).Text = "C SL"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 End If
                             Else
                                 If mlIntraday.dSeClose <= Val(li.SubItems(7).Text) Then
                                     li.SubItems(11).Text = "C T2"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 ElseIf mlIntraday.dSeClose <= Val(li.SubItems(6).Text) Then
                                     li.SubItems(11).Text = "C T1"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 ElseIf mlIntraday.dSeClose >= Val(li.SubItems(5).Text) Then
                                     li.SubItems(11).Text = "C SL"
                                     li.SubItems(12).Text = mlIntraday.dSeClose.ToString
                                     li.SubItems(13).Text = RetTime(mlIntraday.iSeTime)
-                                    Return True
+                                    Exit Do
                                 End If
                             End If
                         Else
