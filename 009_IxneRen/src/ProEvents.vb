@@ -143,6 +143,7 @@ Public Class ProEvents
                     FireSQL(lsSQL, Nothing, gsPTNewServercon, -1, -1)
                 Catch loErr As Exception
                     MsgBox(loErr.Message)
+                    Exit Sub
                 End Try
 
                 MsgBox("Done")
@@ -205,6 +206,7 @@ Public Class ProEvents
                     loSelItem.SubItems.Item(4).Text = cboNewStatus.Text
                 Catch loErr As Exception
                     MsgBox(loErr.Message)
+                    Exit Sub
                 End Try
                 LoadExistingEvents()
                 MsgBox("Status changed")
