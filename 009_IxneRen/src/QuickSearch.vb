@@ -64,7 +64,7 @@ Module QuickSearch
                 ' The exchange is the first-level folder name relative to the chosen root. For
                 ' example, root "C:\Data" and folder "C:\Data\NSE" give "NSE"; the +1 drops the
                 ' separator.
-                sExchange = d.Substring(sPath.Length + 1)
+                sExchange = d.Substring(sPath.TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar).Length + 1)
                 LogString("QS: FindSecuritiesInPath " & sPath & "/" & d)
                 FindSecuritiesInPath(con, d, sExchange)
             Next
@@ -106,6 +106,7 @@ Module QuickSearch
         Dim rdr As New METALIBLib.MLReader
         If rdr.iMaRecordsAvailableIn(sFile) = True Then
             rdr.OpenDirectory(sFile)
+            Try
             frm.lblStatus.Text = "Scanning " & sPath
             frm.lblStatus.Refresh()
             ' Lets the status label repaint while the scan blocks the UI thread.
@@ -140,7 +141,9 @@ Module QuickSearch
                     Debug.WriteLine("Error: " & ex.Message)
                 End Try
             End While
+            Finally
             rdr.CloseDirectory()
+            End Try
             rdr = Nothing
 
         End If
