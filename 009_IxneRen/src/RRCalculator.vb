@@ -33,6 +33,7 @@ Public Class RRCalculator
 		lblRisk.Text = Math.Abs(Val(txtMarketPrice.Text) - Val(txtStopLoss.Text))
 		lblReward.Text = Math.Abs(Val(txtTarget.Text) - Val(txtMarketPrice.Text))
 		If Val(lblRisk.Text) = 0 Then
+			lblRR.Text = ""
 			Exit Sub
 		End If
 		lblRR.Text = "1:" & Format(Math.Abs(Val(lblReward.Text) / Val(lblRisk.Text)), "0.00")
