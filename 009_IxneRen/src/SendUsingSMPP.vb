@@ -25,7 +25,7 @@ Public Class SendUsingSMPP
     Public Function RunURL(sURL As String) As Integer
         Dim rc As Integer
         Dim strResponse As String
-        Dim httpRequest As WebClient
+        Dim httpRequest As WebClient = Nothing
         Dim urlToVisit As String
 
         Cursor.Current = Cursors.WaitCursor
@@ -39,7 +39,9 @@ Public Class SendUsingSMPP
         Catch ex As Exception
             LogString(ex.Message)
             Cursor.Current = Cursors.Default
-            Return rc
+            Return -1
+        Finally
+            If httpRequest IsNot Nothing Then httpRequest.Dispose()
         End Try
 
         Cursor.Current = Cursors.Default
