@@ -118,9 +118,9 @@ Public Class SwingAssist
                     ' Current Exit = Square Off and New Entry = Buy
                     dGLP = 0
                     dPts = 0
-                    ' For a short, the percentage is taken against the exit close, not the entry.
-                    ' Entry 100 and close 95 give 5.26%.
-                    dGLP = ((dEntryPrice - provider("CLOSE")(i)) / provider("CLOSE")(i)) * 100
+                    ' For a short, the percentage is taken against the entry price.
+                    ' Entry 100 and close 95 give 5%.
+                    dGLP = ((dEntryPrice - provider("CLOSE")(i)) / dEntryPrice) * 100
                     dPts = dEntryPrice - provider("CLOSE")(i)
                     sCurrentEntryExit = "B"
                     dEntryPrice = provider("CLOSE")(i)
