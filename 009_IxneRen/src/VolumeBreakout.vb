@@ -120,6 +120,7 @@ Public Class VolumeBreakout
             If lvNew Is Nothing Then
                 lvNew = lvVolBreak.FindItemWithText(sStr, False, 0)
             Else
+                If lvNew.Index + 1 >= lvVolBreak.Items.Count Then Return Nothing
                 lvNew = lvVolBreak.FindItemWithText(sStr, False, lvNew.Index + 1)
             End If
             If lvNew Is Nothing Then Return Nothing
