@@ -5,7 +5,7 @@ Public Class frmAddCandle
     Public Registration As METALIBLib.MLRegistration
 
     ''' <summary>
-    ''' Returns True only when the symbol exists. The fields are filled either way.
+    ''' Returns True only when the symbol exists. The fields are filled either way, unless Metalib cannot be loaded.
     ''' </summary>
     Public Function Initalise(ByVal sPath As String, ByVal sStock As String, ByVal sDate As String) As Boolean
         Dim bRetVal As Boolean
@@ -16,6 +16,7 @@ Public Class frmAddCandle
             Registration = New METALIBLib.MLRegistration
         Catch e As Exception
             MsgBox("This installation has invalid version of Metalib! Aborting data downloading operation.")
+            Return bRetVal
         End Try
 
         Registration.SetRegistrationInfo("SAMPLE LICENSEE", "YOUR_METALIB_KEY")
@@ -44,6 +45,10 @@ Public Class frmAddCandle
     Private Sub cmdOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpen.Click
         Dim loWriter As METALIBLib.MLWriter
         Dim llDate As Long
+        If txtDate.Text.Length < 10 Then
+            MsgBox("Please enter the date as dd.MM.yyyy!")
+            Exit Sub
+        End If
         loWriter = New METALIBLib.MLWriter
 
         ' The text must be in dd.MM.yyyy form, at least 10 characters, or Substring throws. The
@@ -85,6 +90,7 @@ Public Class frmAddCandle
     Private Sub txtDate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDate.Leave
         Dim loReader As METALIBLib.MLReader
         Dim llDate As Long
+        If txtDate.Text.Length < 10 Then Exit Sub
         loReader = New METALIBLib.MLReader()
 
         llDate = Val(txtDate.Text.Substring(6, 4) + txtDate.Text.Substring(3, 2) + txtDate.Text.Substring(0, 2))
