@@ -203,6 +203,7 @@ Public Class frmAlerts
             Dim frmARI As New frmAlertData
             frmARI.Initialise(item.Text, item.SubItems(1).Text, item.SubItems(6).Text)
             frmARI.ShowDialog()
+            frmARI.Dispose()
             ' The list is reloaded however the edit dialog was closed, so it reflects any changes
             ' made there.
             Initialise()
