@@ -175,13 +175,13 @@ Partial Public Class frmChart
 
             chartWin = sender.Chart
 
-            ' The close button is moved only when the first area's Y axis is on the right. It is
-            ' shifted left by the axis width so it sits inside the plot.
+            ' The close button is placed at the right edge of the area. When the first area's Y
+            ' axis is on the right, it is shifted left by the axis width so it sits inside the plot.
             If chartWin.Areas.Item(0).AxisY.AxisPos = AxisPos.Right Then
                 i -= chartWin.CurrentYAxisWidth
-                btnClose.Left = chart.Left + i
-                btnClose.Top = chart.Top + rect.Top + 1
             End If
+            btnClose.Left = chart.Left + i
+            btnClose.Top = chart.Top + rect.Top + 1
 
         End If
     End Sub
@@ -504,10 +504,16 @@ Partial Public Class frmChart
     Private Sub ThreadHandler()
         Dim dClose As Double
 
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New MethodInvoker(AddressOf ThreadHandler))
+            Exit Sub
+        End If
+
         ' Locks the chart first and then the data manager, and releases them in reverse order at
         ' the end. Any other code taking both locks must use the same order.
         Monitor.Enter(chart)
         Monitor.Enter(dmMeta)
+        Try
 
         chart.Designing = False
         chart.NeedRebind(True)
@@ -546,8 +552,10 @@ Partial Public Class frmChart
         End Try
 
         chart.StockBars = chart.StockBars
+        Finally
         Monitor.Exit(dmMeta)
         Monitor.Exit(chart)
+        End Try
     End Sub
 
     Private Sub SetIDPCycleBase(ByRef idp As Easychart.Finance.DataProvider.IDataProvider)
@@ -585,7 +593,7 @@ Partial Public Class frmChart
 
     ''' <summary>
     ''' Does nothing while a previous refresh thread is still running. Otherwise the caller blocks
-    ''' for at most 5000 ms while ThreadHandler runs. The reference is then cleared whether or not
+    ''' for at most 5000 ms while the refresh thread runs. The reference is then cleared only if
     ''' the thread has finished.
     ''' </summary>
     Sub RefreshData()
@@ -598,7 +606,7 @@ Partial Public Class frmChart
         t.Priority = System.Threading.ThreadPriority.Normal
         t.Start()
         t.Join(5000)
-        t = Nothing
+        If Not t.IsAlive Then t = Nothing
     End Sub
 #End Region
 
@@ -615,7 +623,7 @@ Partial Public Class frmChart
         ' same value.
         If Button1.Tag = "0" Then
             Dim sMins As String = Easychart.Finance.Win.InputBox.ShowInputBox("Interval (mts): ", CStr(5.5))
-            If sMins <> "" Then
+            If Val(sMins) * 60 * 1000 >= 1 Then
                 Button1.Tag = "1"
                 Button1.ImageIndex = 1
                 ' The input is in minutes. For example, 5.5 minutes gives 5.5 * 60 * 1000 = 330000
