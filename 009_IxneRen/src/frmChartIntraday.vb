@@ -650,6 +650,10 @@ Public Class frmChartIntraday
     End Sub
 
     Private Sub ThreadHandler()
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New MethodInvoker(AddressOf ThreadHandler))
+            Exit Sub
+        End If
         ' The chart is locked first and the data manager second, and they are released in reverse
         ' order. Any other code that locks both must use the same order, or the two threads can
         ' deadlock.
@@ -746,12 +750,11 @@ Public Class frmChartIntraday
         ' same state.
         If Button1.Tag = "0" Then
             nVal = InputBox.ShowInputBox("Interval (mts): ", 5.5)
-            If nVal <> "" Then
+            If nVal <> "" AndAlso CInt(Val(nVal) * 60 * 1000) > 0 Then
                 Button1.Tag = "1"
                 Button1.ImageIndex = 1
                 ' The interval is entered in minutes and converted to milliseconds, so 5.5 becomes
-                ' 330000 ms. Non-numeric input gives 0, which Timer.Interval rejects with an
-                ' exception.
+                ' 330000 ms. Non-numeric or zero input leaves auto-refresh off.
                 Timer1.Interval = CInt(Val(nVal) * 60 * 1000)
                 Timer1.Enabled = True
             End If
@@ -1158,7 +1161,7 @@ Skip:
 
                 End If
 
-                Initialise(SecurityFilePath, SecuritySymbol, msDateFrom, msDateTo, msStockGroup, mbGroupIsFav, "23.59")
+                Initialise(SecurityFilePath, SecuritySymbol, msDateFrom, msDateTo, msStockGroup, mbGroupIsFav, "23:59")
                 dt.Dispose()
                 Exit Sub
             Else
@@ -1213,11 +1216,9 @@ Skip:
         Dim f As New frmReco
 
         Dim sDateTo As String
-        If Not dmMeta Is Nothing Then
-            dmMeta = Nothing
-        End If
-        dmMeta = New Easychart.Finance.DataProvider.MSDataManager(SecurityFilePath)
-        If Not Metastock.GetSecurityInformation(dmMeta, SecurityFilePath, SecuritySymbol, SecurityName, , sDateTo) Then
+        Dim dmData As Easychart.Finance.DataProvider.MSDataManager = Nothing
+        dmData = New Easychart.Finance.DataProvider.MSDataManager(SecurityFilePath)
+        If Not Metastock.GetSecurityInformation(dmData, SecurityFilePath, SecuritySymbol, SecurityName, , sDateTo) Then
 
         End If
         f.Initialise(SecuritySymbol, SecurityName, SecurityFilePath, mdClose, sDateTo)
