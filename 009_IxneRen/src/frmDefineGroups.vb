@@ -55,7 +55,7 @@ Public Class frmDefineGroups
             Exit Sub
         End If
         '
-        If cboGroups.FindString(sInput) = -1 Then
+        If cboGroups.FindStringExact(sInput) = -1 Then
             ' The group row is inserted now, not on Save, so Cancel does not undo it.
             sSQL = "INSERT INTO GroupMaster VALUES (" & EncloseStrInQuotes(sInput) & ",'0')"
             FireSQL(sSQL, Nothing, gsConStr, -1, -1)
@@ -140,10 +140,10 @@ Public Class frmDefineGroups
         End If
         '
         For Each objItem In lvExchangeStocks.SelectedItems
-            objItem2 = lvGroupItems.FindItemWithText(objItem.Text)
+            objItem2 = If(lvGroupItems.Items.Count = 0, Nothing, lvGroupItems.FindItemWithText(objItem.Text, False, 0, False))
             If objItem2 IsNot Nothing Then
-                ' FindItemWithText matches by prefix, so finding "ABCD" for "ABC" does not count
-                ' as already present.
+                ' FindItemWithText ignores case, so finding "abc" for "ABC" does not count as
+                ' already present.
                 If objItem2.Text <> objItem.Text Then
                     objItem2 = Nothing
                 End If
@@ -241,7 +241,12 @@ Public Class frmDefineGroups
         Cursor.Current = Cursors.WaitCursor
         ' The entered text becomes part of the file name, so 3 gives C:\group3.txt. An existing
         ' file is overwritten.
-        Dim swr As New StreamWriter("C:\group" & InputBox("Filenum:", "Filenum", "0") & ".txt")
+        Dim sFileNum As String = InputBox("Filenum:", "Filenum", "0")
+        If sFileNum = "" Then
+            Cursor.Current = Cursors.Default
+            Exit Sub
+        End If
+        Dim swr As New StreamWriter("C:\group" & sFileNum & ".txt")
         '
         sSQL = "DELETE FROM GroupMaster WHERE GroupName = " & EncloseStrInQuotes(cboGroups.Text)
         ' The deletes come first, so the script can be run again where the group already exists.
