@@ -247,7 +247,7 @@ Public Class frmDefineTSDetail
         Dim sValues As String = ""
         Dim sChartSQL As String = ""
 
-        Dim bNewEntry As Boolean = False
+        Static bNewEntry As Boolean = False
 
         Dim sFormula As String
 
@@ -461,6 +461,7 @@ Public Class frmDefineTSDetail
                 FireSQL(sChartSQL, Nothing, gsConStr, -1, -1)
                 sChartSQL = "insert into scanner (scannername, scannerformulaname, userdefined, LongShort) values ('" & txtSystemName.Text.Replace("'", "''") & " (Bearish)', 'SSIGNAL_" & msTSID & "', 1, 2)"
                 FireSQL(sChartSQL, Nothing, gsConStr, -1, -1)
+                bNewEntry = False
             End If
 
             ' DialogResult is set only here, after the database writes and all three registrations
@@ -716,6 +717,7 @@ Public Class frmDefineTSDetail
         txtSell1M2.Text = txtBuy1M2.Text
         txtSell2M1.Text = txtBuy2M1.Text
         txtSell2M2.Text = txtBuy2M2.Text
+        ConstructTextualQuery()
     End Sub
     ''' <summary>
     ''' Returns True for every indicator that needs a typed number. Closing Price and the three Open
