@@ -42,6 +42,8 @@ Public Class frmDeliveryData
             cnnTemp.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If cnnTemp IsNot Nothing Then cnnTemp.Close()
         End Try
     End Sub
 End Class
