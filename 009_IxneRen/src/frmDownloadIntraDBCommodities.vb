@@ -137,7 +137,9 @@ Public Class frmDownloadIntraDBCommodities
                 If dtTemp2 > Now Then
                     Exit For
                 End If
-                StartDownload(False, 1, dtTemp2, txtLastDownloadDate.Text)
+                If Not StartDownload(False, 1, dtTemp2, txtLastDownloadDate.Text) Then
+                    Exit For
+                End If
                 If dtTemp2.TimeOfDay > Now.TimeOfDay Then
                     Exit For
                 End If
@@ -461,10 +463,10 @@ Public Class frmDownloadIntraDBCommodities
                         lblStock.Text = GetColumnValue(dr, "Stock")
                         lblStock.Refresh()
                         Application.DoEvents()
-                        ' Every row is stored under the requested slot's date and time, not its
-                        ' own TickTime. The stock code is passed as the name too. Val parses with
+                        ' Every row is stored under the requested slot's date and its own
+                        ' TickTime. The stock code is passed as the name too. Val parses with
                         ' '.' as the decimal mark whatever the culture.
-                        UpdateStockData(GetColumnValue(dr, "Stock"), GetColumnValue(dr, "Stock"), Val(Format(dtStart, "yyyyMMdd")), Format(dtStart, "HH:mm"), Val(GetColumnValue(dr, "Openrate")), Val(GetColumnValue(dr, "Highrate")), Val(GetColumnValue(dr, "Lowrate")), Val(GetColumnValue(dr, "Closerate")), Val(GetColumnValue(dr, "StockVolume")), 0)
+                        If Not UpdateStockData(GetColumnValue(dr, "Stock"), GetColumnValue(dr, "Stock"), Val(Format(dtStart, "yyyyMMdd")), nTickTime, Val(GetColumnValue(dr, "Openrate")), Val(GetColumnValue(dr, "Highrate")), Val(GetColumnValue(dr, "Lowrate")), Val(GetColumnValue(dr, "Closerate")), Val(GetColumnValue(dr, "StockVolume")), 0) Then bRet = False
                     Next
                 Next
                 Beep()
@@ -510,6 +512,7 @@ Public Class frmDownloadIntraDBCommodities
                     command.Parameters.AddWithValue("CLOSERATE", dClose)
                     command.Parameters.AddWithValue("StockVolume", dVolume)
                     command.ExecuteNonQuery()
+                    bRet = True
                 End Using
             End Using
         Catch ex As Exception
@@ -681,8 +684,12 @@ Public Class frmDownloadIntraDBCommodities
                     adapter.InsertCommand = command
                     ' Writes only the DataSet table named "RTDATA". If that table is missing,
                     ' Update throws, and the catch below reports it.
-                    adapter.Update(ds, "RTDATA")
-                    connection.Close()
+                    Try
+                        adapter.Update(ds, "RTDATA")
+                    Finally
+                        connection.Close()
+                    End Try
+                    Exit For
                 Next
             Else
                 AddToStatusListbox("No data for: " & sDloadDate, lstStatusHist)
