@@ -113,6 +113,8 @@ Public Class frmEventViewer
                                         lvSubItem = lvItem.SubItems.Add(Format(100 * (dToYest - Val(lvItem.SubItems(colOptClose.Index).Text)) / Val(lvItem.SubItems(colOptClose.Index).Text), "0.00") + "%")
                                     ElseIf lvItem.SubItems(colOptSignal.Index).Text = "SELL" Then
                                         lvSubItem = lvItem.SubItems.Add(Format(100 * (Val(lvItem.SubItems(colOptClose.Index).Text) - dToYest) / dToYest, "0.00") + "%")
+                                    Else
+                                        lvSubItem = lvItem.SubItems.Add("")
                                     End If
 
                                     Dim sStopLoss As String = ""
