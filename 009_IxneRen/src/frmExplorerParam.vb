@@ -24,6 +24,9 @@ Public Class frmExplorerParam
 
         No = -1
         PT = ParamType
+        Me.cboPeriodicity.Visible = False
+        Me.txtEntry.Visible = False
+        Me.txtDate.Visible = False
 
         If ParamType = enmEntryType.etPeriodicity Then
             Me.cboPeriodicity.Visible = True
