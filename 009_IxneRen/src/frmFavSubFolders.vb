@@ -34,6 +34,11 @@ Public Class frmFavSubFolders
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         ' Enter also comes here, since cmdSave is the AcceptButton.
+        If txtSubFolder.Text <> "" Then
+            cmdAddNew_Click(sender, e)
+            Exit Sub
+        End If
+
         If lstFolders.SelectedIndex = -1 Then
             MsgBox("Please select a sub folder from the list", MsgBoxStyle.OkOnly, General.LicensedTo)
             Exit Sub
