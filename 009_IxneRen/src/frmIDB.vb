@@ -94,6 +94,9 @@ Public Class frmIDB
             obj = New CRealTimeThread()
             t = New Threading.Thread(AddressOf obj.IntradayBreak)
             t.Priority = Threading.ThreadPriority.Normal
+            mbActive = True
+            cmdStartStop.Text = "Stop"
+            DisableControls()
             t.Start()
         Else
             MsgBox("Intraday path not defined")
@@ -154,7 +157,8 @@ Public Class frmIDB
     Private Sub frmTM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' WindowOpacity is a percentage, e.g. "80" gives 0.8.
-        Me.Opacity = Val(GetKeyValue("WindowOpacity", "")) / 100
+        Dim dOpacity As Double = Val(GetKeyValue("WindowOpacity", ""))
+        If dOpacity > 0 Then Me.Opacity = dOpacity / 100
 
         FillList()
         FillList1()
@@ -175,6 +179,7 @@ Public Class frmIDB
             ListView1.Items.Clear()
             ListView2.Items.Clear()
         Catch ex As Exception
+            GenericErrorMessage(ex, "Clear TejiMandi")
 
         End Try
     End Sub
