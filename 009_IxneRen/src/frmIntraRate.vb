@@ -139,11 +139,11 @@ Public Class frmIntraRate : Inherits System.Windows.Forms.Form
 
             lsSQL = ""
             BuildSQLForUpdate(lsSQL, "DisplayTime", EncloseStrInQuotes(lsTime))
-            BuildSQLForUpdate(lsSQL, "CurClose", ldClose.ToString)
-            BuildSQLForUpdate(lsSQL, "PrevClose", ldPrev.ToString)
-            BuildSQLForUpdate(lsSQL, "Volume", ldVol.ToString)
-            BuildSQLForUpdate(lsSQL, "PrevVolume", ldPrevVol.ToString)
-            BuildSQLForUpdate(lsSQL, "PrevDayClose", ldPrevDayClose.ToString)
+            BuildSQLForUpdate(lsSQL, "CurClose", ldClose.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForUpdate(lsSQL, "PrevClose", ldPrev.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForUpdate(lsSQL, "Volume", ldVol.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForUpdate(lsSQL, "PrevVolume", ldPrevVol.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForUpdate(lsSQL, "PrevDayClose", ldPrevDayClose.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
             ' The update is keyed by StockCode, so every row with that code receives the same tick
             ' values.
