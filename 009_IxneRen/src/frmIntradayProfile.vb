@@ -64,8 +64,8 @@ Public Class frmIntradayProfile
         txtCommTime.Text = "09:55"
         txtCommEndTime.Text = "23:30"
 
-        ' Every read passes "" as its fallback, so a key with no saved value shows as an empty
-        ' field.
+        ' The profile reads pass "" as their fallback, so a key with no saved value shows as an
+        ' empty field; the time reads fall back to the defaults set above.
         Dim Sett As New Settings(Main.gsINIPath & "idprofile.xml")
 
         txtInvPerStock.Text = Sett.ReadString("Profile", "InvPerStock", "")
@@ -73,10 +73,10 @@ Public Class frmIntradayProfile
         txtMaxProfit.Text = Sett.ReadString("Profile", "MaxProfit", "")
         txtMaxTrades.Text = Sett.ReadString("Profile", "MaxTrades", "")
         txtMaxOpenTrades.Text = Sett.ReadString("Profile", "MaxTradesOpen", "")
-        txtTime.Text = Sett.ReadString("Profile", "PreferedTime", "")
-        txtEndTime.Text = Sett.ReadString("Profile", "PreferedTimeEnd", "")
-        txtCommTime.Text = Sett.ReadString("Profile", "PreferedTimeCommodities", "")
-        txtCommEndTime.Text = Sett.ReadString("Profile", "PreferedTimeEndCommodities", "")
+        txtTime.Text = Sett.ReadString("Profile", "PreferedTime", txtTime.Text)
+        txtEndTime.Text = Sett.ReadString("Profile", "PreferedTimeEnd", txtEndTime.Text)
+        txtCommTime.Text = Sett.ReadString("Profile", "PreferedTimeCommodities", txtCommTime.Text)
+        txtCommEndTime.Text = Sett.ReadString("Profile", "PreferedTimeEndCommodities", txtCommEndTime.Text)
         Sett = Nothing
     End Sub
 
