@@ -136,8 +136,9 @@ Public Class frmOBOS
     End Sub
 
     Private Sub frmTick_Load(sender As Object, e As EventArgs) Handles Me.Load
-        ' The setting is a percentage, so 80 gives 0.8; an empty or non-numeric value gives 0.
-        Me.Opacity = Val(GetKeyValue("WindowOpacity", "")) / 100
+        ' The setting is a percentage, so 80 gives 0.8; an empty or non-numeric value keeps the form's own opacity.
+        Dim dOpacity As Double = Val(GetKeyValue("WindowOpacity", ""))
+        If dOpacity > 0 Then Me.Opacity = dOpacity / 100
         Call FillList_Gainers()
         Call FillList_Loosers()
 
@@ -156,6 +157,7 @@ Public Class frmOBOS
             Me.ListView1.Items.Clear()
             Me.ListView2.Items.Clear()
         Catch ex As Exception
+            GenericErrorMessage(ex, "OBOS clear")
         End Try
     End Sub
 
@@ -194,11 +196,12 @@ Public Class frmOBOS
 
     ''' <summary>
     ''' IntraFileChangedNotification exits while mbActive is False, so the flag is held True for
-    ''' this call and set False afterwards, whatever it was before.
+    ''' this call and restored to its previous value afterwards.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim bWasActive As Boolean = mbActive
         mbActive = True
         gfrmMain.DataDownloaded(False, False)
-        mbActive = False
+        mbActive = bWasActive
     End Sub
 End Class
