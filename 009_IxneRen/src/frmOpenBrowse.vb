@@ -128,9 +128,9 @@ Public Class frmOpenBrowse
                     If Path.IsPathRooted(item) Then
                         lstSelectedDir.Items.Add(item)
                     Else
-                        ' FindString matches by prefix and ignores case. The first group whose
-                        ' name starts with the saved text is the one that gets checked.
-                        Dim iStocksOfInterest As Integer = lstStockGroup.FindString(item)
+                        ' FindStringExact matches the whole name and ignores case. The first group
+                        ' whose name equals the saved text is the one that gets checked.
+                        Dim iStocksOfInterest As Integer = lstStockGroup.FindStringExact(item)
                         If Not iStocksOfInterest = -1 Then
                             lstStockGroup.SetItemChecked(iStocksOfInterest, True)
                         End If
@@ -1021,10 +1021,15 @@ Public Class frmOpenBrowse
 
         ' The empty child must be removed before the real subfolders are added. Otherwise it would
         ' stay as a blank entry and the node would count as loaded with one extra child.
-        e.Node.Nodes.Clear()
-
         'show list of directories
-        sList = Directory.GetDirectories(e.Node.Tag)
+        Try
+            sList = Directory.GetDirectories(e.Node.Tag)
+        Catch ex As Exception
+            LogString("tvDir_BeforeExpand: " & ex.Message)
+            Exit Sub
+        End Try
+
+        e.Node.Nodes.Clear()
 
         Array.Sort(sList)
         For Each s In sList
@@ -1138,11 +1143,14 @@ Public Class frmOpenBrowse
 
                 Try
                     Dim w As New METALIBLib.MLWriter
-                    ' Securities are deleted from msCurDir, the folder last listed, and then the
-                    ' list is reloaded.
-                    w.OpenDirectory(msCurDir)
-                    w.DeleteSecurity(sCode)
-                    w.CloseDirectory()
+                    ' Securities are deleted from the folder in each row's Path column, and then
+                    ' the list is reloaded.
+                    w.OpenDirectory(i.SubItems(5).Text)
+                    Try
+                        w.DeleteSecurity(sCode)
+                    Finally
+                        w.CloseDirectory()
+                    End Try
                     w = Nothing
                 Catch ex As Exception
                     LogString(ex.Message)
