@@ -93,10 +93,12 @@ Public Class frmOpenIntradayChart
 
                 sMySQL &= " ORDER BY Stock"
             Else
-                ' Only mbStocks is consulted here, so any non-stock mode shows commodity
-                ' favourites.
+                ' Stock and option modes show their own favourites; any other mode shows
+                ' commodity favourites.
                 If mbStocks Then
                     sMySQL = "SELECT DISTINCT Stock FROM RTDATA WHERE CommodityYN = 0 AND FavYN = 1 ORDER BY Stock"
+                ElseIf mbOptions Then
+                    sMySQL = "SELECT DISTINCT Stock FROM RTDATA WHERE CommodityYN = 0 AND OptionYN = 1 AND FavYN = 1 ORDER BY Stock"
                 Else
                     sMySQL = "SELECT DISTINCT Stock FROM RTDATA WHERE CommodityYN = 1 AND FavYN = 1 ORDER BY Stock"
                 End If
