@@ -133,12 +133,15 @@ Public Class frmOpenSearch
                     End With
                     SelectFirstItemInListView(lvResult)
                 End If
-                oOleConn = Nothing
             Catch ex As Exception
                 Dim st As String
                 st = "1>>>" & ex.Message & "/" & ex.TargetSite.ToString
                 If Not ex.InnerException Is Nothing Then st = st & "/" & ex.InnerException.Message
                 MsgBox(st)
+            Finally
+                If oOleRead IsNot Nothing Then oOleRead.Close()
+                If oOleConn IsNot Nothing Then oOleConn.Close()
+                oOleConn = Nothing
             End Try
             System.Windows.Forms.Cursor.Current = Cursors.Default
         End If
