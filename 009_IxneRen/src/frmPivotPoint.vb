@@ -91,7 +91,9 @@ Public Class frmPivotPoint
                         Dim done As Boolean = False
                         '1) Market gap down 3% from last day's close
                         'IF TODAY'S OPEN < LAST DAY'S CLOSE
-                        If oDP("OPEN")(oDP.Count - 1) < oDP("CLOSE")(oDP.Count - 2) Then
+                        If oDP.Count < 2 Then
+                            ' A single bar has no previous close, so there is no gap to test.
+                        ElseIf oDP("OPEN")(oDP.Count - 1) < oDP("CLOSE")(oDP.Count - 2) Then
 
                             'AND TODAY'S OPEN <= CLOSE - (+3%)(LAST DAY'S CLOSE)
                             Dim openPlus3percentOfPreviousClose As Double = oDP("CLOSE")(oDP.Count - 2) + (-0.03 * oDP("CLOSE")(oDP.Count - 2))
@@ -172,6 +174,7 @@ Public Class frmPivotPoint
                 oDP = Nothing
             Catch ex As Exception
                 Debug.Print("A")
+                If lstItem.SubItems.Count <= colRemarks.Index Then lstItem.Tag = "0"
             End Try
         Next
         MsgBox("Processed")
@@ -184,6 +187,7 @@ Public Class frmPivotPoint
     Private Sub cmdUpload_Click(sender As Object, e As EventArgs) Handles cmdUpload.Click
         Dim lstItem As ListViewItem
         Dim sFields As String, sValues As String, sSQL As String
+        Dim bFailed As Boolean
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -198,7 +202,9 @@ Public Class frmPivotPoint
             sSQL = "DELETE FROM PivotPoints WHERE GroupName = " & DataLibrary.EncloseStrInQuotes(cboGroups.Text)
             SQLDbLibrary.FireSQL(sSQL, Nothing, Main.gsPTNewServercon, -1, -1)
         Catch ex As Exception
-
+            Cursor.Current = Cursors.Default
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
 
         Try
@@ -213,24 +219,24 @@ Public Class frmPivotPoint
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockCode", DataLibrary.EncloseStrInQuotes(lstItem.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockName", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(1).Text))
                     ' Price columns go in unquoted as the "0.00" text shown in the list.
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", lstItem.SubItems.Item(3).Text)
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", lstItem.SubItems.Item(4).Text)
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", lstItem.SubItems.Item(5).Text)
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", lstItem.SubItems.Item(6).Text)
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", lstItem.SubItems.Item(7).Text)
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", lstItem.SubItems.Item(8).Text)
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", Double.Parse(lstItem.SubItems.Item(3).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", Double.Parse(lstItem.SubItems.Item(4).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", Double.Parse(lstItem.SubItems.Item(5).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", Double.Parse(lstItem.SubItems.Item(6).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", Double.Parse(lstItem.SubItems.Item(7).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", Double.Parse(lstItem.SubItems.Item(8).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "CMPDate", DataLibrary.EncloseStrInQuotes(txtFirstDate.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "Remarks", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(colRemarks.Index).Text))
                     sSQL = "INSERT INTO PivotPoints" & sFields & " VALUES " & sValues
                     Try
                         SQLDbLibrary.FireSQL(sSQL, Nothing, Main.gsPTNewServercon, -1, -1)
                     Catch ex As Exception
-
+                        bFailed = True
                     End Try
                 End If
             Next
         Catch ex As Exception
-
+            bFailed = True
         End Try
         lblStatus.Text = ""
         Try
@@ -241,13 +247,18 @@ Public Class frmPivotPoint
             MsgBox(ex.Message)
         End Try
         Cursor.Current = Cursors.Default
-        MsgBox("Uploaded!")
+        If bFailed Then
+            MsgBox("Some items were not uploaded!")
+        Else
+            MsgBox("Uploaded!")
+        End If
     End Sub
 
 
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
         Dim lstItem As ListViewItem
         Dim sFields As String, sValues As String, sSQL As String
+        Dim bFailed As Boolean
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -286,11 +297,12 @@ Public Class frmPivotPoint
                 End If
             Next
         Catch ex As Exception
-
+            bFailed = True
+            MsgBox(ex.Message)
         End Try
         lblStatus.Text = ""
         Cursor.Current = Cursors.Default
-        MsgBox("Saved!")
+        If Not bFailed Then MsgBox("Saved!")
     End Sub
 
     Private Sub cmdAddRemark_Click(sender As Object, e As EventArgs) Handles cmdAddRemark.Click
