@@ -164,6 +164,7 @@ Public Class frmPortfolioDetail
 
         sSQL = "Select Distinct Symbol FROM TPMSDetail WHERE PortfolioID = " & SqlNumber(msPortfolioID)
         dRd = GetDataReader(sSQL, gsConStr, Nothing, 0)
+        cboOptStock.Items.Clear()
         Do While dRd.Read
             cboOptStock.Items.Add(GetColumnValue(dRd, "Symbol"))
         Loop
@@ -452,6 +453,9 @@ Public Class frmPortfolioDetail
         ActSave(False)
     End Sub
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If Not ValidateForm() Then
+            Exit Sub
+        End If
         ActSave(True)
         Me.DialogResult = DialogResult.OK
         Exit Sub
