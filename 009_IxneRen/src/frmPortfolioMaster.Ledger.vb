@@ -25,6 +25,7 @@ Partial Public Class frmPortfolioMaster
         End If
 
         oReader = New System.IO.StreamReader(OpenFileDialog1.FileName)
+        Try
         ' The first three lines of the file are a header and are discarded, so the loop starts on
         ' the fourth line.
         sData = oReader.ReadLine
@@ -117,7 +118,9 @@ Partial Public Class frmPortfolioMaster
 lbl_READ_NEXT_RECORD:
         Loop
 
-        oReader.Close()
+        Finally
+            oReader.Close()
+        End Try
 
         Dim sMasterPortID As String
         'Check whether the portfolio exists. If it does, ask user whethr he wants to overwrite it
@@ -509,8 +512,8 @@ lbl_READ_NEXT_RECORD:
         Dim sngBuyTotalQty As Integer = 0
         Dim sngSellTotalQty As Integer = 0
         ' These hold the sum of Qty times Rate, which is the traded value, not a rate.
-        Dim sngBuyTotalRate As Single = 0.0
-        Dim sngSellTotalRate As Single = 0.0
+        Dim sngBuyTotalRate As Double = 0.0
+        Dim sngSellTotalRate As Double = 0.0
 
         pp.StartDoc()
         pp.PaperSize = PrintPreviewNET.enmPaperSize.enmA4

@@ -373,8 +373,8 @@ Partial Public Class frmPortfolioMaster
     Private Class CLedgerStock
         Public bBuy As Boolean
         Public ActionDate As String
-        Public Qty As Single
-        Public Rate As Single
+        Public Qty As Double
+        Public Rate As Double
     End Class
 
     Private Sub lvPM_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvPM.SelectedIndexChanged
