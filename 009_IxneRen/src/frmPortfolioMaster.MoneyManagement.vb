@@ -72,9 +72,9 @@ Partial Public Class frmPortfolioMaster
             End If
         Else
             li.ImageIndex = 0
-            ' This branch compares upward as for a long position, whatever the sign of the
-            ' quantity.
-            If Val(li.SubItems(colTarget.Index).Text) > 0 And dCurrentPrice >= Val(li.SubItems(colTarget.Index).Text) Then
+            ' This branch compares upward for a long or zero quantity and downward for a short
+            ' position.
+            If Val(li.SubItems(colTarget.Index).Text) > 0 And ((Val(li.SubItems(colQty.Index).Text) >= 0 And dCurrentPrice >= Val(li.SubItems(colTarget.Index).Text)) Or (Val(li.SubItems(colQty.Index).Text) < 0 And dCurrentPrice <= Val(li.SubItems(colTarget.Index).Text))) Then
                 bTargetAchieved = True
                 li.ImageIndex = 2
             End If
@@ -199,6 +199,7 @@ Partial Public Class frmPortfolioMaster
                 Dim sSQL As String = "SELECT TOP 1 * FROM TPMSDetail Where PortfolioID = " & cboPortfolio.SelectedValue.ToString & " AND Symbol = " & EncloseStrInQuotes(saSplit(1))
                 sSQL = sSQL & " AND FilePath = " & EncloseStrInQuotes(saSplit(0)) & " ORDER BY SerID"
                 Dim oRS As OleDbDataReader = OleDBLibrary.GetDataReader(sSQL, Main.gsConStr, Nothing, 0)
+                Try
                 If oRS.Read Then
                     Dim sActionDate As String = ""
                     Dim dtActionDate As Date
@@ -213,7 +214,7 @@ Partial Public Class frmPortfolioMaster
                         Dim dtTimeTarget As Date, iElapsedDays As Integer
                         dtTimeTarget = dtActionDate.AddDays(iTimeTarget)
                         iElapsedDays = DateDiff(DateInterval.Day, dtActionDate, dtTimeTarget)
-                        If iElapsedDays > iTimeTarget Then
+                        If DateDiff(DateInterval.Day, dtActionDate, Now) > iTimeTarget Then
                             li.SubItems(colStrength.Index).Text = "Beyoind Time"
                         Else
                             Dim iPerDayMove As Integer = 0, iProfit As Integer = 0
@@ -228,7 +229,7 @@ Partial Public Class frmPortfolioMaster
                             iPerDayMove = CInt(dMove / iElapsedDays)
 
                             iElapsedDays = DateDiff(DateInterval.Day, dtActionDate, Now)
-                            Dim dProfit As Double = (dPrevClose - dAvgPrice)
+                            Dim dProfit As Double = If(bShortSell, dAvgPrice - dPrevClose, dPrevClose - dAvgPrice)
                             ' Avoids dividing by zero when the entry was made today.
                             If iElapsedDays > 0 Then
                                 ' Example: previous close 110, rate 100, 5 days gives 2 per day.
@@ -272,7 +273,7 @@ Partial Public Class frmPortfolioMaster
                     iDateDiff = DateDiff(DateInterval.Day, dtActionDate, Now)
                     If bShortSell = False Then
                         If dTarget > dPrevClose Then
-                            If iDateDiff > iTimeTarget Then
+                            If iTimeTarget <> 0 And iDateDiff > iTimeTarget Then
                                 'Let user know if the stock has not reached it's price target and stock has exceeded the time target
                                 Dim sTemp2 As String = "Analyze the stock '%S%' as the time target has reached but the stock has not reached its price target."
                                 sTemp2 = sTemp2.Replace("%S%", saSplit(1))
@@ -286,7 +287,7 @@ Partial Public Class frmPortfolioMaster
                         End If
                     Else
                         If dTarget < dPrevClose Then
-                            If iDateDiff > iTimeTarget Then
+                            If iTimeTarget <> 0 And iDateDiff > iTimeTarget Then
                                 'Let user know if the stock has not reached it's price target and stock has exceeded the time target
                                 Dim sTemp2 As String = "Analyze the stock '%S%' as the time target has reached but the stock has not reached its price target."
                                 sTemp2 = sTemp2.Replace("%S%", saSplit(1))
@@ -323,7 +324,7 @@ Partial Public Class frmPortfolioMaster
                         End If
                     Else 'Still held stocks
                         iDateDiff = DateDiff(DateInterval.Day, dtActionDate, Now)
-                        If Val(li.SubItems(colUnrealisedPL.Index).Text) > 0 And iDateDiff < 365 Then
+                        If Val(li.SubItems(colUnrealisedPL.Index).Text) > 0 And iDateDiff <= 300 Then
                             li.SubItems(colTaxStatus.Index).Text = "Applicable" 'Halei ham short term tax bharo
                         ElseIf Val(li.SubItems(colUnrealisedPL.Index).Text) > 0 And iDateDiff > 365 Then
                             li.SubItems(colTaxStatus.Index).Text = "Not Applicable" 'No Tax
@@ -339,7 +340,9 @@ Partial Public Class frmPortfolioMaster
 
                 End If
                 ' The reader is closed once per row, after every use of oRS and dtActionDate.
-                oRS.Close()
+                Finally
+                    oRS.Close()
+                End Try
 
 
             Next
@@ -353,6 +356,7 @@ Partial Public Class frmPortfolioMaster
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
