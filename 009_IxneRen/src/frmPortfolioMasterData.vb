@@ -121,7 +121,7 @@ Public Class frmPortfolioMasterData
         End If
 
         If (txtPortfolioName.Text <> "") Then
-            Dim sSQL As String = "SELECT PortfolioName FROM TPMSMaster Where PortfolioName = " & DataLibrary.EncloseStrInQuotes(txtPortfolioName.Text)
+            Dim sSQL As String = "SELECT PortfolioName FROM TPMSMaster Where PortfolioName = " & DataLibrary.EncloseStrInQuotes(Trim(txtPortfolioName.Text))
             ' When editing, the portfolio's own row is excluded so keeping its current name
             ' passes.
             If mbEdit = True Then sSQL = sSQL & " And PortfolioID <> " & Val(msPortfolioID)
