@@ -117,7 +117,9 @@ Public Class frmPraticalSheet
                     C = dp("CLOSE")(dp.Count - 1)
                     ' The previous close needs at least two records, and VolumeIsMore needs four;
                     ' the check above only rules out an empty provider.
-                    PC = dp("CLOSE")(dp.Count - 2)
+                    If dp.Count > 1 Then
+                        PC = dp("CLOSE")(dp.Count - 2)
+                    End If
                     V = dp("VOLUME")(dp.Count - 1)
                     txtClose.Text = Format(C, "0.00")
                     '
@@ -291,7 +293,7 @@ Public Class frmPraticalSheet
                         fDB = FormulaBase.GetFormulaByName(sFormulaName)
                         fP = fDB.Run(dp)
                         ipLong = fP.Item(fP.Count - 1)
-                        If PosCross(5, ipOpen, ipShort) Or PosCross(5, ipShort, ipLong) Then
+                        If PosCross(5, ipShort, ipOpen) Or PosCross(5, ipLong, ipShort) Then
                             txtMA.Text = "Sell"
                             nCountBuy += 1
                         Else
@@ -647,8 +649,8 @@ Public Class frmPraticalSheet
 
     ''' <summary>
     ''' Returns True when the solid line's last crossing within the final window is upward. Only the
-    ''' last six bars are scanned, and each compares with the bar before it, so at least seven
-    ''' values are needed. Comparisons are strict, so a bar where the lines are equal neither starts
+    ''' last six bars are scanned, and each compares with the bar before it, so with fewer than seven
+    ''' values the first bar is skipped. Comparisons are strict, so a bar where the lines are equal neither starts
     ''' nor ends a crossing. An upward crossing followed by a downward one in the same window gives
     ''' False. The sell branches swap the arguments, so True there means the red line crossed below
     ''' the other line.
@@ -663,7 +665,7 @@ Public Class frmPraticalSheet
 
         Dim bState As Boolean = False
         Dim i As Integer
-        For i = fdsolid.Length - 6 To fdsolid.Length - 1
+        For i = Math.Max(1, fdsolid.Length - 6) To fdsolid.Length - 1
             If bState Then
                 If fdsolid(i) < fddash(i) And _
                 fdsolid(i - 1) > fddash(i - 1) Then
@@ -683,11 +685,14 @@ Public Class frmPraticalSheet
 
     ''' <summary>
     ''' True only when V is strictly greater than the highest of the three bars before the last one.
-    ''' The provider must hold at least four records. For example, with earlier volumes 100, 150 and
+    ''' With fewer than four records it returns False. For example, with earlier volumes 100, 150 and
     ''' 120, a V of 150 gives False and 151 gives True.
     ''' </summary>
     Private Function VolumeIsMore(ByVal V As Double, ByRef idp As Easychart.Finance.DataProvider.IDataProvider) As Boolean
         Dim dHigestVol As Double = 0
+        If idp.Count < 4 Then
+            Return False
+        End If
 
         dHigestVol = idp("VOLUME")(idp.Count - 2)
         If dHigestVol < idp("VOLUME")(idp.Count - 3) Then
@@ -936,7 +941,7 @@ Public Class frmPraticalSheet
             SaveAllPracticals(mcollPS)
             cmdCancel_Click(Nothing, Nothing)
         Catch exp As Exception
-            'do nuffink
+            MsgBox("Error deleting Practical Study.")
         End Try
     End Sub
 
