@@ -70,6 +70,7 @@ Public Class frmPraticalSheetMain
             ' Val turns non-numeric text into 0, shown as "0.00"; "123.456" becomes "123.46".
             lvItm.SubItems.Add(Format(Val(mobjPS.StockClose), "0.00"))
             If mobjPS.Verdict = "0" Or mobjPS.Verdict = "-1" Then
+                strVerdict = ""
                 lvItm.SubItems.Add("")
             ElseIf mobjPS.Verdict = "2" Then
                 strVerdict = "B"
@@ -212,7 +213,7 @@ Public Class frmPraticalSheetMain
 
     Private Sub cmdExport_Click(sender As Object, e As EventArgs) Handles cmdExport.Click
         Dim sSaveFilePath As String
-        Dim xls As ExcelPackage
+        Dim xls As ExcelPackage = Nothing
         Dim oSheet As ExcelWorksheet
         Dim strHeaders As String
         Dim arrHeaders() As String
@@ -443,6 +444,7 @@ Public Class frmPraticalSheetMain
             ' The workbook is written into the folder held in gsINIPath.
             xls.SaveAs(New FileInfo(gsINIPath & sSaveFilePath))
             oSheet = Nothing
+            xls.Dispose()
             xls = Nothing
             If File.Exists(gsINIPath & sSaveFilePath) Then
                 ' Opens the saved workbook with whatever program Windows associates with .xlsx.
@@ -450,6 +452,8 @@ Public Class frmPraticalSheetMain
             End If
         Catch ex As Exception
             MsgBox("Error exporting data: " & ex.Message)
+        Finally
+            If xls IsNot Nothing Then xls.Dispose()
         End Try
         ' The cursor is reset after both success and a caught error.
         Cursor.Current = System.Windows.Forms.Cursors.Default
