@@ -186,7 +186,7 @@ Public Class frmReco
             Else
                 objReco.LastModifiedDate = txtModDate.Text
             End If
-            objReco.LastModifiedTime = Format(Now, "hh:mm")
+            objReco.LastModifiedTime = Format(Now, "HH:mm")
             objReco.SecurityFilePath = lblPath.Text
             objReco.StockCode = lblSymbol.Text
             objReco.StockName = lblName.Text
@@ -215,7 +215,7 @@ Public Class frmReco
             Else
                 objReco.LastModifiedDate = txtModDate.Text
             End If
-            objReco.LastModifiedTime = Format(Now, "hh:mm")
+            objReco.LastModifiedTime = Format(Now, "HH:mm")
             objReco.SecurityFilePath = lblPath.Text
             objReco.StockCode = lblSymbol.Text
             objReco.StockName = lblName.Text
@@ -316,6 +316,7 @@ Public Class frmReco
                 cmdNew_Click(Nothing, Nothing)
             Else
                 lblMode.Text = "None"
+                cmdSave.Enabled = False
                 ListViewLibrary.SelectFirstItemInListView(lvReco)
             End If
         End If
