@@ -123,6 +123,9 @@ Public Class frmRecoMain
 
         Dim sSQLCmd As String
 
+        Dim sNiftyClose As String = CDbl(txtNiftyClose.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        Dim sSensexClose As String = CDbl(txtSensexClose.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
+
         sSQLCmd = "DELETE FROM NewsLetter " _
                    & "WHERE RecoDate = " & BELRATO.DateLibrary.ConvertDateInternalToSQL(txtRecoDate.Text, "").Replace("'", "#")
 
@@ -134,11 +137,11 @@ Public Class frmRecoMain
 
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "RecoDate", BELRATO.DateLibrary.ConvertDateInternalToSQL(txtRecoDate.Text, ""))
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "AnalysisDate", BELRATO.DateLibrary.ConvertDateInternalToSQL(txtPrevDay.Text, ""))
-            BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "NiftyClose", CDbl(txtNiftyClose.Text).ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "NiftyClose", sNiftyClose)
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "NiftySupport", BELRATO.DataLibrary.EncloseStrInQuotes(txtNiftySupport.Text))
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "NiftyResistance", BELRATO.DataLibrary.EncloseStrInQuotes(txtNiftyResistance.Text))
 
-            BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "SensexClose", CDbl(txtSensexClose.Text).ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "SensexClose", sSensexClose)
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "SensexSupport", BELRATO.DataLibrary.EncloseStrInQuotes(txtSensexSuport.Text))
             BELRATO.DataLibrary.BuildSQLForInsert(sInsrtStr, sValueStr, "SensexResistance", BELRATO.DataLibrary.EncloseStrInQuotes(txtSensexResistance.Text))
 
