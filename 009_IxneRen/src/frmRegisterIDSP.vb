@@ -43,22 +43,23 @@ Public Class frmRegisterIDSP
                 Exit Sub
             End If
             If MsgBox("Are you sure you wish to register the mobile number " & txtMobile.Text & " for receiving SMS's?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+            Dim bUpdated As Boolean = UpdateMobile(txtMobile.Text, "1")
             If mbAdmin = False Then
+                If bUpdated = False Then Exit Sub
                 ' Only the user's own number is kept locally, so an admin entry cannot overwrite
                 ' it.
                 SetKeyValue("Mobile", txtMobile.Text)
             End If
-            UpdateMobile(txtMobile.Text, "1")
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Exit Sub
         Else
             If MsgBox("Are you sure you wish to deregister your mobile number from receiving SMS's?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-            ' The key is cleared before the service call; txtMobile still holds the number to
-            ' send.
-            SetKeyValue("Mobile", "")
+            ' The key is cleared only after the service accepts the call; txtMobile holds the
+            ' number to send.
+            If UpdateMobile(txtMobile.Text, "0") = False Then Exit Sub
 
-            ' The dialog returns OK whatever the service replies.
-            UpdateMobile(txtMobile.Text, "0")
+            ' The dialog returns OK only when the service accepted the call.
+            SetKeyValue("Mobile", "")
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Exit Sub
         End If
