@@ -61,8 +61,8 @@ Public Class frmRegisteredMobileNumbers
             GenericErrorMessage(ex, "Unable to remove mobile number at this time")
             Exit Sub
         End Try
-        ' Reached only when the delete succeeded; on failure the item stays listed.
-        lvMobiles.Items.Remove(lvi)
+        ' Reached only when the delete succeeded; on failure the list is left as it was.
+        frmRegisteredMobileNumbers_Load(Nothing, Nothing)
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
