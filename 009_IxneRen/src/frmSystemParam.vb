@@ -155,7 +155,11 @@ Public Class frmSystemParam
             ' CreateDirectory also creates any missing parent folders. An invalid path or denied
             ' access raises an exception from this call.
             If Not System.IO.Directory.Exists(txtIntraSavePath.Text) Then
-                System.IO.Directory.CreateDirectory(txtIntraSavePath.Text)
+                Try
+                    System.IO.Directory.CreateDirectory(txtIntraSavePath.Text)
+                Catch ex As Exception
+                    ' The check below reports the folder as missing.
+                End Try
             End If
 
             If Not System.IO.Directory.Exists(txtIntraSavePath.Text) Then
@@ -182,7 +186,11 @@ Public Class frmSystemParam
             End If
 
             If Not System.IO.Directory.Exists(txtIntraSavePath.Text) Then
-                System.IO.Directory.CreateDirectory(txtIntraSavePath.Text)
+                Try
+                    System.IO.Directory.CreateDirectory(txtIntraSavePath.Text)
+                Catch ex As Exception
+                    ' The check below reports the folder as missing.
+                End Try
             End If
 
             If Not System.IO.Directory.Exists(txtIntraSavePath.Text) Then
