@@ -175,7 +175,8 @@ Public Class frmTick
 
     Private Sub frmTick_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The setting is a percentage, so a stored value of 80 gives an opacity of 0.8.
-        Me.Opacity = Val(GetKeyValue("WindowOpacity", "")) / 100
+        Dim dOpacity As Double = Val(GetKeyValue("WindowOpacity", ""))
+        If dOpacity > 0 Then Me.Opacity = dOpacity / 100
         FillList_Gainers()
         FillList_Loosers()
         ' Start stays enabled when either intraday flag is "1".
@@ -184,13 +185,12 @@ Public Class frmTick
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         Try
-            ' This deletes every row in the table, including rows with StocksYN other than 1 that
-            ' the lists never show.
-            FireSQL("Delete from marketaction", Nothing, gsConStr, -1, -1)
+            ' StocksYN = 1 limits the delete to stock rows, so commodity rows are kept.
+            FireSQL("Delete from marketaction WHERE StocksYN = 1", Nothing, gsConStr, -1, -1)
             ListView1.Items.Clear()
             ListView2.Items.Clear()
         Catch ex As Exception
-
+            GenericErrorMessage(ex, "Clear MarketAction")
         End Try
     End Sub
 
