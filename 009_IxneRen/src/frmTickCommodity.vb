@@ -205,12 +205,13 @@ Public Class frmTickCommodity
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         Try
-            ' With no WHERE clause, this also deletes stock rows, not just commodities. If the
+            ' StocksYN = 0 limits the delete to commodity rows, so stock rows are kept. If the
             ' delete throws, both lists are left as they were.
-            Call BELRATO.OleDBLibrary.FireSQL("Delete from marketaction", , gsConStr)
+            Call BELRATO.OleDBLibrary.FireSQL("Delete from marketaction WHERE StocksYN = 0", , gsConStr)
             ListView1.Items.Clear()
             ListView2.Items.Clear()
         Catch ex As Exception
+            Call GenericErrorMessage(ex, "MarketAction clear")
         End Try
     End Sub
 
