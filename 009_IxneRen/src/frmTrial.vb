@@ -149,8 +149,9 @@ Public Class frmTrial
     End Sub
 
     Private Sub frmTick_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The setting is a percentage, so "80" gives 0.8, and it overrides the designer value.
-        Me.Opacity = Val(General.GetKeyValue("WindowOpacity", "")) / 100
+        ' The setting is a percentage, so "80" gives 0.8, and when set it overrides the designer value.
+        Dim dOpacity As Double = Val(General.GetKeyValue("WindowOpacity", ""))
+        If dOpacity > 0 Then Me.Opacity = dOpacity / 100
         FillList_Gainers()
         FillList_Loosers()
         ' Start stays disabled unless stock or commodity intraday is switched on.
