@@ -53,7 +53,13 @@ Public Class frmUpdateIntraStockPicks
         lvReco.Items.Clear()
 
         ' The date control uses "." as separator, so text is read as dd.mm.yyyy and rearranged to
-        ' yyyymmdd; Substring throws if the text is shorter than ten characters.
+        ' yyyymmdd; text shorter than ten characters is rejected as a malformed date.
+        If txtRecoDate.Text.Length < 10 Then
+            MsgBox("Enter recommendation date!")
+            txtRecoDate.Focus()
+            Cursor.Current = Cursors.Default
+            Exit Sub
+        End If
         Dim sRecoDate = txtRecoDate.Text.Substring(6, 4) & txtRecoDate.Text.Substring(3, 2) & txtRecoDate.Text.Substring(0, 2)
         ' The date goes into the SQL unquoted, so only an all-digit value may pass; this also
         ' catches a malformed date.
