@@ -14,11 +14,11 @@ Public Class frmViewProMessages
         Sql = "select MessageDate, MessageTime, MessageText from intradaymessages order by messagedate desc"
         dt = BELRATO.SQLDbLibrary.GetDataTable(Sql, "T", gsPTNewServercon, Nothing, 0)
         dgData.AllowUserToOrderColumns = False
+        dgData.RowHeadersVisible = False
+        dgData.DataSource = dt.DefaultView
         For Each Column As DataGridViewColumn In dgData.Columns
             Column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
-        dgData.RowHeadersVisible = False
-        dgData.DataSource = dt.DefaultView
         ' Index 2 is MessageText, the third field in the select, so reordering the query would
         ' make a different column fill the spare width.
         dgData.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
