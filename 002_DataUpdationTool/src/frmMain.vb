@@ -1915,6 +1915,7 @@ AddNewSec:
         SetPBMax(fi.Length)
 
         sy = New StreamReader(sFilename)
+        Try
         sLine = sy.ReadLine()
 
         If sLine = "" Then
@@ -1953,6 +1954,10 @@ AddNewSec:
                 bBadFile = True
             End If
         End While
+        Catch ex As Exception
+            sy.Close()
+            Throw
+        End Try
         sy.Close()
 
         Try
