@@ -161,7 +161,10 @@ BeginMaxID:
                 MsgBox("GetAdminMaxID: No rows in Administration")
             End If
         Catch Ex As Exception
-            If (Not (tr Is Nothing)) Then tr.Rollback()
+            Try
+                If (Not (tr Is Nothing)) Then tr.Rollback()
+            Catch
+            End Try
             nRetries = nRetries + 1
             ' Five retries after the first attempt, 5 seconds apart: about 25 seconds before
             ' returning 1 with lMaxID -1.
