@@ -59,6 +59,7 @@ Public Class PrintPreviewNET
 
         If sText = "" Then sText = "H"
         objSize = gr2.MeasureString(sText, objFont)
+        objFont.Dispose()
 
         TextHeight = objSize.Height / 10
 
