@@ -116,6 +116,7 @@ Public Class VolumeBreakout
         Dim lvNew As ListViewItem = Nothing
         ' Each search starts after the last prefix hit and stops with Nothing when no further item
         ' matches.
+        If lvVolBreak.Items.Count = 0 Then Return Nothing
         While True
             If lvNew Is Nothing Then
                 lvNew = lvVolBreak.FindItemWithText(sStr, False, 0)

@@ -280,7 +280,7 @@ Public Class frmDefineGroups
         '
         Dim objItem As ListViewItem
         '
-        objItem = lvExchangeStocks.FindItemWithText(TextBox1.Text, True, 0)
+        objItem = If(lvExchangeStocks.Items.Count = 0, Nothing, lvExchangeStocks.FindItemWithText(TextBox1.Text, True, 0))
         '
         If objItem IsNot Nothing Then
             ' The search matches the start of any column. Clearing the selection first means Enter
