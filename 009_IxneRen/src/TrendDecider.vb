@@ -13,7 +13,7 @@ Public Class TrendDecider
                 Application.DoEvents()
                 bUnCompressedBytes = General.Decompress(bCompressedBytes)
                 Dim ds As New DataSet
-                ds.ReadXml(New IO.StringReader(System.Text.Encoding.ASCII.GetString(bUnCompressedBytes)))
+                ds.ReadXml(New IO.StringReader(System.Text.Encoding.UTF8.GetString(bUnCompressedBytes)))
                 Dim dt As DataTable
                 Dim dr As DataRow
                 Dim lvItem As ListViewItem

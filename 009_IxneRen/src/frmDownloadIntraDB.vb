@@ -467,9 +467,7 @@ Public Class frmDownloadIntraDB
                 Dim ds As New DataSet
                 Dim dr As DataRow
 
-                ' The decompressed bytes are read as ASCII, so any non-ASCII character becomes
-                ' "?".
-                ds.ReadXml(New StringReader(ASCIIEncoding.ASCII.GetString(b2)))
+                ds.ReadXml(New StringReader(Encoding.UTF8.GetString(b2)))
 
                 Dim dtb As DataTable
                 For Each dtb In ds.Tables
@@ -723,7 +721,7 @@ Public Class frmDownloadIntraDB
 
                 Dim ds As New DataSet
 
-                ds.ReadXml(New StringReader(ASCIIEncoding.ASCII.GetString(b2)))
+                ds.ReadXml(New StringReader(Encoding.UTF8.GetString(b2)))
 
                 For Each dtb As DataTable In ds.Tables
                     '----------

@@ -446,8 +446,7 @@ Public Class frmDownloadIntraDBCommodities
                 Dim dt As DataTable
                 Dim dr As DataRow
 
-                ' ASCII decoding turns any non-ASCII byte into '?'.
-                ds.ReadXml(New IO.StringReader(System.Text.Encoding.ASCII.GetString(gsExpandedRawData)))
+                ds.ReadXml(New IO.StringReader(System.Text.Encoding.UTF8.GetString(gsExpandedRawData)))
 
 
                 Dim nTickTime As String
@@ -658,7 +657,7 @@ Public Class frmDownloadIntraDBCommodities
                 gsExpandedRawData = Decompress(gsRawData)
 
                 Dim ds As New DataSet
-                ds.ReadXml(New IO.StringReader(System.Text.Encoding.ASCII.GetString(gsExpandedRawData)))
+                ds.ReadXml(New IO.StringReader(System.Text.Encoding.UTF8.GetString(gsExpandedRawData)))
 
                 For Each dt In ds.Tables
                     ' The full-day import replaces that date's commodity rows. The delete runs

@@ -51,9 +51,7 @@ Public Class frmEventViewer
                 baBytes = IxneRen.General.Decompress(baData)
 
                 ds = New System.Data.DataSet
-                ' The decompressed bytes are read as ASCII, so any non-ASCII character becomes '?'
-                ' before the XML is parsed.
-                ds.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(baBytes)))
+                ds.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(baBytes)))
 
                 ' Both lists are cleared for each table. With several tables, only the last
                 ' table's rows stay visible, and the sound check runs once per table.

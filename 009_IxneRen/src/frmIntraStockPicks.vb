@@ -33,7 +33,7 @@ Public Class frmIntraStockPicks
             baData = oSrv.GetIDSP(sErr, bNoData)
             If bNoData = False Then
                 ds = New DataSet
-                ds.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(General.Decompress(baData))))
+                ds.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(General.Decompress(baData))))
                 For Each dt As DataTable In ds.Tables
                     For Each dr As DataRow In dt.Rows
                         li = lvPicks.Items.Add(DataLibrary.GetColumnValue(dr, "RecoTime"))

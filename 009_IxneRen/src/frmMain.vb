@@ -89,7 +89,7 @@ Public Class frmMain
             baData = oSrv.GetMessagesForDate(Format(Now(), "yyyyMMdd"), "", sErr, bNoData)
             If bNoData = False Then
                 ds = New DataSet
-                ds.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(General.Decompress(baData))))
+                ds.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(General.Decompress(baData))))
                 For Each dt As DataTable In ds.Tables
                     For Each dr As DataRow In dt.Rows
                         sTime = DataLibrary.GetColumnValue(dr, "MessageTime")
@@ -120,7 +120,7 @@ Public Class frmMain
             baData = oSrv.GetCorrections(sErr, bNoData)
             If bNoData = True Then Exit Sub
             ds = New DataSet
-            ds.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(General.Decompress(baData))))
+            ds.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(General.Decompress(baData))))
             con = New OleDbConnection(gsIDConStr)
             con.Open()
             For Each dt As DataTable In ds.Tables
