@@ -212,11 +212,11 @@ Public Class frmIntraRate : Inherits System.Windows.Forms.Form
             BuildSQLForInsert(lsKeyList, lsValueList, "SecurityFilename", EncloseStrInQuotes(lsFilename))
             BuildSQLForInsert(lsKeyList, lsValueList, "SecurityName", EncloseStrInQuotes(lsName))
             BuildSQLForInsert(lsKeyList, lsValueList, "DisplayTime", EncloseStrInQuotes(lsTime))
-            BuildSQLForInsert(lsKeyList, lsValueList, "CurClose", ldClose.ToString)
-            BuildSQLForInsert(lsKeyList, lsValueList, "PrevClose", ldPrev.ToString)
-            BuildSQLForInsert(lsKeyList, lsValueList, "Volume", ldVol.ToString)
-            BuildSQLForInsert(lsKeyList, lsValueList, "PrevVolume", ldPrevVol.ToString)
-            BuildSQLForInsert(lsKeyList, lsValueList, "PrevDayClose", ldPrevDayClose.ToString)
+            BuildSQLForInsert(lsKeyList, lsValueList, "CurClose", ldClose.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForInsert(lsKeyList, lsValueList, "PrevClose", ldPrev.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForInsert(lsKeyList, lsValueList, "Volume", ldVol.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForInsert(lsKeyList, lsValueList, "PrevVolume", ldPrevVol.ToString(System.Globalization.CultureInfo.InvariantCulture))
+            BuildSQLForInsert(lsKeyList, lsValueList, "PrevDayClose", ldPrevDayClose.ToString(System.Globalization.CultureInfo.InvariantCulture))
             ' New rows take the current list name, so all rows keep one WatchList value.
             BuildSQLForInsert(lsKeyList, lsValueList, "WatchList", EncloseStrInQuotes(msWatchList))
 
