@@ -152,7 +152,7 @@ Public Class frmDownloadIntraDB
                 ' The loop stops at the first slot whose time has not been reached yet.
                 If dtTemp > Now Then Exit For
 
-                Call StartDownload(False, 1, dtTemp, txtLastDownloadDate.Text)
+                If Not StartDownload(False, 1, dtTemp, txtLastDownloadDate.Text) Then Exit For
 
                 If dtTemp.TimeOfDay > Now.TimeOfDay Then Exit For
 
@@ -478,19 +478,19 @@ Public Class frmDownloadIntraDB
 
                         Application.DoEvents()
 
-                        ' Every row is stored under the requested slot time dt, not under its own
-                        ' TickTime. The stock code is passed as both code and name.
-                        UpdateStockData(BELRATO.DataLibrary.GetColumnValue(dr, "Stock"), _
+                        ' Every row is stored under the requested slot's date and its own TickTime.
+                        ' The stock code is passed as both code and name.
+                        If Not UpdateStockData(BELRATO.DataLibrary.GetColumnValue(dr, "Stock"), _
                                         BELRATO.DataLibrary.GetColumnValue(dr, "Stock"), _
                                         Val(Format(dt, "yyyyMMdd")), _
-                                        Format(dt, "HH:mm"), _
+                                        msLastTickTime, _
                                         Val(BELRATO.DataLibrary.GetColumnValue(dr, "Openrate")), _
                                         Val(BELRATO.DataLibrary.GetColumnValue(dr, "Highrate")), _
                                         Val(BELRATO.DataLibrary.GetColumnValue(dr, "Lowrate")), _
                                         Val(BELRATO.DataLibrary.GetColumnValue(dr, "Closerate")), _
                                         Val(BELRATO.DataLibrary.GetColumnValue(dr, "StockVolume")), _
                                         0, _
-                                        Val(BELRATO.DataLibrary.GetColumnValue(dr, "OptionDataYN")))
+                                        Val(BELRATO.DataLibrary.GetColumnValue(dr, "OptionDataYN"))) Then bData = False
                     Next
                 Next
 
@@ -559,8 +559,9 @@ Public Class frmDownloadIntraDB
         sSQL = "INSERT INTO RTDATA" + sSQLFields + " VALUES " + sSQLValues
 
         Try
-            ' Any insert error is swallowed, and that row is skipped without notice.
+            ' An insert error gives False, so the caller retries the slot.
             BELRATO.OleDBLibrary.FireSQL(sSQL, Nothing, gsIDConStr, -1, -1)
+            bSuccess = True
         Catch ex As Exception
         End Try
 
@@ -728,8 +729,7 @@ Public Class frmDownloadIntraDB
                     Dim sTempSQL As String, myadapter As New OleDbDataAdapter
 
                     ' The day's non-commodity rows are deleted before the bulk insert, so
-                    ' downloading a day again replaces it. This delete runs for every table in the
-                    ' response.
+                    ' downloading a day again replaces it.
                     sTempSQL = "DELETE FROM RTDATA WHERE TickDate = " + BELRATO.DataLibrary.EncloseStrInQuotes(Format(dt, "yyyyMMdd")) + " AND (CommodityYN = 0 OR CommodityYN IS NULL)"
                     BELRATO.OleDBLibrary.FireSQL(sTempSQL, Nothing, gsIDConStr, -1, -1)
 
@@ -753,9 +753,12 @@ Public Class frmDownloadIntraDB
                     cmd.Parameters.Add("OptionYN", OleDbType.SmallInt, 2, "OptionDataYN")
                     myadapter.InsertCommand = cmd
                     ' Only the table named RTDATA is written, whichever table the loop is on.
-                    myadapter.Update(ds, "RTDATA")
-
-                    cn.Close()
+                    Try
+                        myadapter.Update(ds, "RTDATA")
+                    Finally
+                        cn.Close()
+                    End Try
+                    Exit For
                     '----------
 
                 Next
