@@ -86,6 +86,10 @@ Public Class frmUpdateIntraStockPicksDetail
         Dim sValueList As String = ""
         ' The date control shows dd.mm.yyyy, and this reorders it into yyyymmdd for storage.
         ' Characters 6-9 give the year, 3-4 the month and 0-1 the day.
+        If txtRecoDate.Text.Length < 10 Then
+            MsgBox("Enter recommendation date!")
+            Exit Sub
+        End If
         Dim sRecoDate As String = txtRecoDate.Text.Substring(6, 4) & txtRecoDate.Text.Substring(3, 2) & txtRecoDate.Text.Substring(0, 2)
         If rbBuy.Checked = False And rbSell.Checked = False Then
             MsgBox("Enter signal (buy/sell)")
