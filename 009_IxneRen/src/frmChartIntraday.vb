@@ -330,14 +330,14 @@ Public Class frmChartIntraday
             Dim r As Rectangle = HitInfo.Area.Rect
             ' The button sits at the area's right edge, moved left by the Y-axis width. For
             ' example, an area at 0 with width 600, a 16-pixel button and a 50-pixel axis gives
-            ' 534. When the axis is not on the right, the button keeps its previous position.
+            ' 534. When the axis is not on the right, the button sits at the area's right edge.
             Dim nLeft As Integer = r.Left + r.Width - btnClose.Width
             Dim nl As Easychart.Finance.FormulaChart = sender.Chart
             If nl.Areas(0).AxisY.AxisPos = AxisPos.Right Then
                 nLeft = nLeft - nl.CurrentYAxisWidth
-                btnClose.Left = chart.Left + nLeft
-                btnClose.Top = chart.Top + r.Top + 1
             End If
+            btnClose.Left = chart.Left + nLeft
+            btnClose.Top = chart.Top + r.Top + 1
 
         End If
     End Sub
