@@ -160,13 +160,13 @@ Public Class frmTrial
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
         Try
-            ' Deletes every MarketAction row, including ones these lists never show. The lists are
-            ' cleared only if the delete succeeds, and errors are ignored.
-            BELRATO.OleDBLibrary.FireSQL("Delete from marketaction", Nothing, gsConStr, -1, -1)
+            ' Deletes the STOC rows these lists show. The lists are cleared only if the delete
+            ' succeeds.
+            BELRATO.OleDBLibrary.FireSQL("Delete from STOC WHERE StocksYN = 1", Nothing, gsConStr, -1, -1)
             ListView1.Items.Clear()
             ListView2.Items.Clear()
         Catch ex As Exception
-
+            General.GenericErrorMessage(ex, "Clear STOC")
         End Try
     End Sub
 
