@@ -659,6 +659,7 @@ Public Class frmChartIntraday
         ' deadlock.
         Monitor.Enter(chart)
         Monitor.Enter(dmMeta)
+        Try
 
         chart.Designing = False
         chart.NeedRebind(True)
@@ -709,9 +710,10 @@ Public Class frmChartIntraday
         ' The property is assigned its own value so that its setter runs again after the rebind
         ' above.
         chart.StockBars = chart.StockBars
-
+        Finally
         Monitor.Exit(dmMeta)
         Monitor.Exit(chart)
+        End Try
     End Sub
 
     Private Sub SetIDPCycleBase(ByRef idp As Easychart.Finance.DataProvider.IDataProvider)
