@@ -57,3 +57,17 @@ Public Class GeneralLibraryTests
         Assert.Equal(30.0, GeneralLibrary.GetIncludedPercentValue(230, 15), 6)
     End Sub
 End Class
+
+Public Class TimeControlTests
+    <Fact>
+    Public Sub TypedTimesGiveHoursAndMinutesAndOtherTextIsRefused()
+        Dim sTime As String = ""
+        For Each sEntry As String In {"0930", "9:30", "9.30"}
+            Assert.True(New TimeControl().CheckTime(sEntry, sTime))
+            Assert.Equal("09:30", sTime)
+        Next
+        For Each sEntry As String In {"x", "ab", "ab12"}
+            Assert.False(New TimeControl().CheckTime(sEntry, sTime))
+        Next
+    End Sub
+End Class

@@ -216,6 +216,7 @@ Public Class JobTests
         MakeSecurity(msData & "NSEOptions/NIFTY/Call", "NIFJAN24C21000", "NIFJAN24C21000", {20240104, 700, 760, 690, 750, 300, 9000})
         MakeSecurity(msData & "NSEOptions/NIFTY/Call", "NIFFEB24C21000", "NIFFEB24C21000", {20240104, 800, 860, 790, 850, 30, 900})
         MakeSecurity(msData & "NSEOptions/NIFTY/Put", "NIFJAN24P21000", "NIFJAN24P21000", {20240104, 20, 25, 18, 22, 400, 8000})
+        MakeSecurity(msData & "NSEOptions/NIFTY/Put", "NIFJAN25P21000", "NIFJAN25P21000", {20240104, 90, 95, 88, 92, 40, 800})
         Dim sTip As String = Path.GetDirectoryName(msData.TrimEnd("/"c)) & "/tip/"
         MakeSecurity(sTip, "500800", "UNITED", {20240104, 50, 51, 49, 50.5, 700, 0})
         Dim tip As New MemoryStream
@@ -240,7 +241,7 @@ Public Class JobTests
         Assert.Equal("UNITED|20240104 50 51 49 50.5 700 0", Prices("BSE/U", "500800"))
         Assert.Equal("NIFFEB24C21000/NIFFEB24C21000", Securities("NSEOptions/NIFTY/Call"))
         Assert.Equal("NIFJAN24C21000|20240104 700 760 690 750 300 9000", Prices("NSEOptions/NIFTY/Call/Backup/1", "NIFJAN24C21000"))
-        Assert.Equal("", Securities("NSEOptions/NIFTY/Put"))
+        Assert.Equal("NIFJAN25P21000/NIFJAN25P21000", Securities("NSEOptions/NIFTY/Put"))
         Assert.Equal("NIFJAN24P21000|20240104 20 25 18 22 400 8000", Prices("NSEOptions/NIFTY/Put/Backup/1", "NIFJAN24P21000"))
         Dim sReport As String = Report()
         For Each sLine As String In {"Adjusting: 532540 (" & msDDLPath & "BSE)  - Done.", "Changed from (WIPRO/507685) to (WIPRO LTD/WIPRO)",

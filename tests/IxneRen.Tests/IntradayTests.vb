@@ -83,9 +83,9 @@ Public Class IntradayTests
         File.WriteAllText(msApp & "site/soap/" & sMethod & "/" & sDate & ".xml", "<NewDataSet>" & sRows & "</NewDataSet>")
     End Sub
 
-    Private Function Rows(sSQL As String) As String
+    Private Function Rows(sSQL As String, Optional sConStr As String = Nothing) As String
         Dim con As OleDbConnection = Nothing
-        Return String.Join(" | ", BELRATO.OleDBLibrary.GetDataTable(sSQL, "T", msIDConStr, con, 0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
+        Return String.Join(" | ", BELRATO.OleDBLibrary.GetDataTable(sSQL, "T", If(sConStr, msIDConStr), con, 0).Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)))
     End Function
 
     ' The historical tab of the download window fetches a day's ticks from the first tick time on. Without an intraday
@@ -139,6 +139,13 @@ Public Class IntradayTests
         ' 1% and volume 1000 are the window's defaults: FLAT moved too little, THIN traded too little.
         Assert.Equal({"UP"}, CType(Ctl(frm, "ListView1"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         Assert.Equal({"DOWN"}, CType(Ctl(frm, "ListView2"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+
+        ' Stopped, Clear takes out the stock rows only; a commodity row belongs to the commodity window.
+        Dim sConStr As String = CStr(mMain.GetField("gsConStr").GetValue(Nothing))
+        BELRATO.OleDBLibrary.FireSQL("INSERT INTO MarketAction (StockCode, StocksYN) VALUES ('GOLD', 0)", Nothing, sConStr, -1, -1)
+        CType(Ctl(frm, "cmdStartStop"), Button).PerformClick()
+        CType(Ctl(frm, "cmdClear"), Button).PerformClick()
+        Assert.Equal("GOLD", Rows("SELECT StockCode FROM MarketAction", sConStr))
     End Sub
 
     <Fact>
@@ -164,6 +171,11 @@ Public Class IntradayTests
         ' %K over the last five bars: HI 90 (over 80), LO 10 (under 20), MID 50.
         Assert.Equal({"HI"}, CType(Ctl(frm, "ListView1"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         Assert.Equal({"LO"}, CType(Ctl(frm, "ListView2"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+
+        ' Stopped, Clear empties the table these lists come from.
+        CType(Ctl(frm, "cmdStartStop"), Button).PerformClick()
+        CType(Ctl(frm, "cmdClear"), Button).PerformClick()
+        Assert.Equal("0", Rows("SELECT COUNT(*) FROM STOC", CStr(mMain.GetField("gsConStr").GetValue(Nothing))))
     End Sub
 
     <Fact>
