@@ -115,7 +115,7 @@ Module Metastock
                 If sSecSymbol = RemoveUnPrintableChars(GetColumnValue(row, "Symbol")) Then
 
                     sSecName = RemoveUnPrintableChars(GetColumnValue(row, "name"))
-                    If Periodicity <> CType(1, MetaStockTimeFrame) Then 'if really need itraday don't report it as secuirty when only filename is desired
+                    If Periodicity <> MetaStockTimeFrame.Minutes Then 'if really need itraday don't report it as secuirty when only filename is desired
                         Periodicity = GetColumnValue(row, "time_frame")
                     End If
                     Interval = GetColumnValue(row, "ida_time")
@@ -156,7 +156,7 @@ Module Metastock
 
                 If sSecSymbol = RemoveUnPrintableChars(GetColumnValue(row, "Symbol")) Then
                     sSecName = RemoveUnPrintableChars(GetColumnValue(row, "name"))
-                    If Periodicity <> CType(1, MetaStockTimeFrame) Then 'if really need itraday don't report it as secuirty when only filename is desired
+                    If Periodicity <> MetaStockTimeFrame.Minutes Then 'if really need itraday don't report it as secuirty when only filename is desired
                         Periodicity = MetaStockTimeFrame.IntraDay
                     End If
                     Interval = GetColumnValue(row, "ida_time")
@@ -224,7 +224,7 @@ Module Metastock
             row = GetStockRow(msInternal, sSecSymbol)
             If Not row Is Nothing Then
                 sSecName = RemoveUnPrintableChars(GetColumnValue(row, "name"))
-                If Periodicity <> CType(1, MetaStockTimeFrame) Then 'if really need itraday don't report it as secuirty when only filename is desired
+                If Periodicity <> MetaStockTimeFrame.Minutes Then 'if really need itraday don't report it as secuirty when only filename is desired
                     Periodicity = GetColumnValue(row, "time_frame")
                 End If
                 Interval = GetColumnValue(row, "ida_time")

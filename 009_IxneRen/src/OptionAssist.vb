@@ -55,8 +55,8 @@ Public Class OptionAssist
             dtExpiry = GetLastThursdayOfMonth(Now.Year, Now.Month)
             Dim sCE As String = "NIFTY-" & Format(dtExpiry, "ddMMMyyyy") & "-" & dCE.ToString & "-CE"
             Dim sPE As String = "NIFTY-" & Format(dtExpiry, "ddMMMyyyy") & "-" & dPE.ToString & "-PE"
-            OpenChart("", sCE, True, True, "", False, CType(1, MetaStockTimeFrame), True)
-            OpenChart("", sPE, True, True, "", False, CType(1, MetaStockTimeFrame), True)
+            OpenChart("", sCE, True, True, "", False, MetaStockTimeFrame.Minutes, True)
+            OpenChart("", sPE, True, True, "", False, MetaStockTimeFrame.Minutes, True)
 
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Else

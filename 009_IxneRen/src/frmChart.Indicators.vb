@@ -457,7 +457,7 @@ Partial Public Class frmChart
                 Dim sFromDate As String
                 Dim sToDate As String
                 Dim name As String = ""
-                Dim interval As EasyChart.Finance.DataProvider.MetaStockTimeFrame = 0
+                Dim interval As EasyChart.Finance.DataProvider.MetaStockTimeFrame = EasyChart.Finance.DataProvider.MetaStockTimeFrame.UnKnown
                 Dim inttoday As Short = 0
                 ' A return of 1 leaves msDateFrom and msDateTo at the previous security's values,
                 ' and Initialise is still called with them.
@@ -508,7 +508,7 @@ Partial Public Class frmChart
             Dim sFromDate As String
             Dim sToDate As String
             Dim name As String = ""
-            Dim interval As EasyChart.Finance.DataProvider.MetaStockTimeFrame = 0
+            Dim interval As EasyChart.Finance.DataProvider.MetaStockTimeFrame = EasyChart.Finance.DataProvider.MetaStockTimeFrame.UnKnown
             Dim inttoday As Short = 0
             If GetSecurityInformation(dmMeta, SecurityFilePath, SecuritySymbol,
                                    name, sFromDate, sToDate, interval, inttoday) = 1 Then

@@ -357,7 +357,7 @@ Public Class frmIntraRate : Inherits System.Windows.Forms.Form
     Private Sub lvQuote_DoubleClick(sender As Object, e As System.EventArgs) Handles lvQuote.DoubleClick
         If sender.SelectedItems.Count > 0 Then
             ' The stock code is in SubItems(1). The Time column is SubItems(0).
-            OpenChart("", sender.SelectedItems(0).SubItems(1).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+            OpenChart("", sender.SelectedItems(0).SubItems(1).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True)
         End If
     End Sub
 

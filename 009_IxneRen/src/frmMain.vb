@@ -424,7 +424,7 @@ Public Class frmMain
         HideDataWindow()
         If frm.ShowDialog() = DialogResult.OK Then
             For Each sStock As String In CStr(frm.msSelStock).Split(","c)
-                OpenChart("", sStock, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+                OpenChart("", sStock, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True)
             Next
         End If
         frm.Dispose()

@@ -122,7 +122,7 @@ Public Class frmOBOS
         If sender.SelectedItems.Count > 0 Then
             ' SubItems(5) is the hidden StockCode column (width 0); the index depends on the order
             ' in which FillList_Gainers and FillList_Loosers add subitems.
-            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, CType(1, MetaStockTimeFrame), True)
+            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, MetaStockTimeFrame.Minutes, True)
         End If
     End Sub
 
@@ -172,7 +172,7 @@ Public Class frmOBOS
         End If
 
         For Each li In l.Items
-            OpenChart("", li.SubItems(5).Text, True, False, "", False, CType(1, MetaStockTimeFrame), True)
+            OpenChart("", li.SubItems(5).Text, True, False, "", False, MetaStockTimeFrame.Minutes, True)
         Next
 
     End Sub
@@ -189,7 +189,7 @@ Public Class frmOBOS
         End If
         Dim li As ListViewItem = ListViewLibrary.GetListViewSelectedItem(l)
         If li Is Nothing = False Then
-            OpenChart("", li.SubItems(5).Text, True, False, "", False, CType(1, MetaStockTimeFrame), True)
+            OpenChart("", li.SubItems(5).Text, True, False, "", False, MetaStockTimeFrame.Minutes, True)
         End If
 
     End Sub

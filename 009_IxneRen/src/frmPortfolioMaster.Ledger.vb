@@ -297,7 +297,7 @@ lbl_READ_NEXT_RECORD:
                 Dim sArray() As Object
                 sArray = Split(lvItem.Tag, "^")
                 If mbIntraday = True Then
-                    OpenChart("", sArray(0), True, True, "", False, CType(1, MetaStockTimeFrame), True)
+                    OpenChart("", sArray(0), True, True, "", False, MetaStockTimeFrame.Minutes, True)
                 Else
                     OpenChart(sArray(0), sArray(1), True, True, "", False, MetaStockTimeFrame.Day, False)
                 End If

@@ -73,7 +73,7 @@ Public Class frmTM
 
     Private Sub lvSignals_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lvSignals.DoubleClick
         If lvSignals.SelectedItems.Count > 0 Then
-            OpenChart("", lvSignals.SelectedItems(0).SubItems(1).Text, True, False, "", False, CType(1, MetaStockTimeFrame), True)
+            OpenChart("", lvSignals.SelectedItems(0).SubItems(1).Text, True, False, "", False, MetaStockTimeFrame.Minutes, True)
         End If
     End Sub
 

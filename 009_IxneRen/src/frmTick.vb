@@ -166,7 +166,7 @@ Public Class frmTick
         If sender.SelectedItems.Count > 0 Then
             ' SubItems(5) is the hidden StockCode column (width 0). The fill routines add it
             ' sixth, so any change to their column order must move this index too.
-            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True)
         End If
 
     End Sub
@@ -263,7 +263,7 @@ Public Class frmTick
         For Each loItem As ListViewItem In loLV.Items
             ' Opens one chart per row of the visible list, keyed by the same hidden StockCode
             ' column.
-            OpenChart("", loItem.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+            OpenChart("", loItem.SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True)
         Next
     End Sub
 
@@ -280,7 +280,7 @@ Public Class frmTick
         End If
         Dim loLI = GetListViewSelectedItem(loLV)
         If loLI Is Nothing = False Then
-            OpenChart("", loLI.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True)
+            OpenChart("", loLI.SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True)
         End If
     End Sub
 

@@ -185,7 +185,7 @@ Public Class frmTickCommodity
         ' The sender is late-bound, so both lists share this handler. Only the first selected row
         ' is opened.
         If sender.SelectedItems.Count > 0 Then
-            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
+            OpenChart("", sender.SelectedItems(0).SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True) 'v1.0.0.4 - added 0
         End If
     End Sub
 
@@ -278,7 +278,7 @@ Public Class frmTickCommodity
 
         ' This opens one chart for every row on the visible tab.
         For Each oListViewItem In oListView.Items
-            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
+            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True) 'v1.0.0.4 - added 0
         Next
     End Sub
 
@@ -297,7 +297,7 @@ Public Class frmTickCommodity
 
         oListViewItem = BELRATO.ListViewLibrary.GetListViewSelectedItem(oListView)
         If Not oListViewItem Is Nothing Then
-            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), True) 'v1.0.0.4 - added 0
+            OpenChart("", oListViewItem.SubItems(5).Text, True, False, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, True) 'v1.0.0.4 - added 0
         End If
     End Sub
 

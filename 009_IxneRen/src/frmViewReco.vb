@@ -215,7 +215,7 @@ Public Class frmViewReco
         If Not lvItem Is Nothing Then
             Dim lCReco As CReco
             lCReco = lvItem.Tag
-            General.OpenChart(lCReco.SecurityFilePath, lCReco.StockCode, True, True, "", False, CType(1, Easychart.Finance.DataProvider.MetaStockTimeFrame), False)
+            General.OpenChart(lCReco.SecurityFilePath, lCReco.StockCode, True, True, "", False, Easychart.Finance.DataProvider.MetaStockTimeFrame.Minutes, False)
         Else
             MsgBox("Select a list item.", , General.LicensedTo())
         End If
