@@ -669,7 +669,6 @@ Public Class PTOptionTrader
         ' Both names exist only after a refresh found data for both options. Setting DialogResult
         ' closes the form when it is shown modally.
         If msCEStock <> "" And msPEStock <> "" Then
-            Dim dtThurOfMonth As DateTime = GetLastThursdayOfMonth(Now.Year, Now.Month)
             OpenChart("", msCEStock, True, True, "", False, MetaStockTimeFrame.Daily, True)
             OpenChart("", msPEStock, True, True, "", False, MetaStockTimeFrame.Daily, True)
 
