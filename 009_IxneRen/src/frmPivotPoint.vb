@@ -218,13 +218,13 @@ Public Class frmPivotPoint
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "GroupName", DataLibrary.EncloseStrInQuotes(cboGroups.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockCode", DataLibrary.EncloseStrInQuotes(lstItem.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockName", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(1).Text))
-                    ' Price columns go in unquoted as the "0.00" text shown in the list.
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", Double.Parse(lstItem.SubItems.Item(3).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", Double.Parse(lstItem.SubItems.Item(4).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", Double.Parse(lstItem.SubItems.Item(5).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", Double.Parse(lstItem.SubItems.Item(6).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", Double.Parse(lstItem.SubItems.Item(7).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", Double.Parse(lstItem.SubItems.Item(8).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    ' Price columns go in unquoted, as the list's "0.00" text in the invariant form.
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", SqlPrice(lstItem, 3))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", SqlPrice(lstItem, 4))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", SqlPrice(lstItem, 5))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", SqlPrice(lstItem, 6))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", SqlPrice(lstItem, 7))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", SqlPrice(lstItem, 8))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "CMPDate", DataLibrary.EncloseStrInQuotes(txtFirstDate.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "Remarks", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(colRemarks.Index).Text))
                     sSQL = "INSERT INTO PivotPoints" & sFields & " VALUES " & sValues
@@ -255,6 +255,13 @@ Public Class frmPivotPoint
     End Sub
 
 
+    ''' <summary>
+    ''' The price column's "0.00" text, written in the current culture, in the invariant form that SQL takes.
+    ''' </summary>
+    Private Shared Function SqlPrice(ByVal lstItem As ListViewItem, ByVal nColumn As Integer) As String
+        Return Double.Parse(lstItem.SubItems.Item(nColumn).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
         Dim lstItem As ListViewItem
         Dim sFields As String, sValues As String, sSQL As String
@@ -282,12 +289,12 @@ Public Class frmPivotPoint
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "GroupName", DataLibrary.EncloseStrInQuotes(cboGroups.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockCode", DataLibrary.EncloseStrInQuotes(lstItem.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "StockName", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(1).Text))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", Double.Parse(lstItem.SubItems.Item(3).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", Double.Parse(lstItem.SubItems.Item(4).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", Double.Parse(lstItem.SubItems.Item(5).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", Double.Parse(lstItem.SubItems.Item(6).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", Double.Parse(lstItem.SubItems.Item(7).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
-                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", Double.Parse(lstItem.SubItems.Item(8).Text).ToString("0.00", System.Globalization.CultureInfo.InvariantCulture))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "ClosingPrice", SqlPrice(lstItem, 3))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S2", SqlPrice(lstItem, 4))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "S1", SqlPrice(lstItem, 5))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "PivotPoint", SqlPrice(lstItem, 6))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R1", SqlPrice(lstItem, 7))
+                    DataLibrary.BuildSQLForInsert(sFields, sValues, "R2", SqlPrice(lstItem, 8))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "CMPDate", DataLibrary.EncloseStrInQuotes(txtFirstDate.Text))
                     DataLibrary.BuildSQLForInsert(sFields, sValues, "Remarks", DataLibrary.EncloseStrInQuotes(lstItem.SubItems.Item(colRemarks.Index).Text))
                     sSQL = "INSERT INTO PivotPoints" & sFields & " VALUES " & sValues
