@@ -1218,8 +1218,7 @@ Skip:
         Dim f As New frmReco
 
         Dim sDateTo As String
-        Dim dmData As Easychart.Finance.DataProvider.MSDataManager = Nothing
-        dmData = New Easychart.Finance.DataProvider.MSDataManager(SecurityFilePath)
+        Dim dmData As New Easychart.Finance.DataProvider.MSDataManager(SecurityFilePath)
         If Not Metastock.GetSecurityInformation(dmData, SecurityFilePath, SecuritySymbol, SecurityName, , sDateTo) Then
 
         End If
