@@ -286,7 +286,7 @@ Public Class SQLDbLibrary
                    Optional ByRef con As SqlConnection = Nothing, Optional ByRef nErr As Integer = 0) As SqlDataReader
 
         Dim command As SqlCommand
-        Dim bOwnCon As Boolean = False
+        Dim bOpenedHere As Boolean = False
 
         nErr = 0
         Try
@@ -295,13 +295,13 @@ Public Class SQLDbLibrary
             If con Is Nothing Then
                 con = New SqlConnection(sConStr)
                 con.Open()
-                bOwnCon = True
+                bOpenedHere = True
             End If
             command = New SqlCommand(sSQL, con)
             GetDataReader = command.ExecuteReader(CommandBehavior.CloseConnection)
         Catch ex As Exception
             nErr = Err.Number
-            If bOwnCon Then
+            If bOpenedHere Then
                 con.Close()
             End If
             Throw New Exception(ex.Message, ex.InnerException)
