@@ -20,21 +20,21 @@ Public Class CPMSMaster
 #Region "Main Functions"
     Public Sub CopyInto(obj As CPMSMaster)
         With obj
-            .sPortfolioID = ""
-            .sPortfolioName = ""
-            .sBrokeragePercent = ""
-            .sSTTPercent = ""
-            .sFuturesPortfolio = ""
-            .sServiceTax = ""
-            .sStampCharges = ""
-            .sTransCharges = ""
-            .sIntraday = ""
-            .sOptionsPortfolio = ""
-            .TotalInvestment = ""
-            .ProfileTimeFrame = ""
-            .TotalStocks = ""
-            .ProfitBooking1 = ""
-            .ProfitBooking2 = ""
+            .sPortfolioID = sPortfolioID
+            .sPortfolioName = sPortfolioName
+            .sBrokeragePercent = sBrokeragePercent
+            .sSTTPercent = sSTTPercent
+            .sFuturesPortfolio = sFuturesPortfolio
+            .sServiceTax = sServiceTax
+            .sStampCharges = sStampCharges
+            .sTransCharges = sTransCharges
+            .sIntraday = sIntraday
+            .sOptionsPortfolio = sOptionsPortfolio
+            .TotalInvestment = TotalInvestment
+            .ProfileTimeFrame = ProfileTimeFrame
+            .TotalStocks = TotalStocks
+            .ProfitBooking1 = ProfitBooking1
+            .ProfitBooking2 = ProfitBooking2
         End With
     End Sub
     Public Sub PopulateFromName(sName As String, bIntraday As Boolean)
