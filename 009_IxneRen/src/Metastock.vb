@@ -705,11 +705,6 @@ Module Metastock
         Else
             dResult = dResult + dStopLossAmount
         End If
-        If bBuy Then
-            dResult = dLow - dStopLossAmount
-        Else
-            dResult = dHigh + dStopLossAmount
-        End If
 
         Return dResult
     End Function
