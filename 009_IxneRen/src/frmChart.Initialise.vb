@@ -204,6 +204,7 @@ Partial Public Class frmChart
 
         Catch ex As Exception
             Call General.GenericErrorMessage(ex, "")
+            Return -1
         End Try
         Dim dp As IDataProvider = dmMeta.Item(SecuritySymbol)
 
@@ -235,8 +236,8 @@ Partial Public Class frmChart
             'Remove all items from the combo
             cboPeriodicity.Items.Clear()
 
-            ' Only 5- and 30-minute files fill the combo. lRet ends as the index of the
-            ' PeriodicityDisplayID entry equal to the file's interval, or 0 if none matches.
+            ' Every file fills the combo. lRet ends as the index of the PeriodicityDisplayID
+            ' entry equal to the file's interval, or 0 if none matches.
             Select Case ChartDataInterval
                 Case 5 '5 minutes
                     For i = 0 To UBound(PeriodicityDisplayID)
@@ -245,7 +246,7 @@ Partial Public Class frmChart
                         End If
                         cboPeriodicity.Items.Add(PeriodicityDisplayID(i).Text)
                     Next
-                Case 30 '30 minutes
+                Case Else '30 minutes and the rest
                     For i = 0 To UBound(PeriodicityDisplayID)
                         If ChartDataInterval = PeriodicityDisplayID(i).Value Then
                             lRet = i

@@ -147,6 +147,21 @@ Public Class ChartJobTests
         Assert.Equal("INFY", frm.SecuritySymbol)
         Click(frm, "cmdNext")
         Assert.Equal("ACC", frm.SecuritySymbol)
+
+        ' A folder of 15-minute bars (10:00 to 10:45) opens at its own interval.
+        Dim w As New METALIBLib.MLWriter
+        w.CreateDirectoryEx(msApp & "Data/Intra", False)
+        w.AppendSecurity("ACC", "ACC LTD", METALIBLib.PERIODICITY.Intraday)
+        For i As Integer = 0 To 3
+            w.AppendDataRec(20240305, 100000 + i * 1500, 100 + i, 101 + i, 99 + i, 100 + i, 1000, 0)
+        Next
+        w.CloseSecurity()
+        w.CloseDirectory()
+        Dim sIndex As String = msApp & "Data/Intra/METALIB.IDX"
+        File.WriteAllText(sIndex, File.ReadAllText(sIndex).Replace(vbTab & "I" & vbTab & "0" & vbTab, vbTab & "I" & vbTab & "15" & vbTab))
+        General("OpenChart", msApp & "Data/Intra", "ACC")
+        Application.DoEvents()
+        Assert.Equal("15 Minutes", CType(Field(mfrmMain.ActiveMdiChild, "cboPeriodicity"), ComboBox).Text)
     End Sub
 
     <Fact>
