@@ -106,10 +106,10 @@ Public Class frmFundamentalInfo
             rbResultCompare.Enabled = False
             rbNSEMarketTracker.Enabled = False
 
-            ' Pads to six digits from the front of "500". For example, "1234" becomes "501234" and
-            ' "532" becomes "500532".
+            ' Pads to six digits from the front of "500000". For example, "1234" becomes "501234",
+            ' "532" becomes "500532" and "12" becomes "500012".
             If msCode.Length < 6 Then
-                msCode = sPrefix.Substring(0, 6 - msCode.Length) & msCode
+                msCode = sPrefix.PadRight(6, "0"c).Substring(0, 6 - msCode.Length) & msCode
             End If
         Else
             cmdGoogleFinance.Enabled = False

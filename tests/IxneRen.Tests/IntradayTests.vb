@@ -198,5 +198,11 @@ Public Class IntradayTests
         Assert.Equal({100.0, 103.0}, dp("OPEN"))
         Assert.Equal({104.0, 106.0}, dp("HIGH"))
         Assert.Equal({500.0, 1000.0}, dp("VOLUME"))
+
+        ' The chart's fundamentals dialog, given a two-digit code, pads it to six digits.
+        Using frm As New IxneRen.frmFundamentalInfo
+            frm.Initialise("12")
+            Assert.Equal("500012", GetType(IxneRen.frmFundamentalInfo).GetField("msCode", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm))
+        End Using
     End Sub
 End Class
