@@ -22,7 +22,7 @@ Partial Public Class frmPortfolioMaster
         Dim objCurBuyRec As New CPMSDetail, dblStopLoss As Double, dblSLTarget As Double
         Dim objCurSellRec As New CPMSDetail, lCount As Integer, lBuyDated As Long
         Dim objPrevRecList As New Collection, objCurCopyRec As New CPMSDetail, sProjector As String
-        Dim lSellPrice As Long, lBuyPrice As Long
+        Dim lSellPrice As Double, lBuyPrice As Double
         Dim dblTarget As Double, lTotalCostValue As Double, lTotalMarketValue As Double
         Dim lTotalRealisedPL As Double, lTotalUnrealizedPL As Double, sPLPeriod As String
         Dim objProxyHoldings As New Collection
@@ -448,6 +448,7 @@ Partial Public Class frmPortfolioMaster
                         End If
                     End If
                 End While
+                rsData.Close()
                 ' Have to copy the last file record here
                 If bAddLine = False Then
                     lOpenQty = 0
