@@ -364,11 +364,11 @@ Public Class frmReport
                     objPreview.DrawText(1, sngHeight, CurItem.sActionDate)
                     objPreview.ObjectAlign = PageItem.enmTextAlignment.RightPos
                     If CurItem.sActionType = "1" Then
-                        ' A buy shows only the quantity still open. Example: sBuyQty 100 and
-                        ' sSellQty 60 prints 40.
+                        ' Either side shows only the quantity still open. Example: sBuyQty 100
+                        ' and sSellQty 60 prints 40.
                         objPreview.DrawText(5.8, sngHeight, Val(CurItem.sBuyQty) - Val(CurItem.sSellQty))
                     Else
-                        objPreview.DrawText(5.8, sngHeight, CurItem.sSellQty)
+                        objPreview.DrawText(5.8, sngHeight, Val(CurItem.sSellQty) - Val(CurItem.sBuyQty))
                     End If
                     objPreview.ObjectAlign = PageItem.enmTextAlignment.LeftPos
                     If CurItem.sActionType = "1" Then
@@ -601,8 +601,8 @@ Public Class frmReport
         Dim objCPMSDetailSell As New CPMSDetail
         Dim sOtherTaxes As String
         Dim lddlclosedposprofitloss As Double
-        Dim lBuyNetPrice As Long
-        Dim lSellNetPrice As Long
+        Dim lBuyNetPrice As Double
+        Dim lSellNetPrice As Double
         Dim lsumBuyPrice As Long
         Dim lSumSellPrice As Long
         Dim lsumClosedPositionsPL As Long
@@ -806,10 +806,10 @@ Public Class frmReport
                                 lBuyNetPrice = Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)
                                 lSellNetPrice = Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice)
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyPrice = CStr(lBuyNetPrice)
-                                sOtherTaxes = Val(sOtherTaxes) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                sOtherTaxes = Val(sOtherTaxes) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 ' The realised amount is kept on the lot being closed, which is
                                 ' where the symbol totals read it from.
-                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 lSellQty = lSellQty - lQty
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyQty = Val(collSELLTRANSACTIONS.Item(nIndex).sBuyQty) + lQty
                                 collSELLTRANSACTIONS.Item(nIndex).sQuantity = "0"
@@ -818,8 +818,8 @@ Public Class frmReport
                                 lBuyNetPrice = Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)
                                 lSellNetPrice = Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice)
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyPrice = CStr(lBuyNetPrice)
-                                sOtherTaxes = Val(sOtherTaxes) + Val(lSellQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
-                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lSellQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                sOtherTaxes = Val(sOtherTaxes) + Val(lSellQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lSellQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 collSELLTRANSACTIONS.Item(nIndex).sQuantity = Val(collSELLTRANSACTIONS.Item(nIndex).sQuantity) - lSellQty
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyQty = Val(collSELLTRANSACTIONS.Item(nIndex).sBuyQty) + lSellQty
                                 lSellQty = 0
@@ -1039,8 +1039,9 @@ Public Class frmReport
         sSQLSelect = "SELECT * FROM TPMSDetail Where PortfolioID = " & Val(msPortfolioID)
         ' The matching depends on this order. Lots are appended to collSELLTRANSACTIONS as they
         ' are read and always scanned from the first, so ActionDate decides which lot closes first
-        ' and SerID settles ties on the same date.
-        sSQLSelect += " ORDER BY Symbol, ActionDate, SerID"
+        ' and SerID settles ties on the same date. FilePath keeps the rows of one holding together,
+        ' as a new group starts on a change of symbol or path.
+        sSQLSelect += " ORDER BY Symbol, FilePath, ActionDate, SerID"
 
         rsMain = OleDBLibrary.GetDataReader(sSQLSelect, gsConStr)
 
@@ -1156,10 +1157,10 @@ Public Class frmReport
                                 ' Per-match detail is only kept when the closing transaction
                                 ' itself lies in the chosen range.
                                 If IsTransInSelPeriod(objCPMSDetail) Then
-                                    sPLForPeriod = Val(sPLForPeriod) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                    sPLForPeriod = Val(sPLForPeriod) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 End If
-                                sOtherTaxes = Val(sOtherTaxes) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
-                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                sOtherTaxes = Val(sOtherTaxes) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lSellActQuantInFirstMatch * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 lQty = lQty - lSellActQuantInFirstMatch
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyQty = Val(collSELLTRANSACTIONS.Item(nIndex).sBuyQty) + lSellActQuantInFirstMatch
                                 collSELLTRANSACTIONS.Item(nIndex).sQuantity = "0"
@@ -1178,10 +1179,10 @@ Public Class frmReport
                                 lSellNetPrice = Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice)
                                 collSELLTRANSACTIONS.Item(nIndex).sBuyPrice = CStr(lBuyNetPrice)
                                 If IsTransInSelPeriod(objCPMSDetail) Then
-                                    sPLForPeriod = Val(sPLForPeriod) + Val(lQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                    sPLForPeriod = Val(sPLForPeriod) + Val(lQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 End If
-                                sOtherTaxes = Val(sOtherTaxes) + Val(lQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
-                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) - (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                sOtherTaxes = Val(sOtherTaxes) + Val(lQty) * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
+                                collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod = Val(collSELLTRANSACTIONS.Item(nIndex).sPLForPeriod) + lQty * (Val(collSELLTRANSACTIONS.Item(nIndex).sSellPrice) - (Val(objCPMSDetail.sRate) + (Val(objCPMSDetail.sTransCharges) + Val(objCPMSDetail.sStampCharges) + Val(objCPMSDetail.sServiceTax) + Val(objCPMSDetail.sSTT) + Val(objCPMSDetail.sOtherTaxes) + Val(objCPMSDetail.sBrokerage)) / Val(objCPMSDetail.sQuantity)))
                                 ' Partial close: all of lQty is taken from this lot, the lot's
                                 ' remaining sQuantity drops by that amount, and lQty is cleared
                                 ' below so no further lot is used.

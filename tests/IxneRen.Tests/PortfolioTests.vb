@@ -93,10 +93,10 @@ Public Class PortfolioTests
     End Function
 
     ' A transaction in today's intraday portfolio as frmPortfolioDetail saves it, its charges worked out from the portfolio's.
-    Private Sub AddTransaction(bBuy As Boolean, sSymbol As String, sQty As String, sRate As String, Optional sStopLoss As String = "")
+    Private Sub AddTransaction(bBuy As Boolean, sSymbol As String, sQty As String, sRate As String, Optional sStopLoss As String = "", Optional sPath As String = Nothing)
         Dim frm As New IxneRen.frmPortfolioDetail
         frm.InitForm(False, True, mMain.GetField("gsTodaysPortfolioID").GetValue(Nothing), mMain.GetField("gsTodaysPortfolioName").GetValue(Nothing))
-        frm.SetStock(sSymbol, sSymbol, msData, 0, bBuy, sQty)
+        frm.SetStock(sSymbol, sSymbol, If(sPath, msData), 0, bBuy, sQty)
         Ctl(frm, "txtRate").Text = sRate
         Ctl(frm, "txtStopLoss").Text = sStopLoss
         frm.Save()
@@ -148,18 +148,33 @@ Public Class PortfolioTests
     <Fact>
     Public Sub ReportGivesTheSoldLotTheProfitTheTrackerShows()
         TradeAccAndInfy()
+        ' ACC: 100 more sold close the 60 still open and leave 40 open, then 20 bought back close 20 of those.
+        AddTransaction(False, "ACC", "100", "120")
+        AddTransaction(True, "ACC", "20", "100")
+        ' INFY: 5 sold under another price folder come between the 10 bought and the 10 sold under this one; 2 bought
+        ' back there leave 3 of them open.
+        AddTransaction(False, "INFY", "5", "1600", "", msApp & "BSE/")
+        AddTransaction(False, "INFY", "10", "1600")
+        AddTransaction(True, "INFY", "2", "1500", "", msApp & "BSE/")
         Dim frm As New IxneRen.frmReport
         frm.Initialise("01.04.2000", "31.03.2099", mMain.GetField("gsTodaysPortfolioID").GetValue(Nothing), Tracker)
         Dim pp As New BELRATO.PrintPreviewNET
         frm.GetType().GetMethod("GenerateReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {False, False})
         frm.GetType().GetMethod("PrintReport", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {pp})
 
-        ' The 40 ACC sold at a net 119.196 close 40 of the lot bought at a net 100.6702: 741.03, not rounded to whole rupees.
         Dim pages As Collection = GetType(BELRATO.Page).Assembly.GetType("BELRATO.General").GetField("gcollPages").GetValue(Nothing)
         ' Disposed at once: unshown, the preview would still paint (and, with no printer, say so) in a later test's message loop.
         pp.Dispose()
         frm.Dispose()
-        Assert.Contains("741.03", pages.Cast(Of BELRATO.Page).SelectMany(Function(pg) pg.Items.Cast(Of BELRATO.PageItem)).Select(Function(i) i.Text))
+        ' The 40 ACC sold at a net 119.196 close 40 of the lot bought at a net 100.6702: 741.03, not rounded to whole rupees.
+        ' The 20 bought back at 100 plus 13.40 of charges close 20 of the lot sold at a net 119.1958: 370.52. INFY's 10 sold
+        ' at a net 1589.278 close its lot at 1510.052 (792.26), and 3 of the 5 sold under BSE stay open.
+        Dim lines = pages.Cast(Of BELRATO.Page).SelectMany(Function(pg, n) pg.Items.Cast(Of BELRATO.PageItem).Where(Function(i) i.Text <> "").GroupBy(Function(i) n & "/" & i.Y)).Select(Function(ln) String.Join(" ", ln.Select(Function(i) i.Text)))
+        Dim sToday As String = Format(Now, "dd.MM.yyyy")
+        Assert.Contains(sToday & " 40 Cr 100.00 50 10 5 1.01 1.01 0.00 741.03", lines)
+        Assert.Contains(sToday & " 20 Dr 120.00 60 12 6 1.21 1.21 0.00 370.52", lines)
+        Assert.Contains(sToday & " 10 Cr 1500.00 75 15 7.5 1.51 1.51 0.00 792.26", lines)
+        Assert.Contains(sToday & " 3 Dr 1600.00 40 8 4 0.81 0.81 0.00 0.00", lines)
     End Sub
 
     ' The intraday risk profile as frmIntradayProfile saves it, a maximum loss of 500 and the given maximum profit, read back as the start does.
