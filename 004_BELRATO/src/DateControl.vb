@@ -177,13 +177,14 @@ Public Class DateControl
         Dim sNewDate As String
         Dim sDt As Date
 
-        ' Two-digit years are rebased on a fixed pivot, not the current century. For "240315",
-        ' "19"+"24" gives 1924, which is above 1910, so the year is 1924. For "100315", 1910
-        ' is not above 1910, so the year becomes 2010.
-        If (Val(Mid("1910", 1, 2) + Mid(sDate, 1, 2)) > Val("1910")) Then
-            sDt = DateSerial(CType(Mid("1910", 1, 2) + Mid(sDate, 1, 2), Integer), CType(Mid(sDate, 3, 2), Integer), CType(Mid(sDate, 5, 2), Integer))
+        ' Two-digit years are rebased on a pivot at the current year. In 2026 the pivot is 1926:
+        ' for "270315", "19"+"27" gives 1927, which is above 1926, so the year is 1927. For
+        ' "260315", 1926 is not above 1926, so the year becomes 2026.
+        Dim sPivot As String = "19" + Mid(CStr(Now.Year), 3, 2)
+        If (Val(Mid(sPivot, 1, 2) + Mid(sDate, 1, 2)) > Val(sPivot)) Then
+            sDt = DateSerial(CType(Mid(sPivot, 1, 2) + Mid(sDate, 1, 2), Integer), CType(Mid(sDate, 3, 2), Integer), CType(Mid(sDate, 5, 2), Integer))
         Else
-            sDt = DateSerial(CType(Trim(Str(Val(Mid("1910", 1, 2)) + 1.0)) + Mid(sDate, 1, 2), Integer), CType(Mid(sDate, 3, 2), Integer), CType(Mid(sDate, 5, 2), Integer))
+            sDt = DateSerial(CType(Trim(Str(Val(Mid(sPivot, 1, 2)) + 1.0)) + Mid(sDate, 1, 2), Integer), CType(Mid(sDate, 3, 2), Integer), CType(Mid(sDate, 5, 2), Integer))
         End If
 
         ' The result uses sSeperater in day, month, four-digit year order.

@@ -71,3 +71,11 @@ Public Class TimeControlTests
         Next
     End Sub
 End Class
+
+Public Class DateControlTests
+    <Fact>
+    Public Sub SixDigitEntryOfThisYearKeepsItsCentury()
+        Dim dc As New DateControl With {.Text = Format(Now, "ddMMyy")}
+        Assert.Equal(Format(Now, "dd/MM/yyyy"), dc.Text)
+    End Sub
+End Class
