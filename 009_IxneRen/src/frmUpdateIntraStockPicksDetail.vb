@@ -123,6 +123,8 @@ Public Class frmUpdateIntraStockPicksDetail
             Try
                 FireSQL(sSQL, Nothing, gsPTNewServercon, -1, -1)
             Catch ex As Exception
+                GenericErrorMessage(ex, "")
+                Exit Sub
             End Try
         Else
             BuildSQLForUpdate(sFieldList, "StockName", EncloseStrInQuotes(txtStock.Text))
@@ -147,6 +149,8 @@ Public Class frmUpdateIntraStockPicksDetail
             Try
                 FireSQL(sSQL, Nothing, gsPTNewServercon, -1, -1)
             Catch ex As Exception
+                GenericErrorMessage(ex, "")
+                Exit Sub
             End Try
         End If
 

@@ -113,6 +113,17 @@ Public Class AdminJobTests
         End Using
         Assert.Equal("BUY,4990", Rows("SELECT StockView, StopLoss FROM IntraCashPicks", msRemote))
         Assert.Equal(2, File.ReadAllLines(msRoot & "received.txt").Count(Function(s) s.Contains("/send.aspx?")))
+
+        ' With the server's catalog out of reach, a new pick is not reported as sent and the form stays open.
+        File.Delete(msRoot & "SqlServer/remote_data.db")
+        Using frm As New IxneRen.frmUpdateIntraStockPicksDetail
+            frm.Init("")
+            frm.Show()
+            CType(Ctl(frm, "txtRecoDate"), Control).Text = "06.03.2024"
+            CType(Ctl(frm, "rbSell"), RadioButton).Checked = True
+            Assert.Contains("The login failed.", Assert.Single(Click(frm, "cmdSave")))
+            Assert.Equal(DialogResult.None, frm.DialogResult)
+        End Using
     End Sub
 
     <Fact>
