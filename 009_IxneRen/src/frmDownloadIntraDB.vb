@@ -267,10 +267,9 @@ Public Class frmDownloadIntraDB
                 bData = False
                 AddToStatusListbox("Downloading for: " + Format(dtTemp, "HH:mm"))
                 Application.DoEvents()
-                ' This allows up to 15 attempts (ctr 0..14) 5 seconds apart for one slot. That
-                ' blocks this thread for over a minute when no data comes, with DoEvents keeping
-                ' the form responsive.
-                While ctr <= 14
+                ' This allows up to 15 attempts (ctr 0..14) 5 seconds apart for one slot, with
+                ' DoEvents between them keeping the form responsive. Stop ends the attempts.
+                While ctr <= 14 And mbStop = False
                     Application.DoEvents()
                     bData = StartDownload(bTillEndData, ctr, dtTemp, txtLastDownloadDate.Text)
                     If bData = False Then

@@ -236,9 +236,9 @@ Public Class frmDownloadIntraDBCommodities
                 AddToStatusListbox("Downloading for: " & Format(dtTemp2, "HH:mm"))
                 Application.DoEvents()
                 ' j is not reset inside the For, so there are at most 15 attempts per tick. Each
-                ' failure sleeps 5 s on the UI thread, so a dead feed can freeze the window for
-                ' about 75 s, apart from the DoEvents calls.
-                Do While j < 15
+                ' failure sleeps 5 s on the UI thread, with DoEvents between them. Stop ends the
+                ' attempts.
+                Do While j < 15 And mbStop = False
                     Application.DoEvents()
                     bDone = StartDownload(bTillEndData, j, dtTemp2, txtLastDownloadDate.Text)
                     If bDone = False Then
