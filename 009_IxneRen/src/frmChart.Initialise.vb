@@ -238,22 +238,12 @@ Partial Public Class frmChart
 
             ' Every file fills the combo. lRet ends as the index of the PeriodicityDisplayID
             ' entry equal to the file's interval, or 0 if none matches.
-            Select Case ChartDataInterval
-                Case 5 '5 minutes
-                    For i = 0 To UBound(PeriodicityDisplayID)
-                        If ChartDataInterval = PeriodicityDisplayID(i).Value Then
-                            lRet = i
-                        End If
-                        cboPeriodicity.Items.Add(PeriodicityDisplayID(i).Text)
-                    Next
-                Case Else '30 minutes and the rest
-                    For i = 0 To UBound(PeriodicityDisplayID)
-                        If ChartDataInterval = PeriodicityDisplayID(i).Value Then
-                            lRet = i
-                        End If
-                        cboPeriodicity.Items.Add(PeriodicityDisplayID(i).Text)
-                    Next
-            End Select
+            For i = 0 To UBound(PeriodicityDisplayID)
+                If ChartDataInterval = PeriodicityDisplayID(i).Value Then
+                    lRet = i
+                End If
+                cboPeriodicity.Items.Add(PeriodicityDisplayID(i).Text)
+            Next
             ' Setting SelectedIndex raises cboPeriodicity_SelectedIndexChanged, which applies the
             ' cycle and title for the chosen entry before the lines below run.
             cboPeriodicity.SelectedIndex = lRet
